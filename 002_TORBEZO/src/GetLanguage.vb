@@ -1,0 +1,55 @@
+Imports System.IO
+
+''' <summary>
+''' The language table is loaded once from the embedded resource "TORBEZO.Language.xml" and
+''' cached for the whole process.
+''' </summary>
+Public Class GetLanguage
+    Private Shared oLanguageDS As DataSet
+    Private Shared Sub PReadLanguageFile()
+        oLanguageDS = PReadSourcFile("Language.xml")
+    End Sub
+    Private Shared Function PReadSourcFile(ByVal sFileName As String) As DataSet
+
+        Dim oAy As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
+
+        Dim oStream As Stream = oAy.GetManifestResourceStream("TORBEZO." & sFileName)
+
+        Dim oDs As New DataSet()
+        oDs.ReadXml(oStream, XmlReadMode.ReadSchema)
+
+
+        Return oDs
+    End Function
+    ''' <summary>
+    ''' The column named by SystemPara.sLang supplies the text. An unknown ID returns an empty
+    ''' string.
+    ''' </summary>
+    Public Shared Function PGetLanguageString(ByVal iLangID As Integer) As String
+        If oLanguageDS Is Nothing Then
+            PReadLanguageFile()
+        End If
+        Dim row() As DataRow = oLanguageDS.Tables(0).Select("JID=" & iLangID)
+        If row.Length > 0 Then
+            Return row(0)(SystemPara.sLang)
+        Else
+            Return String.Empty
+        End If
+    End Function
+    ''' <summary>
+    ''' Walks the control tree recursively. Only controls with a numeric Tag get their text
+    ''' replaced.
+    ''' </summary>
+    Public Shared Sub PConvertControlText(ByVal oParentCtrl As Control)
+        If oParentCtrl.Tag IsNot Nothing AndAlso IsNumeric(oParentCtrl.Tag) Then
+            oParentCtrl.Text = PGetLanguageString(Convert.ToInt32(oParentCtrl.Tag))
+        End If
+
+        'オブジェクトのｺﾚｸｼｮﾝ作成
+        Dim col As Control
+        For Each col In oParentCtrl.Controls
+            PConvertControlText(col)
+        Next
+    End Sub
+
+End Class

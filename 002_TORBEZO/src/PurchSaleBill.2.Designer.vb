@@ -1,0 +1,59 @@
+Partial Class PurchSaleBill
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents flgGrid As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents lblMachine As System.Windows.Forms.Label
+    Friend WithEvents pnlMachine As System.Windows.Forms.Panel
+    Friend WithEvents lblMachineID As System.Windows.Forms.Label
+    Friend WithEvents dtpJBillDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents pnlJBillDate As System.Windows.Forms.Panel
+    Friend WithEvents lblJBillDate As System.Windows.Forms.Label
+    Friend WithEvents lblJBillCode As System.Windows.Forms.Label
+    Friend WithEvents txtJBillCode As System.Windows.Forms.Label
+    Friend WithEvents pnlJHandleID As System.Windows.Forms.Panel
+    Friend WithEvents lblJHandleID As System.Windows.Forms.Label
+    Friend WithEvents pnlJSupClientID As System.Windows.Forms.Panel
+    Friend WithEvents btnJSupClientID As System.Windows.Forms.Button
+    Friend WithEvents idxJSupClientID As System.Windows.Forms.TextBox
+    Friend WithEvents lblJSupClientID As System.Windows.Forms.Label
+    Friend WithEvents InputPanel1 As Microsoft.WindowsCE.Forms.InputPanel
+    Friend WithEvents btnJMemo As System.Windows.Forms.Button
+    Friend WithEvents pnlJMemo As System.Windows.Forms.Panel
+    Friend WithEvents tbcBill As System.Windows.Forms.TabControl
+    Friend WithEvents tbpBill As System.Windows.Forms.TabPage
+    Friend WithEvents tbpGrid As System.Windows.Forms.TabPage
+    Friend WithEvents pnlJSupClientCredAmt As System.Windows.Forms.Panel
+    Friend WithEvents lblJSupClientCredAmt2 As System.Windows.Forms.Label
+    Friend WithEvents lblJSupClientCredAmt1 As System.Windows.Forms.Label
+    Friend WithEvents pnlJSupClientEndAmt As System.Windows.Forms.Panel
+    Friend WithEvents lblJSupClientEndAmt2 As System.Windows.Forms.Label
+    Friend WithEvents lblJSupClientEndAmt1 As System.Windows.Forms.Label
+    Friend WithEvents pnlJSupClientClassID As System.Windows.Forms.Panel
+    Friend WithEvents lblJSupClientClassID As System.Windows.Forms.Label
+    Friend WithEvents lblJSupClientClass As System.Windows.Forms.Label
+    Friend WithEvents btnDelGoods As System.Windows.Forms.Button
+    Friend WithEvents btnAddGoods As System.Windows.Forms.Button
+    Friend WithEvents tbpSelectGoods As System.Windows.Forms.TabPage
+    Friend WithEvents cmbType As System.Windows.Forms.ComboBox
+    Friend WithEvents txtCode As System.Windows.Forms.TextBox
+    Friend WithEvents flgGoods As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents lblType As System.Windows.Forms.Label
+    Friend WithEvents btnAdd As System.Windows.Forms.Button
+    Friend WithEvents btnScan As System.Windows.Forms.Button
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents btnJHandleID As System.Windows.Forms.Button
+    Friend WithEvents idxJHandleID As System.Windows.Forms.TextBox
+    Friend WithEvents btnClear As System.Windows.Forms.Button
+    Friend WithEvents txtJGoodsCode As System.Windows.Forms.TextBox
+    Friend WithEvents btnChangePrice As System.Windows.Forms.Button
+    Friend WithEvents lblQty As System.Windows.Forms.Label
+    Friend WithEvents lblAmt As System.Windows.Forms.Label
+    Friend WithEvents txtAmt As System.Windows.Forms.Label
+    Friend WithEvents txtQty As System.Windows.Forms.Label
+    Friend WithEvents pnlBtn1 As System.Windows.Forms.Panel
+    Friend WithEvents pnlQty As System.Windows.Forms.Panel
+    Friend WithEvents pnlGoodsType As System.Windows.Forms.Panel
+    Friend WithEvents pnlGoodsName As System.Windows.Forms.Panel
+    Friend WithEvents pnlJGoodsCode As System.Windows.Forms.Panel
+
+End Class
