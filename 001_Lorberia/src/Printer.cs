@@ -293,8 +293,14 @@ namespace Lorberia
 			// The lock rectangle is always 384 pixels wide whatever the source width; LockBits
 			// throws if the image is narrower than 384.
 			Rectangle rect = new Rectangle(0,0,384,src.Height);
-			BitmapData bmpData = src.LockBits(rect,ImageLockMode.ReadWrite,PixelFormat.Format16bppRgb565);
+			// Mono's GDI+ cannot lock as Format16bppRgb565, so the 32-bit pixels are packed to RGB565 in place.
+			BitmapData bmpData = src.LockBits(rect,ImageLockMode.ReadWrite,PixelFormat.Format32bppRgb);
 			IntPtr ptr = bmpData.Scan0;
+			for (int i = 0; i < 384 * src.Height; i++)
+			{
+				int p = Marshal.ReadInt32(ptr, i * 4);
+				Marshal.WriteInt16(ptr, i * 2, (short)(((p >> 8) & 0xF800) | ((p >> 5) & 0x7E0) | ((p >> 3) & 0x1F)));
+			}
 			int tmp=0;
 
 			if (this.m_handle != -1)

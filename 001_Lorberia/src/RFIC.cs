@@ -846,7 +846,7 @@ namespace Lorberia
                 // The reply is decoded as UTF-16, matching the two bytes per character used by the
                 // string overload of WriteSector.
                 byte[] subject = new byte[256];
-                uint length = 0;
+                uint length = (uint)subject.Length;
                 //IO控制码， 输入参数， 输入参数的大小，输出缓冲区， 输入缓冲区的大小
                 if (DeviceIoControl((int)m_handle, (uint)Command.READSECTOR,
                     ref m_rcdata, sizeof(byte), subject, length, out nReadLen, IntPtr.Zero))

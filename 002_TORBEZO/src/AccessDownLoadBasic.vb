@@ -7,7 +7,7 @@ Public Class AccessDownLoadBasic
 
     Private Function PGetConnectString() As String
         Dim strCon As String
-        strCon = "Data Source=" + Path.GetDirectoryName(Assembly.GetExecutingAssembly().GetName(False).CodeBase) + "\PBasicDataD.sdf;Persist Security Info=False;password=YOUR_DB_PASSWORD;"
+        strCon = "Data Source=" + Path.GetDirectoryName(New Uri(Assembly.GetExecutingAssembly().GetName(False).CodeBase).LocalPath) + "\PBasicDataD.sdf;Persist Security Info=False;password=YOUR_DB_PASSWORD;"
         Return strCon
     End Function
 

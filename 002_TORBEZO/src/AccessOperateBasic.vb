@@ -22,7 +22,7 @@ Public Class AccessOperateBasic
     End Sub
 
     Private Function PGetConnectString() As String
-        Return "Data Source=" & System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.GetName(False).CodeBase) & "\PBasicData.sdf;" & _
+        Return "Data Source=" & System.IO.Path.GetDirectoryName(New Uri(System.Reflection.Assembly.GetExecutingAssembly.GetName(False).CodeBase).LocalPath) & "\PBasicData.sdf;" & _
                 "Persist Security Info=False;password=YOUR_DATABASE_PASSWORD;"
     End Function
     'select语句获取要的数据源(有条件)
@@ -50,7 +50,7 @@ Public Class AccessOperateBasic
     Public Sub PWriteErrorString(ByVal sEX As String)
         Dim sPathName As String
         Try
-            sPathName = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.GetName(False).CodeBase) & "\ErrorLog.txt"
+            sPathName = System.IO.Path.GetDirectoryName(New Uri(System.Reflection.Assembly.GetExecutingAssembly.GetName(False).CodeBase).LocalPath) & "\ErrorLog.txt"
             If Not System.IO.File.Exists(sPathName) Then
                 System.IO.File.Create(sPathName).Close()
             End If

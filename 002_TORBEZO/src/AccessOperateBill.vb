@@ -33,7 +33,7 @@ Public Class AccessOperateBill
     End Sub
     Private Function PGetConnectString() As String
         Dim strCon As String
-        strCon = "Data Source=" + Path.GetDirectoryName(Assembly.GetExecutingAssembly().GetName(False).CodeBase) + "\\PosDB.sdf;Persist Security Info=False;password=YOUR_DB_PASSWORD;"
+        strCon = "Data Source=" + Path.GetDirectoryName(New Uri(Assembly.GetExecutingAssembly().GetName(False).CodeBase).LocalPath) + "\\POSDB.sdf;Persist Security Info=False;password=YOUR_DB_PASSWORD;"
         Return strCon
     End Function
     <DllImport("TSDLLDriver.dll")> _
@@ -491,7 +491,7 @@ Public Class AccessOperateBill
     End Function
     Public Sub PSetPwdForPOSDB()
         Try
-            Dim InCon As String = System.IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().GetName(False).CodeBase) + "\\POSDB.sdf"
+            Dim InCon As String = System.IO.Path.GetDirectoryName(New Uri(Reflection.Assembly.GetExecutingAssembly().GetName(False).CodeBase).LocalPath) + "\\POSDB.sdf"
             If File.Exists(InCon) = False Then Exit Sub
             Dim se As New SqlCeEngine("Data Source=" & InCon)
             se.Compact("Data Source=;Password=YOUR_DB_PASSWORD;")

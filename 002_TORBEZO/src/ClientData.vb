@@ -8,8 +8,8 @@ Imports System.ServiceModel.Channels
 ''' SystemPara.iDALPara array, so per-call changes to it must be undone afterwards.
 ''' </summary>
 Public Class ClientData
-    Private oTSMobiService As QuareTra.ContractClient
-    Private oPrintService As QuareTra.PrintContractClient
+    Private oTSMobiService As ContractClient
+    Private oPrintService As PrintContractClient
 
     Public iVID As Integer
 
@@ -294,7 +294,7 @@ Public Class ClientData
     Public Shared Function PGetPath() As String
 
         ' The settings and error files live in the executable's directory.
-        Return Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase)
+        Return Path.GetDirectoryName(New Uri(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase).LocalPath)
 
     End Function
     ''' <summary>

@@ -112,7 +112,7 @@ Public Class MDIForm
         Dim sFilePath As String
         ' CodeBase gives the assembly location, so syslogmclib.dll is expected in the same folder
         ' as the program.
-        sFilePath = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase)
+        sFilePath = System.IO.Path.GetDirectoryName(New Uri(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase).LocalPath)
         sFilePath &= "\" & "syslogmclib.dll"
         oSystemLoic.PReadMachineCode(sFilePath)
         ' The machine code must be exactly eight numeric characters, otherwise it is rebuilt.
@@ -386,6 +386,7 @@ Public Class MDIForm
                     Dim oFrm As New AuditingTips
                     oFrm.sInfo = sInfo
                     oFrm.ShowDialog()
+                    PUpdateInfoRead(oDS1)
                 End If
             End If
         Catch ex As Exception

@@ -5,7 +5,7 @@ Public Class PosUpGrade
     Private objDataAdapter As SqlCeDataAdapter = New SqlCeDataAdapter
     Private objTrans As SqlCeTransaction
     Private oDSBasic, oDSBill As DataSet
-    Private sDBPath As String = Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly().GetName(False).CodeBase) & "\\"
+    Private sDBPath As String = Path.GetDirectoryName(New Uri(Reflection.Assembly.GetExecutingAssembly().GetName(False).CodeBase).LocalPath) & "\\"
 
     Public Function PUpdatePOSDB() As Boolean
         Dim bRe As Boolean = False

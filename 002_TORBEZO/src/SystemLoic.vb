@@ -944,7 +944,7 @@ Public Class SystemLoic
         Try
             ' The log sits next to the executable. Failures are swallowed, so logging never throws
             ' to the caller.
-            Dim strPath As String = Path.GetDirectoryName(Assembly.GetExecutingAssembly().GetName().CodeBase) & "\ErrorLog.txt"
+            Dim strPath As String = Path.GetDirectoryName(New Uri(Assembly.GetExecutingAssembly().GetName().CodeBase).LocalPath) & "\ErrorLog.txt"
             Dim f As FileInfo
             Dim fs As StreamWriter
 

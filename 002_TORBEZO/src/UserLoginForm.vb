@@ -131,7 +131,7 @@ Public Class UserLoginForm
         Dim tFileStr As FileStream = Nothing
         Try
             Dim i As Long
-            Dim sPath As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase)
+            Dim sPath As String = Path.GetDirectoryName(New Uri(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase).LocalPath)
             Dim tName As String = String.Empty
             ' When iDay >= 0 the download goes to PBasicDataD.sdf for PUpdateData to merge.
             ' Otherwise it overwrites PBasicData.sdf directly.
@@ -157,7 +157,7 @@ Public Class UserLoginForm
             bResult = True
         Catch ex As Exception
             bResult = False
-            PWriteErrorString(ex.ToString)
+            SystemLoic.PWriteErrorString(ex.ToString)
         Finally
             If tFileStr IsNot Nothing Then tFileStr.Close()
         End Try
@@ -174,7 +174,7 @@ Public Class UserLoginForm
     Private Function PDecompression(ByVal bbyte() As Byte) As Boolean
         Dim tresult As Boolean = False
         '解压
-        Dim sPath As String = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase)
+        Dim sPath As String = Path.GetDirectoryName(New Uri(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase).LocalPath)
         Dim tName As String = String.Empty
         If SystemPara.iDay >= 0 Then
             tName = "\PBasicDataD.sdf"

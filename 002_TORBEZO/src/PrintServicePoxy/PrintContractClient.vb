@@ -4,6 +4,7 @@ Imports System
 Imports System.ServiceModel
 Imports System.ServiceModel.Channels
 Imports TORBEZO.PrintServicePoxy
+Imports TORBEZO.ServiceProxy
 
 
 Namespace PrintServicePoxy
