@@ -5,4 +5,4 @@ set -e
 cd "$(dirname "$0")"
 dotnet build 002_TORBEZO/src -nologo -v q
 cd 002_TORBEZO/src/bin/Debug
-MONO_IOMAP=all exec xvfb-run -n 99 -s "-screen 0 800x600x24" -f /tmp/torbezo.xauth mono TORBEZO.exe
+FONTCONFIG_FILE="$PWD/../../../../fonts.conf" MONO_IOMAP=all exec xvfb-run -n 99 -s "-screen 0 800x600x24" -f /tmp/torbezo.xauth mono TORBEZO.exe

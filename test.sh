@@ -3,8 +3,8 @@
 # and the stand-ins, and runs every test under Xvfb. Prints "N passed, N failed" at the end.
 set -uo pipefail
 cd "$(dirname "$0")"
-export DEBIAN_FRONTEND=noninteractive MONO_IOMAP=all
-apt-get update -qq >/dev/null && apt-get install -y -qq mono-complete xvfb xauth sqlite3 gcc socat >/dev/null
+export DEBIAN_FRONTEND=noninteractive MONO_IOMAP=all FONTCONFIG_FILE="$PWD/fonts.conf"
+apt-get update -qq >/dev/null && apt-get install -y -qq mono-complete xvfb xauth sqlite3 gcc socat fonts-droid-fallback >/dev/null
 log=$(mktemp)
 for t in tests/*/; do
   xvfb-run -a dotnet test "$t" 2>&1 | tee -a "$log" | grep -E "^(Passed|Failed)!| error |^ +Failed |Error Message|^ +(Assert|Expected|Actual)"

@@ -120,7 +120,7 @@ Namespace C1.Win.C1FlexGrid
                 Return If(oCol Is Nothing, oGrid.RowHeadersVisible, oCol.Visible)
             End Get
             Set(ByVal value As Boolean)
-                If oCol Is Nothing Then oGrid.RowHeadersVisible = value Else oCol.Visible = value
+                If oCol Is Nothing Then oGrid.RowHeadersVisible = value Else oCol.Visible = value : oGrid.PKeepCurrentVisible()
             End Set
         End Property
 
@@ -662,6 +662,13 @@ Namespace C1.Win.C1FlexGrid
             Invalidate()
             Dim oFirst As DataGridViewColumn = Columns.GetFirstColumn(DataGridViewElementStates.Visible)
             If CurrentCell Is Nothing AndAlso iCount > 0 AndAlso oFirst IsNot Nothing Then CurrentCell = MyBase.Rows(0).Cells(oFirst.Index)
+        End Sub
+
+        ' The current cell moves off a column that is hidden.
+        Friend Sub PKeepCurrentVisible()
+            If CurrentCell Is Nothing OrElse Columns(CurrentCell.ColumnIndex).Visible Then Exit Sub
+            Dim oFirst As DataGridViewColumn = Columns.GetFirstColumn(DataGridViewElementStates.Visible)
+            If oFirst IsNot Nothing Then CurrentCell = MyBase.Rows(CurrentCell.RowIndex).Cells(oFirst.Index)
         End Sub
 
         Private Sub PListChanged(ByVal sender As Object, ByVal e As ListChangedEventArgs)
