@@ -541,7 +541,7 @@ Namespace C1.Win.C1FlexGrid
             If iRow < 1 OrElse iRow > RowCount OrElse iCol >= oCols.Count Then Exit Sub
             Dim oCol As DataGridViewColumn
             If iCol < oCols.Fixed Then
-                oCol = Columns.GetFirstColumn(DataGridViewElementStates.Visible)
+                oCol = PFirstVisible()
             Else
                 oCol = oCols(iCol).oCol
             End If
@@ -660,14 +660,21 @@ Namespace C1.Win.C1FlexGrid
             Dim iCount As Integer = If(oView Is Nothing, oData.Count, oView.Count)
             If MyBase.RowCount <> iCount Then MyBase.RowCount = iCount
             Invalidate()
-            Dim oFirst As DataGridViewColumn = Columns.GetFirstColumn(DataGridViewElementStates.Visible)
+            Dim oFirst As DataGridViewColumn = PFirstVisible()
             If CurrentCell Is Nothing AndAlso iCount > 0 AndAlso oFirst IsNot Nothing Then CurrentCell = MyBase.Rows(0).Cells(oFirst.Index)
         End Sub
+
+        Private Function PFirstVisible() As DataGridViewColumn
+            For Each oCol As Column In oCols.oList
+                If oCol.oCol.Visible Then Return oCol.oCol
+            Next
+            Return Nothing
+        End Function
 
         ' The current cell moves off a column that is hidden.
         Friend Sub PKeepCurrentVisible()
             If CurrentCell Is Nothing OrElse Columns(CurrentCell.ColumnIndex).Visible Then Exit Sub
-            Dim oFirst As DataGridViewColumn = Columns.GetFirstColumn(DataGridViewElementStates.Visible)
+            Dim oFirst As DataGridViewColumn = PFirstVisible()
             If oFirst IsNot Nothing Then CurrentCell = MyBase.Rows(CurrentCell.RowIndex).Cells(oFirst.Index)
         End Sub
 

@@ -55,6 +55,23 @@ Public Module TestData
         Return lTexts
     End Function
 
+    ''' <summary>Folder of the server stand-in's database and print jobs (print jobs in Print).</summary>
+    Public ReadOnly sServerDir As String = Path.Combine(Path.GetTempPath(), "TORBEZOTestServer")
+    Public Const sServerPort As String = "18089"
+    Private oServer As Process
+
+    ''' <summary>
+    ''' Starts the server stand-in once for the test run, on sServerPort and on port 80 (the
+    ''' registry's and the trial server's host names point at 127.0.0.1), with its sample data.
+    ''' </summary>
+    Public Sub PStartServer()
+        If oServer IsNot Nothing AndAlso Not oServer.HasExited Then Exit Sub
+        Dim sExe As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "Server", "bin", "Debug", "Server.exe"))
+        oServer = Process.Start(New ProcessStartInfo("mono", """" & sExe & """ data=" & sServerDir & " " & sServerPort & " 80") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        oServer.StandardOutput.ReadLine()
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not oServer.HasExited Then oServer.Kill()
+    End Sub
+
     ''' <summary>The text of a message in the chosen language.</summary>
     Public Function PMsg(ByVal iMsgID As Integer) As String
         Return GetLanguage.PGetLanguageString(iMsgID)
