@@ -313,12 +313,6 @@ Namespace C1.Win.C1FlexGrid
             oGrid = oOwner : iIndex = iRow
         End Sub
 
-        Public ReadOnly Property Index() As Integer
-            Get
-                Return iIndex
-            End Get
-        End Property
-
         Public Property AllowEditing() As Boolean
             Get
                 Return Not oGrid.oLocked.Contains(oGrid.PRowKey(iIndex - 1))
@@ -335,13 +329,6 @@ Namespace C1.Win.C1FlexGrid
             Set(ByVal value As Boolean)
                 oGrid.PBaseRows(iIndex - 1).Selected = value
             End Set
-        End Property
-
-        Public ReadOnly Property DataSource() As Object
-            Get
-                If oGrid.oView Is Nothing Then Return Nothing
-                Return oGrid.oView(iIndex - 1)
-            End Get
         End Property
     End Class
 

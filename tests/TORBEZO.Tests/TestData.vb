@@ -56,18 +56,19 @@ Public Module TestData
     End Function
 
     ''' <summary>Folder of the server stand-in's database and print jobs (print jobs in Print).</summary>
-    Public ReadOnly sServerDir As String = Path.Combine(Path.GetTempPath(), "TORBEZOTestServer")
-    Public Const sServerPort As String = "18089"
+    Public ReadOnly sServerPort As String = If(Environment.GetEnvironmentVariable("TEST_SERVER_PORT"), "18089")
+    Public ReadOnly sServerDir As String = Path.Combine(Path.GetTempPath(), "TORBEZOTestServer" & sServerPort)
     Private oServer As Process
 
     ''' <summary>
     ''' Starts the server stand-in once for the test run, on sServerPort and on port 80 (the
-    ''' registry's and the trial server's host names point at 127.0.0.1), with its sample data.
+    ''' registry's and the trial server's host names point at 127.0.0.1; TEST_SERVER_PORT80=0 leaves
+    ''' it out), with its sample data.
     ''' </summary>
     Public Sub PStartServer()
         If oServer IsNot Nothing AndAlso Not oServer.HasExited Then Exit Sub
         Dim sExe As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "Server", "bin", "Debug", "Server.exe"))
-        oServer = Process.Start(New ProcessStartInfo("mono", """" & sExe & """ data=" & sServerDir & " " & sServerPort & " 80") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        oServer = Process.Start(New ProcessStartInfo("mono", """" & sExe & """ data=" & sServerDir & " " & sServerPort & If(Environment.GetEnvironmentVariable("TEST_SERVER_PORT80") = "0", "", " 80")) With {.UseShellExecute = False, .RedirectStandardOutput = True})
         oServer.StandardOutput.ReadLine()
         AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not oServer.HasExited Then oServer.Kill()
     End Sub
