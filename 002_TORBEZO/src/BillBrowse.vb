@@ -180,7 +180,7 @@ Public Class BillBrowse
         If Not frmChoose.objSelectRow Is Nothing Then
             objRow = frmChoose.objSelectRow
             sCondition(2) = " and JHandleID=" + (objRow("JID")).ToString
-            Me.idxJHandleID.Text = (objRow("JUserName")).ToString
+            Me.idxJHandleID.Text = (objRow("JEmpName")).ToString
         End If
     End Sub
 
@@ -382,7 +382,7 @@ Public Class BillBrowse
             ' There is only a leading %, so this matches bill codes that end with the typed text.
             ' For example, "123" matches "XS0123" but not "1234". Quotes are doubled so the text
             ' cannot close the SQL literal.
-            sSqlCmd += " and JBillCode like '%" + Trim(txtJBillCode.Text).Replace("'", "''") + "'"     '单据编号判断
+            sSqlCmd += " and " + If(SystemPara.bOnline, "JBillCode", "JCustomBillCode") + " like '%" + Trim(txtJBillCode.Text).Replace("'", "''") + "'"     '单据编号判断
         End If
         ' Each stored ID fragment is appended only while its box is non-blank. Clearing a box by
         ' hand drops that filter even if sCondition still holds an ID.

@@ -140,7 +140,7 @@ Public Class ChooseForm
                 PBindFlg(objSupClientDS)
             Case 1000
                 If objUserDS Is Nothing Then
-                    objUserDS = objClientData.PSelectData(sTableName, "*", "")
+                    objUserDS = If(SystemPara.bOnline, objClientData.PSelectData(sTableName, "*", ""), oAccessOperateBasic.PSelectData("tuser", " JID,JUserCode,JUserName", ""))
                 End If
                 objUserDS.Tables(0).TableName = "tuser"
 

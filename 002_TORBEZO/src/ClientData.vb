@@ -10,6 +10,7 @@ Imports System.ServiceModel.Channels
 Public Class ClientData
     Private oTSMobiService As ContractClient
     Private oPrintService As PrintContractClient
+    Private sBluetoothPort As String
 
     Public iVID As Integer
 
@@ -478,7 +479,11 @@ Public Class ClientData
     Private Sub PBluetoothPrint(ByVal sPrintText As String)
         Try
             If PGetBluetoothDeviceInfo(5) Then
-
+                Using oPort As New IO.Ports.SerialPort(sBluetoothPort)
+                    oPort.Encoding = System.Text.Encoding.GetEncoding(936)
+                    oPort.Open()
+                    oPort.Write(sPrintText)
+                End Using
             Else
                 MsgBox("未能搜索到蓝牙设备!")
                 Exit Sub
@@ -488,10 +493,12 @@ Public Class ClientData
         End Try
 
     End Sub
+    ''' <summary>
+    ''' The Bluetooth printer is a serial port: the one env TORBEZO_BLUETOOTH_PORT names, else /dev/rfcomm0.
+    ''' </summary>
     Private Function PGetBluetoothDeviceInfo(ByVal iMaxDevice As Integer) As Boolean
-
-
-
+        sBluetoothPort = If(Environment.GetEnvironmentVariable("TORBEZO_BLUETOOTH_PORT"), "/dev/rfcomm0")
+        Return File.Exists(sBluetoothPort)
     End Function
     Private Sub PLocalMachinePrint(ByVal sPrintText As String)
         Try

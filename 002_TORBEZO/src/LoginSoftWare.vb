@@ -37,7 +37,7 @@ Public Class LoginSoftWare
                         sds = tssu.PChkClientID(CInt(SystemPara.sUserCode))
 
                         If Not sds Is Nothing AndAlso sds.Tables.Count > 0 AndAlso sds.Tables(0).Rows.Count > 0 Then
-                            SystemPara.sIP = sds.Tables(0).Rows(0).Item("JServerIP") & ":80"
+                            SystemPara.sIP = sds.Tables(0).Rows(0).Item("JServerIP") : SystemPara.sHttpPort = "80"
                         End If
                     End If
                 End If

@@ -485,14 +485,12 @@ Partial Class MDIForm
         'rdbBluetoothPrint
         '
         Me.rdbBluetoothPrint.Dock = System.Windows.Forms.DockStyle.Top
-        Me.rdbBluetoothPrint.Enabled = False
         Me.rdbBluetoothPrint.Location = New System.Drawing.Point(0, 40)
         Me.rdbBluetoothPrint.Name = "rdbBluetoothPrint"
         Me.rdbBluetoothPrint.Size = New System.Drawing.Size(213, 20)
         Me.rdbBluetoothPrint.TabIndex = 3
         Me.rdbBluetoothPrint.Tag = "15038"
         Me.rdbBluetoothPrint.Text = "蓝牙"
-        Me.rdbBluetoothPrint.Visible = False
         '
         'rdbLocalMachinePrint
         '

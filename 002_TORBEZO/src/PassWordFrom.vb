@@ -15,7 +15,8 @@ Public Class PassWordFrom
             Exit Sub
         End If
         sPass = PSetPassNumber(sPass)
-        Dim ds As DataSet = objClentData.PSelectData("TUser", "JID", " where JPDAChangePrice=1 and JUserCode='" & Replace(sJUserCode, "'", "''") & "' and  JPassWord='" & Replace(sPass, "'", "''") & "'")
+        Dim oData As Object = If(SystemPara.bOnline, objClentData, AccessOperateBasic.Instance())
+        Dim ds As DataSet = oData.PSelectData("TUser", "JID", " where JPDAChangePrice=1 and JUserCode='" & Replace(sJUserCode, "'", "''") & "' and  JPassWord='" & Replace(sPass, "'", "''") & "'")
         If Not ds Is Nothing Then
             If ds.Tables(0).Rows.Count > 0 Then
                 bPass = True

@@ -554,6 +554,7 @@ Public Class PosInterface
                             oGridDSRow("JPointSalePrice") = oGridDSRow("JGridPrice")
                             ' The member price is applied only to a newly added line, and only
                             ' while a member is shown. Lines already in the bill keep their price.
+                            oDS = oGoodsDS.Clone : oDS.Tables(0).ImportRow(oGoodsDS.Tables(0).Rows(flgGoods.Row - 1))
                             If lblMemberCode.Text <> "" Then
                                 PSetPrice()
                             End If
@@ -741,7 +742,7 @@ Public Class PosInterface
                     tapPosInterface.SelectedIndex = 0
                     ' Unchecking raises CheckStateChanged, which also turns return mode off for
                     ' the next sale.
-                    chkWithDraw.Checked = False
+                    chkWithDraw.CheckState = CheckState.Unchecked
                     txtSequence.Text = SystemPara.iMachineID & "-" & (SystemPara.iSequenceID + 1)
                 End If
             Else
@@ -1010,14 +1011,12 @@ Public Class PosInterface
         If e.Row > 0 AndAlso e.Col > 0 Then
             Select Case flgBill.Cols(e.Col).Name
                 Case "JGridQty"
-                    flgBill.Item(e.Row, "JGridAmt") = CDec(flgBill.Item(e.Row, "JGridQty")) * CDec(flgBill.Item(e.Row, "JGridPrice"))
                     PColumnSum()
 
                 Case "JGridPrice"
                     If CDec(flgBill.Item(e.Row, "JGridPrice")) < 0 Then
                         flgBill.Item(e.Row, "JGridPrice") = 0
                     End If
-                    flgBill.Item(e.Row, "JGridAmt") = CDec(flgBill.Item(e.Row, "JGridQty")) * CDec(flgBill.Item(e.Row, "JGridPrice"))
                     PColumnSum()
 
             End Select

@@ -369,7 +369,7 @@ Partial Public Class PurchSaleBill
                     idxJMoveInStockID.Text = "" '清空出库仓库
                     idxJSupClientID.Text = "" '清空供应商信息
                     idxJHandleID.Text = "" '清空经手人
-                    chkWithDraw.Checked = False
+                    chkWithDraw.CheckState = CheckState.Unchecked
                     objBillDS.Tables(0).Rows.Clear()
                     objGridDS.Tables(0).Rows.Clear()
                     objGoodsDS.Tables(0).Rows.Clear()
@@ -391,7 +391,7 @@ Partial Public Class PurchSaleBill
                     idxJMoveInStockID.Text = "" '清空出库仓库
                     idxJSupClientID.Text = "" '清空供应商信息
                     idxJHandleID.Text = "" '清空经手人
-                    chkWithDraw.Checked = False
+                    chkWithDraw.CheckState = CheckState.Unchecked
                     objBillDS.Tables(0).Rows.Clear()
                     objGridDS.Tables(0).Rows.Clear()
                     objGoodsDS.Tables(0).Rows.Clear()

@@ -731,8 +731,7 @@ Public Class SystemLoic
                     iLineLen = -1
                     If iStart >= 0 And iEnd >= 0 Then
                         If iStart < iEnd Then
-                            sBlock = Mid(sReadLine, iStart + 2, iEnd - iStart - 1)
-                            Select Case sBlock
+                            Select Case Mid(sReadLine, iStart + 2, iEnd - iStart - 1)
                                 Case "编码"
                                     sPicBlock = drRow.Item("JGoodsCode")
                                 Case "名称"
@@ -765,7 +764,7 @@ Public Class SystemLoic
                                 Case "备注"
                                     sPicBlock = drRow.Item("JMemo")
                             End Select
-                            ' Width is counted in Encoding.Default bytes, so double-byte
+                            ' Width is counted in GB2312 (code page 936) bytes, so double-byte
                             ' characters count as 2, the same rule PCutStrByCharLen uses.
                             iLineLen = PGetStringLen(sLine & Mid(sReadLine, 1, iStart))
                         Else
@@ -822,14 +821,14 @@ Public Class SystemLoic
         If sText = "" Then
             Return myArByte
         End If
-        Dim myEncode As System.Text.Encoding = System.Text.Encoding.Default
+        Dim myEncode As System.Text.Encoding = System.Text.Encoding.GetEncoding(936)
         myArByte = myEncode.GetBytes(sText)
 
         Return myArByte
     End Function
 
     ''' <summary>
-    ''' Cuts to at most iLen display columns, counting characters whose Asc is above 256 or negative
+    ''' Cuts to at most iLen display columns, counting characters whose AscW is above 256 or negative
     ''' as 2. It stops before a character that would overflow, and pads with spaces when the text is
     ''' narrower. For example, "AB" at 5 gives "AB   ". "" returns Nothing.
     ''' </summary>
@@ -841,7 +840,7 @@ Public Class SystemLoic
         End If
         For i = 1 To sMyStr.Length
             Dim myCode As String = Mid(sMyStr, i, 1)
-            If Asc(myCode) > 256 Or Asc(myCode) < 0 Then
+            If AscW(myCode) > 256 Or AscW(myCode) < 0 Then
                 iCharLen = 2
             Else
                 iCharLen = 1

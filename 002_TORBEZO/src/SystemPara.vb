@@ -23,7 +23,7 @@ Public Class SystemPara
     Public Shared iUserGroup As Integer
     Public Shared iInputID As Integer
     Public Shared bChangePrice As Boolean
-    Public Shared sUnitCode As String = ""
+    Public Shared sUnitCode As String
     ' 0 account, 1 machine code, 2 machine number, 4 compressed data sets.
     Public Shared iDALPara(4) As Integer
     Public Shared iVerID As Integer

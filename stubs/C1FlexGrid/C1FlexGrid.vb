@@ -120,7 +120,7 @@ Namespace C1.Win.C1FlexGrid
                 Return If(oCol Is Nothing, oGrid.RowHeadersVisible, oCol.Visible)
             End Get
             Set(ByVal value As Boolean)
-                If oCol Is Nothing Then oGrid.RowHeadersVisible = value Else oCol.Visible = value : oGrid.PKeepCurrentVisible()
+                If oCol Is Nothing Then oGrid.RowHeadersVisible = value Else oCol.Visible = value : oGrid.Cols.PShowInOrder() : oGrid.PKeepCurrentVisible()
             End Set
         End Property
 
@@ -179,6 +179,7 @@ Namespace C1.Win.C1FlexGrid
             End Get
             Set(ByVal value As String)
                 sComboList = value
+                If oCol IsNot Nothing Then oCol.DefaultCellStyle.Padding = New Padding(0, 0, If(HasButton, 16, 0), 0)
                 oGrid.Invalidate()
             End Set
         End Property
@@ -200,11 +201,11 @@ Namespace C1.Win.C1FlexGrid
                     Dim oNew As New DataGridViewCheckBoxColumn()
                     oNew.HeaderText = oCol.HeaderText : oNew.Width = oCol.Width : oNew.Visible = oCol.Visible
                     oNew.HeaderCell.Style = oCol.HeaderCell.Style
-                    Dim iDisplay As Integer = oCol.DisplayIndex, iPos As Integer = oCol.Index
+                    Dim iPos As Integer = oCol.Index
                     oGrid.Columns.RemoveAt(iPos)
                     oGrid.Columns.Insert(iPos, oNew)
-                    oNew.DisplayIndex = iDisplay
                     oCol = oNew : oCol.Tag = Me : oCol.Name = sName
+                    oGrid.Cols.PShowInOrder()
                     oCol.SortMode = DataGridViewColumnSortMode.NotSortable
                 End If
                 oCol.ValueType = value
@@ -293,8 +294,17 @@ Namespace C1.Win.C1FlexGrid
             Dim oCol As Column = oList(iFrom - iFixed)
             oList.Remove(oCol)
             oList.Insert(iTo - iFixed, oCol)
-            For i As Integer = 0 To oList.Count - 1
-                oList(i).oCol.DisplayIndex = i
+            PShowInOrder()
+        End Sub
+
+        ' Shown in list order with the hidden columns last (Mono counts hidden columns that come
+        ' before a cell when it scrolls to it); Mono sorts by DisplayIndex with ties in no fixed
+        ' order, so each column in turn goes past the last one.
+        Friend Sub PShowInOrder()
+            For Each bShown As Boolean In {True, False}
+                For Each oCol As Column In oList
+                    If oCol.oCol.Visible = bShown Then oCol.oCol.DisplayIndex = oGrid.Columns.Count
+                Next
             Next
         End Sub
 
@@ -403,7 +413,7 @@ Namespace C1.Win.C1FlexGrid
             AllowUserToAddRows = False
             AllowUserToDeleteRows = False
             MultiSelect = False
-            RowTemplate.Height = 17
+            RowTemplate.Height = 20 ' under Mono a row below 19 pixels shows no text
             RowHeadersWidth = 20
         End Sub
 

@@ -30,6 +30,7 @@ Module Server
             If sArg.StartsWith("print=") Then sPrintDir = sArg.Substring(6)
             If IsNumeric(sArg) Then oListener.Prefixes.Add("http://*:" & sArg & "/")
         Next
+        oListener.Start()
         If sPrintDir Is Nothing Then sPrintDir = Path.Combine(sDataDir, "Print")
         Directory.CreateDirectory(sDataDir)
         Directory.CreateDirectory(sPrintDir)
@@ -40,7 +41,6 @@ Module Server
         For Each sFile As String In New String() {"PBasicData.sql", "POSDB.sql", "ServerTables.sql", "SampleData.sql"}
             PRunScript(oCon, sFile)
         Next
-        oListener.Start()
         Console.WriteLine("Server up: database " & sDB & ", print jobs " & sPrintDir)
         Do
             PHandle(oListener.GetContext())

@@ -10,7 +10,8 @@ Namespace System.Data.SqlServerCe
         Private ReadOnly aTextTypes() As String = {"NVARCHAR", "NCHAR", "NTEXT", "VARCHAR", "CHAR", "TEXT"}
 
         'T-SQL of SQL CE in, SQLite SQL out: TOP n, alias=expr, isnull, getdate, datepart/year/month/day,
-        'len, @@IDENTITY, DELETE without FROM, N'..', '+' on strings, IDENTITY, ALTER TABLE ADD, text columns NOCASE
+        'len, @@IDENTITY, DELETE without FROM, N'..', '+' on strings, '/' in reals (whole DECIMALs are stored as
+        'integers), dates written in the current culture, IDENTITY, ALTER TABLE ADD, text columns NOCASE
         Public Function PTranslate(ByVal sSql As String) As String
             If sSql Is Nothing Then Return Nothing
             Dim aTok As List(Of String) = PTokens(sSql)
@@ -59,6 +60,8 @@ Namespace System.Data.SqlServerCe
                     Case "+"
                         k = PPrev(aTok, i)
                         If (k >= 0 AndAlso aTok(k).StartsWith("'")) OrElse (j < iCount AndAlso aTok(j).StartsWith("'")) Then aTok(i) = "||"
+                    Case "/"
+                        aTok(i) = "*1.0/"
                     Case "IDENTITY"
                         If bDDL AndAlso j < iCount AndAlso aTok(j) = "(" Then
                             k = PPrev(aTok, i)
@@ -75,6 +78,7 @@ Namespace System.Data.SqlServerCe
                     Case "ADD"
                         If bDDL AndAlso j < iCount AndAlso UCase(aTok(j)) <> "COLUMN" AndAlso UCase(aTok(j)) <> "CONSTRAINT" Then aSuf(i) &= " COLUMN"
                     Case Else
+                        If aTok(i).StartsWith("'") Then aTok(i) = PDateText(aTok(i))
                         k = PPrev(aTok, i)
                         If bDDL AndAlso Array.IndexOf(aTextTypes, sWord) >= 0 AndAlso k >= 0 AndAlso PIsName(aTok(k)) Then
                             If j < iCount AndAlso aTok(j) = "(" Then j = PClose(aTok, aDepth, j) Else j = i
@@ -134,6 +138,15 @@ Namespace System.Data.SqlServerCe
                 iStart = i + 1
             Loop
         End Sub
+
+        'a date the client wrote in the current culture ('12/1/2026 10:00:00 AM') as the ISO text SQLite stores
+        Private Function PDateText(ByVal sTok As String) As String
+            Dim oFormat As Globalization.DateTimeFormatInfo = Globalization.CultureInfo.CurrentCulture.DateTimeFormat, dDate As Date
+            If Date.TryParseExact(sTok.Trim("'"c), New String() {oFormat.ShortDatePattern, oFormat.ShortDatePattern & " " & oFormat.LongTimePattern}, oFormat, Globalization.DateTimeStyles.None, dDate) Then
+                Return "'" & dDate.ToString("yyyy-MM-dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & "'"
+            End If
+            Return sTok
+        End Function
 
         Private Function PDateFormat(ByVal sPart As String) As String
             Select Case sPart

@@ -67,6 +67,7 @@ Public Module TestData
     ''' </summary>
     Public Sub PStartServer()
         If oServer IsNot Nothing AndAlso Not oServer.HasExited Then Exit Sub
+        Process.Start("pkill", "-f ""data=" & sServerDir & """").WaitForExit()
         Dim sExe As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "Server", "bin", "Debug", "Server.exe"))
         oServer = Process.Start(New ProcessStartInfo("mono", """" & sExe & """ data=" & sServerDir & " " & sServerPort & If(Environment.GetEnvironmentVariable("TEST_SERVER_PORT80") = "0", "", " 80")) With {.UseShellExecute = False, .RedirectStandardOutput = True})
         oServer.StandardOutput.ReadLine()

@@ -29,8 +29,12 @@ Public Class CFClientBase(Of T)
         oWriter.Close()
         oStream.Position = 0
         Dim oFactory As System.ServiceModel.Channels.IChannelFactory(Of System.ServiceModel.Channels.IRequestChannel) = oBinding.BuildChannelFactory(Of System.ServiceModel.Channels.IRequestChannel)(oParameters)
+        ' Under Mono the channel may post its reply callback to the caller's WinForms context,
+        ' which this blocking call holds: the request runs without it.
+        Dim oContext As System.Threading.SynchronizationContext = System.Threading.SynchronizationContext.Current
         oFactory.Open()
         Try
+            System.Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
             Dim oChannel As System.ServiceModel.Channels.IRequestChannel = oFactory.CreateChannel(oAddress)
             oChannel.Open()
             Dim oReply As System.ServiceModel.Channels.Message = oChannel.Request(System.ServiceModel.Channels.Message.CreateMessage(oBinding.MessageVersion, info.Action, System.Xml.XmlReader.Create(oStream)))
@@ -39,6 +43,7 @@ Public Class CFClientBase(Of T)
             End If
             Return CType(New System.Xml.Serialization.XmlSerializer(GetType(TResponse)).Deserialize(oReply.GetReaderAtBodyContents()), TResponse)
         Finally
+            System.Threading.SynchronizationContext.SetSynchronizationContext(oContext)
             oFactory.Close()
         End Try
     End Function
