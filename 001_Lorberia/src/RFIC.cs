@@ -166,10 +166,10 @@ namespace Lorberia
             public byte[] key;
             public byte nLength;
             /// <summary>
-            /// Holds 128 UTF-16 characters, 256 bytes once marshaled.
+            /// Holds 128 UTF-16 characters as their 256 bytes (Mono marshals a char array one byte a character).
             /// </summary>
-            [MarshalAs(UnmanagedType.ByValArray, SizeConst = 128)]
-            public char[] subject;
+            [MarshalAs(UnmanagedType.ByValArray, SizeConst = 256)]
+            public byte[] subject;
         };
 
         #region coredll.dll
@@ -895,12 +895,12 @@ namespace Lorberia
                 }
                 rcdata.StartBlock = StartBlock;
                 rcdata.sector = Sector;
-                rcdata.subject = new char[128];
+                char[] subject = new char[128];
                 // Strings of up to 128 characters are copied in full and their length is given in
                 // bytes, two per character: 10 characters give nLength 20.
                 if (strsubject.Length <= 128)
                 {
-                    strsubject.ToCharArray().CopyTo(rcdata.subject, 0);
+                    strsubject.ToCharArray().CopyTo(subject, 0);
                     rcdata.nLength = (byte)(strsubject.Length * 2);
                 }
                 else
@@ -910,10 +910,11 @@ namespace Lorberia
                     // 240 still fits in nLength.
                     for (int i = 0; i < 120; i++)
                     {
-                        rcdata.subject[i] = buf[i];
+                        subject[i] = buf[i];
                     }
                     rcdata.nLength = 120 * 2;
                 }
+                rcdata.subject = Encoding.Unicode.GetBytes(subject);
                 //IO控制码， 输入参数， 输入参数的大小，输出缓冲区， 输入缓冲区的大小
                 if (DeviceIoControl((int)m_handle, (uint)Command.WRITESECTOR,
                     ref rcdata, sizeof(byte), m_buf, 1024, out nWrittenLen, IntPtr.Zero))

@@ -110,7 +110,7 @@ Public Class SetServerIP
             SystemPara.iConnectIP = 0
             txtHttpAdress.Enabled = True
             pnlPort.Enabled = True
-            ' Setting Checked raises CheckStateChanged, which keeps bRegisterIP in step with the
+            ' Setting Checked raises CheckedChanged, which keeps bRegisterIP in step with the
             ' box.
             chkRegisterIP.Checked = True
             chkRegisterIP.Enabled = True
@@ -128,7 +128,7 @@ Public Class SetServerIP
         End If
     End Sub
 
-    Private Sub chkRegisterIP_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkRegisterIP.CheckStateChanged
+    Private Sub chkRegisterIP_CheckStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkRegisterIP.CheckedChanged
         If chkRegisterIP.Checked = True Then
             bRegisterIP = True
         Else

@@ -43,6 +43,9 @@ public class RFICTests : IDisposable
         Assert.Equal("会员 Anna", Encoding.Unicode.GetString(aBuf, 16, 14));
         Assert.True(oCard.ReadSector(3, aKey, 0, out sText, out iLen));
         Assert.Equal("会员 Anna", sText.Trim('\0'));
+        Assert.True(oCard.WriteSector(6, 0, aKey, 0, "会员 Anna", out iLen));
+        Assert.True(oCard.ReadSector(6, aKey, 0, out sText, out iLen));
+        Assert.Equal("会员 Anna", sText.Trim('\0'));
         Assert.True(oCard.WriteMultiBlocks(aKey, 0, Encoding.ASCII.GetBytes("first block 16..second block 17."), new byte[] { 16, 17 }, 2, out iLen));
         Assert.True(oCard.ReadMultiBlocks(0, aKey, new byte[] { 16, 17 }, 2, aBuf, 32, out iLen));
         Assert.Equal("first block 16..second block 17.", Encoding.ASCII.GetString(aBuf, 0, iLen));
