@@ -71,7 +71,7 @@ Partial Public Class PurchSaleBill
                 lblMachineID.Text = SystemPara.iMachineID.ToString
                 iPriceType = 0
                 If SystemPara.bOnline Then
-                    PSetBillCode(dtpJBillDate.Text, objRow, objRow("JDeptID"))
+                    PSetBillCode(dtpJBillDate.Value, objRow, objRow("JDeptID"))
                 Else
                     PGetBillCodeOffNet()
                 End If
