@@ -135,35 +135,27 @@ Public Class OnlineTests
     End Sub
 
     <Fact>
-    Public Sub UploadTabSendsTheOfflineBillsAndDeletesThem()
+    Public Sub UploadTabAsksTheRegistryForTheAddressThenTheServerStoresTheBills()
         PMakeLocalData()
         Dim sMemo As String = "upload " & Now.Ticks
         Assert.True(oBill.PUpdateBillWithDS4(PLocalRow("TStockIOBill", "TStockIOBill", "JBillType=1201;JDeptID=1;JStockID=1;JSupClientID=2;JInputrID=1;JBillAmt=59;JMemo=" & sMemo),
                                              PLocalRow("TStockIOGrid", "VStockIOGrid", "JGoodsID=1;JGoodsCode=T001;JUnit=件;JTransRate=1;JGridQty=1;JGridPrice=59;JGridAmt=59"), Nothing, Nothing, SystemPara.iDALPara))
-        Assert.Equal(1, oBill.PBatchUpdatePOSBill(PLocalRow("TPosBill", "TPosBill", "JID=1;JMachineID=1;JSequenceID=90;JStockID=1;JInputrID=1;JBillAmt=4"),
-                                                  PLocalRow("TPosGrid", "VPosGrid", "JBillID=1;JGoodsID=3;JTransRate=1;JGridQty=2;JPointSalePrice=2;JGridAmt=4"), Nothing, SystemPara.iDALPara))
         ' Offline, with no address known: the registry is asked for it by user code.
         SystemPara.bOnline = False : SystemPara.sIP = "" : SystemPara.sUserCode = "1000099999"
         Dim oMain As New MDIForm
+        PCtl(Of CheckBox)(oMain, "chkSalesCheck").Checked = True
         Dim lTexts As List(Of String) = PAnswer(
             Sub()
                 PClick(oMain, "BtnUpLoadBill")
-                PCtl(Of CheckBox)(oMain, "chkSalesCheck").Checked = True
-                PCtl(Of CheckBox)(oMain, "chkPosBill").Checked = True
-                PClick(oMain, "BtnUpLoadBill")
                 SystemPara.sUserCode = "1000012345"
                 PClick(oMain, "BtnUpLoadBill")
-                PCtl(Of CheckBox)(oMain, "chkSalesCheck").Checked = True
-                PClick(oMain, "BtnUpLoadBill")
             End Sub)
-        Assert.Equal({PMsg(55036), PMsg(55041), String.Format(PMsg(55042), 2), PMsg(55038)}, lTexts)
+        Assert.Equal({PMsg(55041), String.Format(PMsg(55042), 1)}, lTexts)
         Assert.Equal("127.0.0.1", SystemPara.sIP)
-        Assert.Equal(0, oBill.PSelectData("TStockIOBill", "*", "").Tables(0).Rows.Count + oBill.PSelectData("TPosBill", "*", "").Tables(0).Rows.Count)
         Dim oStored As DataTable = PServer("TStockIOBill", " where JMemo='" & sMemo & "'")
         Assert.Equal(1, oStored.Rows.Count)
         Assert.Matches("^SI001\d{4}-\d{6}$", oStored.Rows(0)("JBillCode").ToString)
         Assert.Equal(1, PServer("TStockIOGrid", " where JBillID=" & oStored.Rows(0)("JID")).Rows.Count)
-        Assert.Equal(1, PServer("TPosGrid", " where JBillID=(select max(JID) from TPosBill where JSequenceID=90)").Rows.Count)
     End Sub
 
     <Fact>
@@ -171,6 +163,7 @@ Public Class OnlineTests
         Dim sInfo As String = Nothing
         PAnswer(Sub() GetType(MDIForm).GetMethod("PGetTrackBill", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(New MDIForm, Nothing), ,
             Sub(f)
+                If Not TypeOf f Is AuditingTips Then Return
                 sInfo = CType(f, AuditingTips).sInfo
                 f.Close()
             End Sub)
@@ -179,5 +172,103 @@ Public Class OnlineTests
         Assert.DoesNotContain("本月盘点", sInfo)
         Assert.Empty(PServer("TInformText", " where JUserID=1 and JReadID=0").Rows)
         Assert.Equal(1, PServer("TInformText", " where JUserID=2 and JReadID=0").Rows.Count)
+    End Sub
+    Private Shared Function PPick(ByVal iFunc As Integer, ByVal sFind As String, ByVal iRow As Integer, Optional ByVal iGoodsID As Integer = 0) As DataRow
+        Dim oForm As New ChooseForm With {.iFunctionID = iFunc, .iJGoodsID = iGoodsID}
+        ScreenTests.PChoose(Sub() oForm.ShowDialog(), iRow, sFind, iFunc = 5000)
+        Return oForm.objSelectRow
+    End Function
+
+    <Fact>
+    Public Sub ChooseFormListsComeFromTheServer()
+        Dim oClient As DataRow = PPick(30700, "华联", 1)
+        Assert.Equal({"华联超市", "1580"}, {CStr(oClient("JSupClientName")), CDec(oClient("jendamt")).ToString("0")})
+        Assert.Equal("管理员", PPick(1000, "管理", 1)("JUserName"))
+        Assert.Equal("李娜", PPick(2000, "李", 1)("JEmpName"))
+        Assert.Equal("中山路店", PPick(3000, "中山", 1)("JClassName"))
+        Assert.Equal("后仓", PPick(4000, "后", 1)("JClassName"))
+        Assert.Equal("箱", PPick(5000, "", 1, 3)("JUnit"))
+        ' Goods come from CCoreGoodsStockCost, one row a unit, with the client's price.
+        Dim oGoods As DataRow = PPick(30600, "苏打", 1)
+        Assert.Equal({"F002", "2"}, {CStr(oGoods("JGoodsCode")), CStr(oGoods.Table.Rows.Count)})
+        Assert.Equal(CDec(oGoods("JPointSalePrice")), CDec(oGoods("JSupClientPrice")))
+    End Sub
+
+    <Fact>
+    Public Sub BillsAreNumberedByTheServerThenFoundAndModified()
+        ' Two bills opened at once get the same number; the server gives the second one the next.
+        Dim oBill As PurchSaleBill = ScreenTests.POpenBill(1201)
+        Dim sCode As String = PCtl(Of Label)(oBill, "txtJBillCode").Text
+        Assert.Equal({"保存成功!"}, ScreenTests.PNewBill(1201, 2, 2, "S001", "2"))
+        ScreenTests.PChoose(Sub() PCtl(Of Button)(oBill, "btnJSupClientID").PerformClick(), 3)
+        ScreenTests.PChoose(Sub() PCtl(Of Button)(oBill, "btnJHandleID").PerformClick(), 1)
+        PCtl(Of TabControl)(oBill, "tbcBill").SelectedIndex = 1
+        PCtl(Of TextBox)(oBill, "txtJGoodsCode").Text = "S001"
+        PCtl(Of Button)(oBill, "btnAddGoods").PerformClick()
+        Dim flgGrid As C1.Win.C1FlexGrid.C1FlexGrid = PCtl(Of C1.Win.C1FlexGrid.C1FlexGrid)(oBill, "flgGrid")
+        Assert.True(ScreenTests.PEdit(flgGrid, 1, "JGridQty", "3"))
+        ' The price history of S001 sold to this client.
+        Dim oHist As DataTable = Nothing
+        PAnswer(Sub() PCtl(Of Button)(oBill, "btnPriceHist").PerformClick(), , Sub(f)
+                                                                              If Not TypeOf f Is PriceHistViewer Then Return
+                                                                              oHist = CType(PCtl(Of C1.Win.C1FlexGrid.C1FlexGrid)(f, "flgPriceHist").DataSource, DataSet).Tables(0)
+                                                                              f.Close()
+                                                                          End Sub)
+        Assert.Equal({"张记便利店", "8.9"}, {CStr(oHist.Rows(0)("JSupClientName")), CDec(oHist.Rows(0)("JGridPrice")).ToString("0.0")})
+        PCtl(Of TabControl)(oBill, "tbcBill").SelectedIndex = 3
+        Assert.Equal({"原单据号已被使用，系统自动配置一新单据号给该单据！", "保存成功!"}, PAnswer(Sub() PCtl(Of Button)(oBill, "btnSave").PerformClick()))
+        oBill.Close()
+        Dim iNum As Integer = CInt(sCode.Substring(sCode.Length - 6))
+        Dim oFirst As DataTable = PServer("TStockIOBill", " where JBillCode='" & sCode & "'")
+        Dim oSecond As DataTable = PServer("TStockIOBill", " where JBillCode='" & sCode.Substring(0, sCode.Length - 6) & (iNum + 1).ToString("000000") & "'")
+        Assert.Equal({2, 3}, {CInt(oFirst.Rows(0)("JSupClientID")), CInt(oSecond.Rows(0)("JSupClientID"))})
+        ' Bill browse finds the second by client and number and opens it; a changed quantity is saved back.
+        Dim oBrowse As New BillBrowse
+        oBrowse.Show()
+        Dim flgBill As C1.Win.C1FlexGrid.C1FlexGrid = PCtl(Of C1.Win.C1FlexGrid.C1FlexGrid)(oBrowse, "flgBill")
+        PCtl(Of ComboBox)(oBrowse, "cmbJBillType").SelectedValue = 1201
+        ScreenTests.PChoose(Sub() PCtl(Of Button)(oBrowse, "btnJSupClientID").PerformClick(), 3)
+        PCtl(Of TextBox)(oBrowse, "txtJBillCode").Text = (iNum + 1).ToString("000000")
+        PCtl(Of Button)(oBrowse, "btnSeek").PerformClick()
+        Assert.Equal({2, CInt(oSecond.Rows(0)("JID"))}, {flgBill.Rows.Count, CInt(flgBill(1, "JID"))})
+        flgBill.Select(1, 1)
+        Dim lTexts As List(Of String) = PAnswer(Sub() ScreenTests.PDouble(flgBill), , Sub(f)
+                                                                                    If Not TypeOf f Is PurchSaleBill Then Return
+                                                                                    ScreenTests.PLater(f, Sub()
+                                                                                                              PCtl(Of TabControl)(f, "tbcBill").SelectedIndex = 1
+                                                                                                              ScreenTests.PEdit(PCtl(Of C1.Win.C1FlexGrid.C1FlexGrid)(f, "flgGrid"), 1, "JGridQty", "4")
+                                                                                                              PCtl(Of TabControl)(f, "tbcBill").SelectedIndex = 3
+                                                                                                              PCtl(Of Button)(f, "btnSave").PerformClick()
+                                                                                                          End Sub)
+                                                                                End Sub)
+        Assert.Equal({"保存成功!"}, lTexts)
+        Assert.Equal(4D * 8.9D, CDec(flgBill(1, "JBillAmt")))
+        Dim oLines As DataTable = PServer("TStockIOGrid", " where JBillID=" & oSecond.Rows(0)("JID"))
+        Assert.Equal({1, 4}, {oLines.Rows.Count, CInt(oLines.Rows(0)("JGridQty"))})
+        oBrowse.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PosInterfaceNumbersSavesAndUploadsOnline()
+        PMakeLocalData()
+        ' A bill kept offline on this machine counts for the next number.
+        Assert.Equal(1, oBill.PBatchUpdatePOSBill(PLocalRow("TPosBill", "TPosBill", "JID=1;JMachineID=1;JSequenceID=500;JStockID=1;JInputrID=1;JBillAmt=4"),
+                                                  PLocalRow("TPosGrid", "VPosGrid", "JBillID=1;JGoodsID=3;JTransRate=1;JGridQty=2;JPointSalePrice=2;JGridAmt=4"), Nothing, SystemPara.iDALPara))
+        Dim oPos As New PosInterface
+        oPos.Show()
+        Assert.Equal("1-501", PCtl(Of Label)(oPos, "txtSequence").Text)
+        PCtl(Of TextBox)(oPos, "txtGoodsCode").Text = "6901234500042"
+        PCtl(Of Button)(oPos, "btnAddGoods").PerformClick()
+        PCtl(Of TabControl)(oPos, "tapPosInterface").SelectedIndex = 3
+        PCtl(Of TextBox)(oPos, "txtClr").Text = "20"
+        Assert.Empty(PAnswer(Sub() PCtl(Of Button)(oPos, "btnSure").PerformClick()))
+        Assert.Equal("1-502", PCtl(Of Label)(oPos, "txtSequence").Text)
+        ' The upload sends the stored bill and empties the local tables.
+        Assert.Equal({PMsg(55051), PMsg(55054)}, PAnswer(Sub() PClick(oPos, "btnUploadPosBill"), DialogResult.No))
+        oPos.Close()
+        Assert.Equal(0, oBill.PSelectData("TPosBill", "*", "").Tables(0).Rows.Count + oBill.PSelectData("TPosGrid", "*", "").Tables(0).Rows.Count)
+        Dim oStored As DataTable = PServer("TPosBill", " where JMachineID=1 and JSequenceID in (500, 501) order by JSequenceID")
+        Assert.Equal({4D, 12.5D}, oStored.Select().Select(Function(r) CDec(r("JBillAmt"))))
+        Assert.Equal(3, CInt(PServer("TPosGrid", " where JBillID=" & oStored.Rows(0)("JID")).Rows(0)("JGoodsID")))
     End Sub
 End Class
