@@ -11,7 +11,7 @@ for h in posserver.example www.posserver.example service.example startup.example
 done
 log=$(mktemp)
 for t in tests/*/; do
-  xvfb-run -a dotnet test "$t" 2>&1 | tee -a "$log" | grep -E "^(Passed|Failed)!| error |^ +Failed |Error Message|^ +(Assert|Expected|Actual)"
+  xvfb-run -a dotnet test "$t" 2>&1 | tee -a "$log" | grep -E "^(Passed|Failed)!| error |^ +Failed |Error Message|^ +(Assert|Expected|Actual|Collection)"
 done
 pkill -f "Server.exe data=" || true
 pass=0; fail=0

@@ -14,6 +14,7 @@ Public Class OnlineTests
         SystemPara.sIP = "127.0.0.1" : SystemPara.sHttpPort = sServerPort : SystemPara.sUserCode = "1000012345"
         SystemPara.iMachineID = 1 : SystemPara.iAccount = 1 : SystemPara.iInputID = 1 : SystemPara.iUserGroup = 1
         SystemPara.sUnitCode = "12345678" : SystemPara.iDALPara(0) = 1 : SystemPara.iDALPara(1) = 12345678 : SystemPara.iDALPara(2) = 1
+        SystemPara.iPrint = 0 : SystemPara.bNeedCollect = False
         ClientData.Instance.PChangeServerIP(SystemPara.sIP, SystemPara.sHttpPort)
         Assert.True(New LoginSoftWare().PGetStockID())
     End Sub
