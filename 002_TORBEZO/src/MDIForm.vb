@@ -16,7 +16,12 @@ Public Class MDIForm
     ''' Application.Run uses the VB default instance of MDIForm.
     ''' </summary>
     Public Shared Sub Main()
-        Application.Run(MDIForm)
+        ' Under Mono, Run shows the main form after its Load has ended the program (login
+        ' cancelled or refused) and throws for the disposed form: the program has ended.
+        Try
+            Application.Run(MDIForm)
+        Catch ex As ObjectDisposedException
+        End Try
     End Sub
     Private Sub MDIForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         Dim oLoginMode As New LoginMode

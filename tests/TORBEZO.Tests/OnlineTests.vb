@@ -89,6 +89,7 @@ Public Class OnlineTests
                     PClick(f, "btnSure")
                 End If
             End Sub)
+        Application.DoEvents() ' takes the quit that Mono keeps from Exit for the next modal loop
         ' The registry's address on port 80, the stock of machine 1, then the seat refused and every window closed.
         Assert.Equal({PMsg(55025)}, lTexts)
         Assert.Equal("127.0.0.1", SystemPara.sIP)

@@ -12,6 +12,18 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub CancelAtTheLoginModeEndsTheProgram()
+        Dim lForms As New List(Of String)
+        LoginMode.bOK = False
+        PAnswer(AddressOf MDIForm.Main, , Sub(f)
+                                              lForms.Add(f.Name)
+                                              If TypeOf f Is LoginMode Then PCtl(Of Button)(f, "btnCancel").PerformClick()
+                                          End Sub)
+        Application.DoEvents() ' takes the quit that Mono keeps from Exit for the next modal loop
+        Assert.Equal({"MDIForm", "LoginMode"}, lForms)
+    End Sub
+
+    <Fact>
     Public Sub StationParaKeepsEveryField()
         SystemPara.sUserCode = "1000012345" : SystemPara.sIP = "127.0.0.1" : SystemPara.sHttpPort = "8090"
         SystemPara.sLocalIP = "127.0.0.2" : SystemPara.sLocalPort = "8091"
