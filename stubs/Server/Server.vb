@@ -341,11 +341,10 @@ Module Server
         iNum = CInt(Val(sCode.Substring(sCode.Length - 6)))
         If iNum <= iLast OrElse CInt(PScalar("SELECT COUNT(*) FROM " & sTable & " WHERE JBillCode = @p0", sCode)) > 0 Then iNum = iLast + 1
         sCode = sCode.Substring(0, sCode.Length - 6) & iNum.ToString("000000")
-        If oLast Is Nothing Then
-            PExec("INSERT INTO TBillNumber (JDeptID, JBillInfoID, JYear, JMonthNO, JBillLastNO) VALUES (@d, @t, @y, @m, @n)", New Dictionary(Of String, Object) From {{"@d", iDept}, {"@t", iType}, {"@y", dDate.Year}, {"@m", dDate.Month}, {"@n", iNum}})
-        Else
-            PExec("UPDATE TBillNumber SET JBillLastNO = @n WHERE JDeptID = @d AND JBillInfoID = @t AND JYear = @y AND JMonthNO = @m", New Dictionary(Of String, Object) From {{"@d", iDept}, {"@t", iType}, {"@y", dDate.Year}, {"@m", dDate.Month}, {"@n", Math.Max(iLast, iNum)}})
-        End If
+        ' iNum is above iLast here, so it becomes the month's last number.
+        PExec(If(oLast Is Nothing, "INSERT INTO TBillNumber (JDeptID, JBillInfoID, JYear, JMonthNO, JBillLastNO) VALUES (@d, @t, @y, @m, @n)",
+                 "UPDATE TBillNumber SET JBillLastNO = @n WHERE JDeptID = @d AND JBillInfoID = @t AND JYear = @y AND JMonthNO = @m"),
+              New Dictionary(Of String, Object) From {{"@d", iDept}, {"@t", iType}, {"@y", dDate.Year}, {"@m", dDate.Month}, {"@n", iNum}})
         Return iNum
     End Function
 
