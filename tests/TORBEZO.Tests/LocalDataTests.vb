@@ -10,10 +10,6 @@ Public Class LocalDataTests
         SystemPara.iStockID = 1 : SystemPara.iDeptID = 1 : SystemPara.iInputID = 1 : SystemPara.iVerID = 60
     End Sub
 
-    Private Shared Sub PClick(ByVal oForm As Form, ByVal sName As String)
-        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(PCtl(Of Control)(oForm, sName), New Object() {EventArgs.Empty})
-    End Sub
-
     'runs each step from the form's message loop, the next after the one before has returned
     Private Shared Sub PSteps(ByVal oForm As Form, ByVal ParamArray aSteps() As Action)
         Dim oRun As Action(Of Integer) = Nothing
@@ -23,10 +19,6 @@ Public Class LocalDataTests
                End Sub
         oForm.BeginInvoke(oRun, 0)
     End Sub
-
-    Private Shared Function PCall(ByVal oObject As Object, ByVal sName As String, ByVal ParamArray aArgs() As Object) As Object
-        Return oObject.GetType.GetMethod(sName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oObject, aArgs)
-    End Function
 
     Private Function PCount(ByVal sTable As String, Optional ByVal sWhere As String = "") As Integer
         Return oBill.PSelectData(sTable, "*", sWhere).Tables(0).Rows.Count

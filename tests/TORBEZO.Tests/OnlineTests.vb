@@ -19,10 +19,6 @@ Public Class OnlineTests
         Assert.True(New LoginSoftWare().PGetStockID())
     End Sub
 
-    Private Shared Sub PClick(ByVal oForm As Form, ByVal sName As String)
-        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(PCtl(Of Control)(oForm, sName), New Object() {EventArgs.Empty})
-    End Sub
-
     Private Shared Function PServer(ByVal sTable As String, ByVal sWhere As String) As DataTable
         Return ClientData.Instance.PSelectData(sTable, "*", sWhere).Tables(0)
     End Function
@@ -163,7 +159,7 @@ Public Class OnlineTests
     <Fact>
     Public Sub UnreadNotificationsAreShownThenMarkedRead()
         Dim sInfo As String = Nothing
-        PAnswer(Sub() GetType(MDIForm).GetMethod("PGetTrackBill", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(New MDIForm, Nothing), ,
+        PAnswer(Sub() PCall(New MDIForm, "PGetTrackBill"), ,
             Sub(f)
                 If Not TypeOf f Is AuditingTips Then Return
                 sInfo = CType(f, AuditingTips).sInfo
@@ -175,23 +171,18 @@ Public Class OnlineTests
         Assert.Empty(PServer("TInformText", " where JUserID=1 and JReadID=0").Rows)
         Assert.Equal(1, PServer("TInformText", " where JUserID=2 and JReadID=0").Rows.Count)
     End Sub
-    Private Shared Function PPick(ByVal iFunc As Integer, ByVal sFind As String, ByVal iRow As Integer, Optional ByVal iGoodsID As Integer = 0) As DataRow
-        Dim oForm As New ChooseForm With {.iFunctionID = iFunc, .iJGoodsID = iGoodsID}
-        ScreenTests.PChoose(Sub() oForm.ShowDialog(), iRow, sFind, iFunc = 5000)
-        Return oForm.objSelectRow
-    End Function
 
     <Fact>
     Public Sub ChooseFormListsComeFromTheServer()
-        Dim oClient As DataRow = PPick(30700, "华联", 1)
+        Dim oClient As DataRow = ScreenTests.PPick(30700, "华联", 1, False)
         Assert.Equal({"华联超市", "1580"}, {CStr(oClient("JSupClientName")), CDec(oClient("jendamt")).ToString("0")})
-        Assert.Equal("管理员", PPick(1000, "管理", 1)("JUserName"))
-        Assert.Equal("李娜", PPick(2000, "李", 1)("JEmpName"))
-        Assert.Equal("中山路店", PPick(3000, "中山", 1)("JClassName"))
-        Assert.Equal("后仓", PPick(4000, "后", 1)("JClassName"))
-        Assert.Equal("箱", PPick(5000, "", 1, 3)("JUnit"))
+        Assert.Equal("管理员", ScreenTests.PPick(1000, "管理", 1, False)("JUserName"))
+        Assert.Equal("李娜", ScreenTests.PPick(2000, "李", 1, False)("JEmpName"))
+        Assert.Equal("中山路店", ScreenTests.PPick(3000, "中山", 1, False)("JClassName"))
+        Assert.Equal("后仓", ScreenTests.PPick(4000, "后", 1, False)("JClassName"))
+        Assert.Equal("箱", ScreenTests.PPick(5000, "", 1, True, 3)("JUnit"))
         ' Goods come from CCoreGoodsStockCost, one row a unit, with the client's price.
-        Dim oGoods As DataRow = PPick(30600, "苏打", 1)
+        Dim oGoods As DataRow = ScreenTests.PPick(30600, "苏打", 1, False)
         Assert.Equal({"F002", "2"}, {CStr(oGoods("JGoodsCode")), CStr(oGoods.Table.Rows.Count)})
         Assert.Equal(CDec(oGoods("JPointSalePrice")), CDec(oGoods("JSupClientPrice")))
     End Sub

@@ -123,7 +123,7 @@ Public Class PrintTests
         Next
         ' MDIForm's Load runs the whole start; the tab's controls and btnSave work on an instance not shown.
         Dim oForm As New MDIForm
-        Dim fSave As Action = Sub() GetType(MDIForm).GetMethod("btnSave_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oForm, {Nothing, EventArgs.Empty})
+        Dim fSave As Action = Sub() PCall(oForm, "btnSave_Click", Nothing, EventArgs.Empty)
         PCtl(Of RadioButton)(oForm, "rdbSocket").Checked = True
         PCtl(Of RadioButton)(oForm, "rdbDiffUpdate").Checked = True
         Assert.Equal({PMsg(55029)}, PAnswer(fSave))

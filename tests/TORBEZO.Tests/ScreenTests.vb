@@ -42,7 +42,7 @@ Public Class ScreenTests
                        End Sub)
     End Sub
 
-    Private Shared Function PPick(ByVal iFunc As Integer, ByVal sFind As String, ByVal iRow As Integer, ByVal bDouble As Boolean, Optional ByVal iGoodsID As Integer = 0) As DataRow
+    Public Shared Function PPick(ByVal iFunc As Integer, ByVal sFind As String, ByVal iRow As Integer, ByVal bDouble As Boolean, Optional ByVal iGoodsID As Integer = 0) As DataRow
         Dim oForm As New ChooseForm With {.iFunctionID = iFunc, .iJGoodsID = iGoodsID}
         PChoose(Sub() oForm.ShowDialog(), iRow, sFind, bDouble)
         Return oForm.objSelectRow

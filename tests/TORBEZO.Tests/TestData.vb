@@ -83,4 +83,14 @@ Public Module TestData
     Public Function PCtl(Of T As Control)(ByVal oForm As Form, ByVal sName As String) As T
         Return CType(oForm.Controls.Find(sName, True)(0), T)
     End Function
+
+    ''' <summary>Clicks the control of that name as the user would.</summary>
+    Public Sub PClick(ByVal oForm As Form, ByVal sName As String)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(PCtl(Of Control)(oForm, sName), New Object() {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Calls a private method of the program's object.</summary>
+    Public Function PCall(ByVal oObject As Object, ByVal sName As String, ByVal ParamArray aArgs() As Object) As Object
+        Return oObject.GetType.GetMethod(sName, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oObject, aArgs)
+    End Function
 End Module
