@@ -269,7 +269,7 @@ Public Class MDIForm
             Case 9999
                 If SystemPara.iUserGroup = 1 OrElse SystemPara.iUserGroup = 3 OrElse SystemPara.iUserGroup = 4 Then
                     ' Bill browse and stock count are single instance. An existing form of that
-                    ' type is shown instead of a new one.
+                    ' type is brought to the front instead of a new one.
                     If PChkFormIsCreate(GetType(BillBrowse)) = False Then
                         Dim osfrmPurchSaleQuery As New BillBrowse
                         AddHandler osfrmPurchSaleQuery.Closed, AddressOf PDelListForm
@@ -294,14 +294,14 @@ Public Class MDIForm
         End Select
     End Sub
     ''' <summary>
-    ''' Returns True after showing the first open form of the given type.
+    ''' Returns True after bringing the first open form of the given type to the front.
     ''' </summary>
     Private Function PChkFormIsCreate(ByVal oFormType As Type) As Boolean
         For Each osfrm As Form In SystemPara.objFormList
             If osfrm.GetType Is oFormType Then
                 For Each osfrm1 As Form In SystemPara.objFormList
                     If osfrm1.GetType Is oFormType Then
-                        osfrm1.Show()
+                        osfrm1.BringToFront()
                         Exit For
                     End If
                 Next
@@ -318,7 +318,7 @@ Public Class MDIForm
             For Each osfrm As Form In SystemPara.objFormList
                 ' Menu items find their form by window Handle, the same key PAddListForm stores.
                 If osfrm.Handle = mi.Handle Then
-                    osfrm.Show()
+                    osfrm.BringToFront()
                     Exit Sub
                 End If
             Next

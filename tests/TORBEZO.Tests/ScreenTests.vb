@@ -360,4 +360,49 @@ Public Class ScreenTests
         Assert.Equal({34.5D, 116.1D, -19.8D, -2D}, PLocal("TPosGrid", " order by JID").Select().Select(Function(r) CDec(r("JGridAmt"))))
         oPos.Close()
     End Sub
+
+    <Runtime.InteropServices.DllImport("libX11")>
+    Private Shared Function XOpenDisplay(ByVal sName As IntPtr) As IntPtr
+    End Function
+    <Runtime.InteropServices.DllImport("libX11")>
+    Private Shared Function XQueryTree(ByVal pDisplay As IntPtr, ByVal pWindow As IntPtr, ByRef pRoot As IntPtr, ByRef pParent As IntPtr, ByRef pChildren As IntPtr, ByRef iCount As Integer) As Integer
+    End Function
+    Private Shared ReadOnly pDisplay As IntPtr = XOpenDisplay(IntPtr.Zero)
+
+    ''' <summary>
+    ''' Where the form's window stands among the screen's windows, from the bottom (Mono raises no
+    ''' Activated and keeps no ActiveForm without a window manager, so the X server is asked).
+    ''' </summary>
+    Private Shared Function PStackIndex(ByVal oForm As Form) As Integer
+        Dim pRoot, pFrame, pChildren As IntPtr, iCount As Integer
+        Application.DoEvents()
+        XQueryTree(pDisplay, oForm.Handle, pRoot, pFrame, pChildren, iCount)
+        XQueryTree(pDisplay, pRoot, pRoot, IntPtr.Zero, pChildren, iCount)
+        For i As Integer = 0 To iCount - 1
+            If Runtime.InteropServices.Marshal.ReadIntPtr(pChildren, i * IntPtr.Size) = pFrame Then Return i
+        Next
+        Return -1
+    End Function
+
+    <Fact>
+    Public Sub WindowListAndASecondOpenBringThatWindowToTheFront()
+        POffline()
+        Dim oMain As New MDIForm, mnuList As MenuItem = oMain.Menu.MenuItems(0)
+        Dim fOpen As Action(Of String) = Sub(sTag)
+                                             PCtl(Of ListView)(oMain, "lsvManage").Items.Cast(Of ListViewItem).First(Function(o) CStr(o.Tag) = sTag).Focused = True
+                                             PCall(oMain, "lsvManage_ItemActivate", Nothing, EventArgs.Empty)
+                                         End Sub
+        fOpen("1301")
+        fOpen("9999")
+        Dim oBill As Form = SystemPara.objFormList(0), oBrowse As Form = SystemPara.objFormList(1)
+        Assert.Equal({"采购订单1", "单据浏览2"}, mnuList.MenuItems.Cast(Of MenuItem).Select(Function(o) o.Text))
+        PCall(oMain, "PMenuItemClick", mnuList.MenuItems(0), EventArgs.Empty)
+        Assert.True(PStackIndex(oBill) > PStackIndex(oBrowse))
+        ' Bill browse is single instance: opened again, the open one comes up.
+        fOpen("9999")
+        Assert.True(PStackIndex(oBrowse) > PStackIndex(oBill))
+        Assert.Equal(2, SystemPara.objFormList.Count)
+        oBill.Close()
+        oBrowse.Close()
+    End Sub
 End Class
