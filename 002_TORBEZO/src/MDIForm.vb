@@ -50,6 +50,10 @@ Public Class MDIForm
                 Application.Exit()
             End If
             PChkMachineCode()
+            ' Printing is set up as online: the machine number the Bluetooth template is read by,
+            ' and the print target from the settings read by PGetSysSetting.
+            SystemPara.iDALPara(2) = SystemPara.iMachineID
+            ClientData.Instance.PReSetPrintIP()
         Else
             oStateForm.Show(GetLanguage.PGetLanguageString(15016))
 

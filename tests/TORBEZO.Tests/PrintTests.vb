@@ -87,31 +87,90 @@ Public Class PrintTests
         Assert.Equal({"打印失败1,原因是：缺纸"}, PAnswer(Sub() ClientData.Instance.PTicketPrint(oBillDS, oGridDS)))
     End Sub
 
-    <Fact>
-    Public Sub BluetoothPrinterGetsTheTicketOnItsSerialPort()
-        Dim sPort As String = Path.Combine(Path.GetTempPath(), "PrintTestsBT"), sOut As String = sPort & ".out"
-        File.Delete(sPort) : File.Delete(sOut)
+    ' The ticket as the Bluetooth printer gets it.
+    Private Shared ReadOnly aBluetoothTicket() As Byte = Text.Encoding.GetEncoding(936).GetBytes(String.Join(vbCrLf, aTicket) & vbCrLf)
+
+    ''' <summary>
+    ''' The Bluetooth printer's port for the program (TORBEZO_BLUETOOTH_PORT), with no printer on it.
+    ''' </summary>
+    Private Shared Function PBluetoothPort() As String
+        Dim sPort As String = Path.Combine(Path.GetTempPath(), "PrintTestsBT")
+        File.Delete(sPort)
         Environment.SetEnvironmentVariable("TORBEZO_BLUETOOTH_PORT", sPort)
-        SystemPara.iPrint = 1
-        Dim oGridDS As DataSet = Nothing, oBillDS As DataSet = PPosBill(oGridDS)
-        Assert.Equal({"未能搜索到蓝牙设备!"}, PAnswer(Sub() ClientData.Instance.PTicketPrint(oBillDS, oGridDS)))
-        ' socat makes the printer: a pseudo-terminal at sPort whose input goes to sOut.
+        Return sPort
+    End Function
+
+    ''' <summary>
+    ''' What the Bluetooth printer gets while act runs: socat makes it, a pseudo-terminal at sPort
+    ''' whose input goes to a file.
+    ''' </summary>
+    Private Shared Function PBluetoothPrinted(ByVal sPort As String, ByVal act As Action) As Byte()
+        Dim sOut As String = sPort & ".out"
+        File.Delete(sOut)
         Dim oSocat As Process = Process.Start("socat", "-u pty,raw,echo=0,link=" & sPort & " OPEN:" & sOut & ",creat")
         Try
             For i As Integer = 1 To 50
                 If File.Exists(sPort) Then Exit For
                 Threading.Thread.Sleep(100)
             Next
-            Assert.Empty(PAnswer(Sub() ClientData.Instance.PTicketPrint(oBillDS, oGridDS)))
-            Dim aExpect() As Byte = Text.Encoding.GetEncoding(936).GetBytes(String.Join(vbCrLf, aTicket) & vbCrLf)
+            act()
             For i As Integer = 1 To 50
-                If New FileInfo(sOut).Length >= aExpect.Length Then Exit For
+                If New FileInfo(sOut).Length >= aBluetoothTicket.Length Then Exit For
                 Threading.Thread.Sleep(100)
             Next
-            Assert.Equal(aExpect, File.ReadAllBytes(sOut))
+            Return File.ReadAllBytes(sOut)
         Finally
             oSocat.Kill()
         End Try
+    End Function
+
+    <Fact>
+    Public Sub BluetoothPrinterGetsTheTicketOnItsSerialPort()
+        Dim sPort As String = PBluetoothPort()
+        SystemPara.iPrint = 1
+        Dim oGridDS As DataSet = Nothing, oBillDS As DataSet = PPosBill(oGridDS)
+        Assert.Equal({"未能搜索到蓝牙设备!"}, PAnswer(Sub() ClientData.Instance.PTicketPrint(oBillDS, oGridDS)))
+        Assert.Equal(aBluetoothTicket, PBluetoothPrinted(sPort, Sub() Assert.Empty(PAnswer(Sub() ClientData.Instance.PTicketPrint(oBillDS, oGridDS)))))
+    End Sub
+
+    ''' <summary>
+    ''' A new program's offline start through MDIForm's Load, with print mode iPrint saved (the print
+    ''' service at the server stand-in) and no settings-tab save: user 001 logs in.
+    ''' </summary>
+    Private Shared Function POfflineStart(ByVal iPrint As Integer) As MDIForm
+        SystemPara.iPrint = iPrint : SystemPara.sLocalIP = "127.0.0.1" : SystemPara.sLocalPort = sServerPort
+        SystemPara.sUserCode = "1000012345" : SystemPara.sIP = "127.0.0.1" : SystemPara.sHttpPort = sServerPort
+        Assert.True(ClientData.PWriteAStationPara())
+        File.WriteAllLines(Path.Combine(ClientData.PGetPath(), "PosPara.txt"), {"1", "1"})
+        GetType(ClientData).GetField("insideClientData", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Nothing)
+        SystemPara.iDALPara(2) = 0
+        Dim oMain As New MDIForm
+        PAnswer(Sub() oMain.Show(), , Sub(f)
+                                          If TypeOf f Is LoginMode Then PCtl(Of RadioButton)(f, "rdbOffline").Checked = True : PClick(f, "btnSure")
+                                          If TypeOf f Is UserLoginForm Then
+                                              PCtl(Of TextBox)(f, "txtJUserID").Text = "001"
+                                              PCtl(Of TextBox)(f, "txtJPassword").Text = "123"
+                                              PClick(f, "btnSure")
+                                          End If
+                                      End Sub)
+        Assert.True(oMain.Visible)
+        Return oMain
+    End Function
+
+    <Fact>
+    Public Sub OfflineStartPrintsTheFirstTicketThroughTheSavedPrinter()
+        PStartServer()
+        Dim sJobs As String = Path.Combine(sServerDir, "Print"), sPort As String = PBluetoothPort()
+        Dim oGridDS As DataSet = Nothing, oBillDS As DataSet = PPosBill(oGridDS)
+        Dim fPrint As Action = Sub() Assert.Empty(PAnswer(Sub() ClientData.Instance.PTicketPrint(oBillDS, oGridDS)))
+        For Each sFile As String In Directory.GetFiles(sJobs)
+            File.Delete(sFile)
+        Next
+        POfflineStart(3).Close()
+        fPrint()
+        Assert.Equal(String.Join(vbLf, aTicket) & vbLf, File.ReadAllText(Directory.GetFiles(sJobs, "Ticket_*")(0)))
+        POfflineStart(1).Close()
+        Assert.Equal(aBluetoothTicket, PBluetoothPrinted(sPort, fPrint))
     End Sub
 
     <Fact>
