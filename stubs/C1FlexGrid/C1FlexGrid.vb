@@ -404,6 +404,7 @@ Namespace C1.Win.C1FlexGrid
         Private oData As New List(Of Dictionary(Of Column, Object))
         Friend oLocked As New HashSet(Of Object)
         Private eSelMode As SelectionModeEnum
+        Private bStartTried As Boolean ' an edit start was tried since the last key down
 
         Public Sub New()
             oCols = New ColumnCollection(Me)
@@ -708,6 +709,7 @@ Namespace C1.Win.C1FlexGrid
 
         Protected Overrides Sub OnCellBeginEdit(ByVal e As DataGridViewCellCancelEventArgs)
             Dim oCol As Column = CType(Columns(e.ColumnIndex).Tag, Column)
+            bStartTried = True
             If Not oCol.AllowEditing OrElse oLocked.Contains(PRowKey(e.RowIndex)) Then
                 e.Cancel = True
             Else
@@ -744,6 +746,15 @@ Namespace C1.Win.C1FlexGrid
                 If oArgs.Handled Then Return True
             End If
             Return MyBase.ProcessDialogKey(keyData)
+        End Function
+
+        ' Mono's grid tries to begin the edit on each message of a keystroke (key down, character,
+        ' key up); the real grid starts it once, and a start that is cancelled takes the rest of
+        ' that keystroke with it.
+        Protected Overrides Function ProcessKeyEventArgs(ByRef m As Message) As Boolean
+            If m.Msg = &H100 Then bStartTried = False ' WM_KEYDOWN begins a keystroke
+            If bStartTried AndAlso Not IsCurrentCellInEditMode Then Return True
+            Return MyBase.ProcessKeyEventArgs(m)
         End Function
 
         Protected Overrides Function ProcessDataGridViewKey(ByVal e As KeyEventArgs) As Boolean

@@ -29,6 +29,14 @@ Public Class ScreenTests
         Return oGrid.EndEdit()
     End Function
 
+    ''' <summary>Types a digit into a grid cell as the keyboard does: its key down, character and key up messages.</summary>
+    Public Shared Sub PType(ByVal oGrid As C1FlexGrid, ByVal iRow As Integer, ByVal sCol As String, ByVal cDigit As Char)
+        oGrid.Select(iRow, oGrid.Cols(sCol).Index)
+        For Each iMsg As Integer In {&H100, &H102, &H101}
+            GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oGrid, New Object() {Message.Create(oGrid.Handle, iMsg, New IntPtr(AscW(cDigit)), IntPtr.Zero)})
+        Next
+    End Sub
+
     ''' <summary>In the ChooseForm the action opens: search sFind, pick row iRow, then OK (or double-click).</summary>
     Public Shared Sub PChoose(ByVal act As Action, ByVal iRow As Integer, Optional ByVal sFind As String = "", Optional ByVal bDouble As Boolean = False)
         PAnswer(act, , Sub(f)
@@ -146,17 +154,19 @@ Public Class ScreenTests
         PCtl(Of Button)(oBill, "btnAdd").PerformClick()
         Assert.Equal({2, 1}, {flgGrid.Rows.Count, tbc.SelectedIndex})
         Assert.Equal({"T001", "0"}, {flgGrid(1, "JGoodsCode"), CStr(flgGrid(1, "JGridQty"))})
-        ' Version 60: the quantity of goods with colours and sizes comes from AuxAttGridForm.
-        Dim bEdited As Boolean = True
-        PAnswer(Sub() bEdited = PEdit(flgGrid, 1, "JGridQty", "9"), , Sub(f)
+        ' Version 60: the quantity of goods with colours and sizes comes from AuxAttGridForm, which
+        ' a digit typed into the quantity cell opens once.
+        Dim iShown As Integer = 0
+        PAnswer(Sub() PType(flgGrid, 1, "JGridQty", "9"c), , Sub(f)
                                                               If Not TypeOf f Is AuxAttGridForm Then Return
+                                                              iShown += 1
                                                               Dim g = PCtl(Of C1FlexGrid)(f, "flgAuxAttGrid")
                                                               PEdit(g, 1, "JAuxQty_11", "2")
                                                               PEdit(g, 2, "JAuxQty_12", "3")
                                                               Assert.Equal(5D, CDec(g(g.Rows.Count - 1, "JAuxQty")))
                                                               PCtl(Of Button)(f, "btnOK").PerformClick()
                                                           End Sub)
-        Assert.False(bEdited)
+        Assert.Equal({1, 0}, {iShown, If(flgGrid.IsCurrentCellInEditMode, 1, 0)})
         Assert.Equal({5D, 265.5D}, {CDec(flgGrid(1, "JGridQty")), CDec(flgGrid(1, "JGridAmt"))})
         Assert.Equal(2, oBill.ProdCodeDS.Tables(0).Rows.Count)
         ' Code F002 has two units, so the goods tab lists both; a double-click adds one, and the
