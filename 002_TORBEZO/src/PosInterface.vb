@@ -758,15 +758,16 @@ Public Class PosInterface
         End Try
     End Sub
     ''' <summary>
-    ''' Reads oGridDSRow, so the caller must set that row first. Discount types 0 and 2 scale the
-    ''' current price by dDiscRate and round it through the price format, so 10.00 × 0.88 gives
-    ''' 8.80. Any other type takes JSale3Price from the first row of oDS.
+    ''' Reads oGridDSRow, so the caller must set that row first. Discount types 0 and 2 of the chosen
+    ''' member (the member grid's current row) scale the current price by dDiscRate and round it
+    ''' through the price format, so 10.00 × 0.88 gives 8.80. Any other type takes JSale3Price from
+    ''' the first row of oDS.
     ''' </summary>
     Private Sub PSetPrice()
         If oMemberDS IsNot Nothing Then
             If oMemberDS.Tables.Count > 0 Then
                 If oMemberDS.Tables(0).Rows.Count > 0 Then
-                    If oMemberDS.Tables(0).Rows(0)("JDiscID") = 0 Or oMemberDS.Tables(0).Rows(0)("JDiscID") = 2 Then
+                    If flgMember.Item(flgMember.Row, "JDiscID") = 0 Or flgMember.Item(flgMember.Row, "JDiscID") = 2 Then
                         oGridDSRow("JGridPrice") = Format(oGridDSRow("JGridPrice") * dDiscRate, SystemPara.sPriceFormat)
                     Else
                         oGridDSRow("JGridPrice") = oDS.Tables(0).Rows(0)("JSale3Price")

@@ -321,10 +321,11 @@ Public Class ScreenTests
         Dim flgBill = PCtl(Of C1FlexGrid)(oPos, "flgBill"), tap = PCtl(Of TabControl)(oPos, "tapPosInterface")
         Dim txtAmt = PCtl(Of TextBox)(oPos, "txtAmt"), txtSequence = PCtl(Of Label)(oPos, "txtSequence")
         Assert.Equal("1-4", txtSequence.Text)
-        ' Member card M0002: its lines added afterwards take the member price JSale3Price.
+        ' Member card M0002, second in the full list after M0001 (a rate): the lines added
+        ' afterwards take its member price JSale3Price.
         tap.SelectedIndex = 1
-        PCtl(Of TextBox)(oPos, "txtCardCode").Text = "M0002"
         PCtl(Of Button)(oPos, "btnOk").PerformClick()
+        PCtl(Of C1FlexGrid)(oPos, "flgMember").Select(2, 1)
         PCtl(Of Button)(oPos, "btnSelMember").PerformClick()
         Assert.Equal("刘洋 M0002", PCtl(Of Label)(oPos, "lblMemberCode").Text)
         ' Barcode twice, then the class list.
