@@ -89,6 +89,18 @@ Public Class PrintTests
 
     ' The ticket as the Bluetooth printer gets it.
     Private Shared ReadOnly aBluetoothTicket() As Byte = Text.Encoding.GetEncoding(936).GetBytes(String.Join(vbCrLf, aTicket) & vbCrLf)
+    ' The ticket as the print service writes it (SOAP hands it over with LF line ends).
+    Private Shared ReadOnly sServiceTicket As String = String.Join(vbLf, aTicket) & vbLf
+
+    ''' <summary>The print folder of the server stand-in (started), emptied.</summary>
+    Private Shared Function PPrintJobs() As String
+        PStartServer()
+        Dim sJobs As String = Path.Combine(sServerDir, "Print")
+        For Each sFile As String In Directory.GetFiles(sJobs)
+            File.Delete(sFile)
+        Next
+        Return sJobs
+    End Function
 
     ''' <summary>
     ''' The Bluetooth printer's port for the program (TORBEZO_BLUETOOTH_PORT), with no printer on it.
@@ -159,27 +171,19 @@ Public Class PrintTests
 
     <Fact>
     Public Sub OfflineStartPrintsTheFirstTicketThroughTheSavedPrinter()
-        PStartServer()
-        Dim sJobs As String = Path.Combine(sServerDir, "Print"), sPort As String = PBluetoothPort()
+        Dim sJobs As String = PPrintJobs(), sPort As String = PBluetoothPort()
         Dim oGridDS As DataSet = Nothing, oBillDS As DataSet = PPosBill(oGridDS)
         Dim fPrint As Action = Sub() Assert.Empty(PAnswer(Sub() ClientData.Instance.PTicketPrint(oBillDS, oGridDS)))
-        For Each sFile As String In Directory.GetFiles(sJobs)
-            File.Delete(sFile)
-        Next
         POfflineStart(3).Close()
         fPrint()
-        Assert.Equal(String.Join(vbLf, aTicket) & vbLf, File.ReadAllText(Directory.GetFiles(sJobs, "Ticket_*")(0)))
+        Assert.Equal(sServiceTicket, File.ReadAllText(Directory.GetFiles(sJobs, "Ticket_*")(0)))
         POfflineStart(1).Close()
         Assert.Equal(aBluetoothTicket, PBluetoothPrinted(sPort, fPrint))
     End Sub
 
     <Fact>
     Public Sub SettingsTabChoosesThePrintServiceForTheNextPrint()
-        PStartServer()
-        Dim sJobs As String = Path.Combine(sServerDir, "Print")
-        For Each sFile As String In Directory.GetFiles(sJobs)
-            File.Delete(sFile)
-        Next
+        Dim sJobs As String = PPrintJobs()
         ' MDIForm's Load runs the whole start; the tab's controls and btnSave work on an instance not shown.
         Dim oForm As New MDIForm
         Dim fSave As Action = Sub() PCall(oForm, "btnSave_Click", Nothing, EventArgs.Empty)
@@ -200,13 +204,13 @@ Public Class PrintTests
         Assert.Empty(PAnswer(Sub() ClientData.Instance.PExcelPrint(2, 1201)))
         Dim sSheet As String = File.ReadAllText(Directory.GetFiles(sJobs, "Bill2_*")(0))
         Assert.Contains("SI001", sSheet) : Assert.Contains("矿泉水550ml", sSheet)
-        ' Ticket style: the service gets the ticket text (SOAP hands it over with LF line ends).
+        ' Ticket style: the service gets the ticket text.
         PCtl(Of RadioButton)(oForm, "rdbTicket").Checked = True
         Assert.Equal({PMsg(55033)}, PAnswer(fSave))
         Assert.Equal(0, SystemPara.iPrintStyle)
         Dim oGridDS As DataSet = Nothing, oBillDS As DataSet = PPosBill(oGridDS)
         Assert.Empty(PAnswer(Sub() ClientData.Instance.PTicketPrint(oBillDS, oGridDS)))
-        Assert.Equal(String.Join(vbLf, aTicket) & vbLf, File.ReadAllText(Directory.GetFiles(sJobs, "Ticket_*")(0)))
+        Assert.Equal(sServiceTicket, File.ReadAllText(Directory.GetFiles(sJobs, "Ticket_*")(0)))
         ' Bluetooth keeps no address and no style.
         Dim oBluetooth As RadioButton = PCtl(Of RadioButton)(oForm, "rdbBluetoothPrint")
         oBluetooth.Checked = True
