@@ -20,6 +20,7 @@ Public Class PosInterface
     ''' </summary>
     Private dDiscRate As Decimal = 1
     Private iMemberID As Integer
+    Private iDiscID As Integer
     Private oDS As New DataSet
     Private oAccessOperateBasic As AccessOperateBasic = AccessOperateBasic.Instance
     Private oAccessOperateBill As AccessOperateBill = AccessOperateBill.Instance
@@ -513,6 +514,7 @@ Public Class PosInterface
             lblMemberCode.Text = flgMember.Item(flgMember.Row, "JEmpName") & " " & flgMember.Item(flgMember.Row, "JEmpCode")
             dDiscRate = flgMember.Item(flgMember.Row, "JDiscRate")
             iMemberID = flgMember.Item(flgMember.Row, "JID")
+            iDiscID = flgMember.Item(flgMember.Row, "JDiscID")
         Else
 
             MsgShow.PShow(55045)
@@ -658,6 +660,7 @@ Public Class PosInterface
 
         txtAmt.Text = "0.00"
         iMemberID = 0
+        iDiscID = 0
         dDiscRate = 1
     End Sub
     Private Sub txtAmt_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtAmt.TextChanged
@@ -758,8 +761,8 @@ Public Class PosInterface
         End Try
     End Sub
     ''' <summary>
-    ''' Reads oGridDSRow, so the caller must set that row first. Discount types 0 and 2 of the chosen
-    ''' member (the member grid's current row) scale the current price by dDiscRate and round it
+    ''' Reads oGridDSRow, so the caller must set that row first. Discount types 0 and 2 of the member
+    ''' chosen with btnSelMember (iDiscID) scale the current price by dDiscRate and round it
     ''' through the price format, so 10.00 × 0.88 gives 8.80. Any other type takes JSale3Price from
     ''' the first row of oDS.
     ''' </summary>
@@ -767,7 +770,7 @@ Public Class PosInterface
         If oMemberDS IsNot Nothing Then
             If oMemberDS.Tables.Count > 0 Then
                 If oMemberDS.Tables(0).Rows.Count > 0 Then
-                    If flgMember.Item(flgMember.Row, "JDiscID") = 0 Or flgMember.Item(flgMember.Row, "JDiscID") = 2 Then
+                    If iDiscID = 0 Or iDiscID = 2 Then
                         oGridDSRow("JGridPrice") = Format(oGridDSRow("JGridPrice") * dDiscRate, SystemPara.sPriceFormat)
                     Else
                         oGridDSRow("JGridPrice") = oDS.Tables(0).Rows(0)("JSale3Price")

@@ -328,6 +328,8 @@ Public Class ScreenTests
         PCtl(Of C1FlexGrid)(oPos, "flgMember").Select(2, 1)
         PCtl(Of Button)(oPos, "btnSelMember").PerformClick()
         Assert.Equal("刘洋 M0002", PCtl(Of Label)(oPos, "lblMemberCode").Text)
+        ' A row highlighted afterwards without 选中 changes nothing.
+        PCtl(Of C1FlexGrid)(oPos, "flgMember").Select(1, 1)
         ' Barcode twice, then the class list.
         For i As Integer = 1 To 2
             PCtl(Of TextBox)(oPos, "txtGoodsCode").Text = "6901234500042"
