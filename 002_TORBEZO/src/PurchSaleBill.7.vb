@@ -492,8 +492,9 @@ Partial Public Class PurchSaleBill
         oAuxAttGridForm.sQtyColName = sColName
         oAuxAttGridForm.iAllowEdit = iEditID
         oAuxAttGridForm.ShowDialog()
-        ' The batch dialog may change quantities, so amounts and the total labels are rebuilt
-        ' after it closes.
+        ' The batch dialog may change quantities, so the line's unit text, amounts and the total
+        ' labels are rebuilt after it closes.
+        oDataViewRow("JMultiUnitText") = oDataViewRow("JGridQty") & oDataViewRow("JUnit")
         PReComputeAmt()
         PSetQtyAmtLable()
     End Sub

@@ -168,6 +168,7 @@ Public Class ScreenTests
                                                           End Sub)
         Assert.Equal({1, 0}, {iShown, If(flgGrid.IsCurrentCellInEditMode, 1, 0)})
         Assert.Equal({5D, 265.5D}, {CDec(flgGrid(1, "JGridQty")), CDec(flgGrid(1, "JGridAmt"))})
+        Assert.Equal("5.00件", flgGrid(1, "JMultiUnitText"))
         Assert.Equal(2, oBill.ProdCodeDS.Tables(0).Rows.Count)
         ' Code F002 has two units, so the goods tab lists both; a double-click adds one, and the
         ' unit button of the line chooses the other.
