@@ -90,6 +90,7 @@ Public Class AccessOperateBasic
             Next i
 
         Catch ex As Exception
+            myDS = Nothing
         Finally
             objConnection.Close()
         End Try
@@ -105,6 +106,8 @@ Public Class AccessOperateBasic
             If oDSUpdate.Tables(0).Rows.Count = 0 Then
                 Exit Function
             End If
+            objConnection.ConnectionString = PGetConnectString()
+            objTrans = Nothing
             objConnection.Open()
             objTrans = objConnection.BeginTransaction()
 
@@ -113,7 +116,7 @@ Public Class AccessOperateBasic
             objTrans.Commit()
             Return True
         Catch ex As Exception
-            objTrans.Rollback()
+            If objTrans IsNot Nothing Then objTrans.Rollback()
         Finally
             objConnection.Close()
         End Try

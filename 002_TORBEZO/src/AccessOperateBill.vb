@@ -234,6 +234,7 @@ Public Class AccessOperateBill
     Public Function PBatchUpdatePOSBill(ByVal UpDataSet1 As DataSet, ByVal UpDataSet2 As DataSet, ByVal UpDataSet3 As DataSet, ByVal iDALPara() As Integer) As Integer
         Try
             objConnection.ConnectionString = PGetConnectString()
+            objTrans = Nothing
             objConnection.Open()
             objTrans = objConnection.BeginTransaction
 
@@ -260,7 +261,7 @@ Public Class AccessOperateBill
             objTrans.Commit()
 
         Catch ex As Exception
-            objTrans.Rollback()
+            If objTrans IsNot Nothing Then objTrans.Rollback()
             PBatchUpdatePOSBill = -25005
             MsgBox(ex.Message.ToString())
         Finally
@@ -293,9 +294,9 @@ Public Class AccessOperateBill
         Dim OutCon As String
 
         Try
-            InCon = "Data Source=" & PGetConnectString() & sDB
+            InCon = "Data Source=" & Path.GetDirectoryName(New Uri(Assembly.GetExecutingAssembly().GetName(False).CodeBase).LocalPath) & "\" & sDB
 
-            OutCon = "Data Source=" & PGetConnectString() & sDB
+            OutCon = InCon & ";Case Sensitive=true"
 
             Engine = New SqlCeEngine(InCon)
 
@@ -307,7 +308,7 @@ Public Class AccessOperateBill
     Public Function PTextMobileDB(ByVal sDBname As String, ByVal sTbName As String) As DataSet
         Dim objDataSet As New DataSet
         Dim objDataAdapter As SqlCeDataAdapter
-        Dim sCon As String = PGetConnectString()
+        Dim sCon As String = Path.GetDirectoryName(New Uri(Assembly.GetExecutingAssembly().GetName(False).CodeBase).LocalPath)
         objDataAdapter = New SqlCeDataAdapter("select * from " & sTbName, "Data Source=" & sCon & "\" & sDBname)
         objDataAdapter.Fill(objDataSet)
         Return objDataSet
@@ -364,6 +365,7 @@ Public Class AccessOperateBill
 
         Try
             objConnection.ConnectionString = PGetConnectString()
+            objTrans = Nothing
             objConnection.Open()
             objTrans = objConnection.BeginTransaction
 
@@ -384,7 +386,7 @@ Public Class AccessOperateBill
             objTrans.Commit()
             PUpdatePosDB = True
         Catch e As Exception
-            objTrans.Rollback()
+            If objTrans IsNot Nothing Then objTrans.Rollback()
             PUpdatePosDB = False
         Finally
             objConnection.Close()
@@ -436,7 +438,7 @@ Public Class AccessOperateBill
                 End If
             Next
         Catch e As Exception
-
+            objDataSet = Nothing
         Finally
             objConnection.Close()
         End Try
@@ -463,6 +465,7 @@ Public Class AccessOperateBill
         PUpdateBillWithDS4 = False
         Try
             objConnection.ConnectionString = PGetConnectString()
+            objTrans = Nothing
             objConnection.Open()
             objTrans = objConnection.BeginTransaction
             PUpdateByBuildCommand(UpDataSet1)
@@ -470,10 +473,13 @@ Public Class AccessOperateBill
             If Not UpDataSet3 Is Nothing Then
                 If UpDataSet3.Tables(0).Rows.Count > 0 Then PUpdateByBuildCommand(UpDataSet3)
             End If
+            If Not UpDataSet4 Is Nothing Then
+                If UpDataSet4.Tables(0).Rows.Count > 0 Then PUpdateByBuildCommand(UpDataSet4)
+            End If
             objTrans.Commit()
             PUpdateBillWithDS4 = True
         Catch e As Exception
-            objTrans.Rollback()
+            If objTrans IsNot Nothing Then objTrans.Rollback()
         Finally
             objConnection.Close()
         End Try

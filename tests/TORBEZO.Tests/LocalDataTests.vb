@@ -33,7 +33,7 @@ Public Class LocalDataTests
     End Function
 
     'a new bill with two goods lines, the first with colour/size lines, built as PurchSaleBill builds it
-    Private Function PSaveBill(ByVal iFunctionID As Integer, ByVal dDate As Date) As Boolean
+    Private Function PSaveBill(ByVal iFunctionID As Integer, ByVal dDate As Date, Optional ByVal bAuxLast As Boolean = False) As Boolean
         Dim sName As String = If(iFunctionID > 1300, "Order", "StockIO")
         Dim oBillDS As DataSet = oBill.PSelectData("T" & sName & "Bill", " * ", " where JID=-66")
         Dim oGridDS As DataSet = oBill.PSelectData("T" & sName & "Grid", " * ,0.0000 as JOriginalPrice", " where JID=-66")
@@ -58,7 +58,7 @@ Public Class LocalDataTests
             SystemLoic.PClearRows(oAux, iFunctionID)
             oAux("JGoodsID") = 1 : oAux("JGridOrderID") = 1 : oAux("JAuxAttID1") = 1 : oAux("JAuxAttID2") = iAtt : oAux("JAuxQty") = 1
         Next
-        Return oBill.PUpdateBillWithDS4(oBillDS.Copy, oGridDS.Copy, oAuxDS, Nothing, SystemPara.iDALPara)
+        Return oBill.PUpdateBillWithDS4(oBillDS.Copy, oGridDS.Copy, If(bAuxLast, Nothing, oAuxDS), If(bAuxLast, oAuxDS, Nothing), SystemPara.iDALPara)
     End Function
 
     <Fact>
@@ -127,6 +127,18 @@ Public Class LocalDataTests
         Assert.Equal(0, PCount("TStockIOGrid", " where JBillID=" & iID))
         Assert.Equal(5, PCount("TStockIOBill"))
         oForm.Close()
+        ' Lines given as the fourth set are saved too.
+        Assert.True(PSaveBill(1102, Now, True))
+        Assert.Equal(2, PCount("TStockIOGridAux", " where JBillID=(select max(JID) from TStockIOBill)"))
+        ' A colour/size lookup whose second query fails finds nothing, and does not stop.
+        SystemPara.bAutoAuxCode = True
+        Assert.True(AccessOperateBasic.Instance.PJudgeExistGoodsAtt(1, "(1)"))
+        AccessOperateBasic.Instance.PRunCmd("DROP TABLE VAuxRelation")
+        Assert.False(AccessOperateBasic.Instance.PJudgeExistGoodsAtt(1, "(1)"))
+        ' Without the bill file the save reports False.
+        Dim oEmpty As DataSet = oBill.PSelectData("TStockIOBill", "*", " where 1=2")
+        File.Delete(Path.Combine(ClientData.PGetPath(), "POSDB.sdf"))
+        Assert.False(oBill.PUpdateBillWithDS4(oEmpty, oEmpty, Nothing, Nothing, SystemPara.iDALPara))
     End Sub
 
     <Fact>
@@ -159,6 +171,9 @@ Public Class LocalDataTests
         oForm.Show()
         Assert.Equal("1-5", PCtl(Of Label)(oForm, "txtSequence").Text)
         oForm.Close()
+        ' Without the bill file the save gives its error code and says why.
+        File.Delete(Path.Combine(ClientData.PGetPath(), "POSDB.sdf"))
+        Assert.Single(PAnswer(Sub() Assert.Equal(-25005, oBill.PBatchUpdatePOSBill(oOld, oOldGrid, Nothing, SystemPara.iDALPara))))
     End Sub
 
     <Fact>
@@ -211,6 +226,13 @@ Public Class LocalDataTests
         Dim oRows As DataTable = oBill.PSelectData("TStockIOGridAux", "*", " order by JID").Tables(0)
         Assert.Equal({1, 2, 3, 4}, {oRows.Rows(0)("JID"), oRows.Rows(1)("JID"), oRows.Rows(2)("JID"), oRows.Rows(3)("JID")})
         Assert.Equal(1D, oRows.Rows(0)("JAuxQty"))
+        ' A database beside the program is read by its name, and upgraded in place (rebuilt without the freed pages).
+        Assert.Equal(4, oBill.PTextMobileDB("POSDB.sdf", "TStockIOGridAux").Tables(0).Rows.Count)
+        Dim sPosDB As String = Path.Combine(ClientData.PGetPath(), "POSDB.sdf")
+        oBill.PRunCmdbyPosDB2("DROP TABLE TPosGrid")
+        Dim lSize As Long = New FileInfo(sPosDB).Length
+        oBill.UpgradeDatabaseWithCaseSensitive("POSDB.sdf")
+        Assert.True(New FileInfo(sPosDB).Length < lSize)
     End Sub
 
     <Fact>
@@ -231,5 +253,12 @@ Public Class LocalDataTests
         Assert.Equal(2, oBasic.PSelectData("TStock", "*", "").Tables(0).Rows.Count)
         Assert.True(CBool(oBasic.PSelectData("TUser", "JPDAChangePrice", " where JID=1").Tables(0).Rows(0)(0)))
         Assert.Equal(0.85D, oBasic.PSelectData("VMemberCard", "JDiscRate", " where JID=3").Tables(0).Rows(0)(0))
+        ' A data set update saves on its own as the first call, and reports False when the file is gone.
+        Dim oUsers As DataSet = oBasic.PSelectData("TUser", "*", " where JID=2")
+        oUsers.Tables(0).Rows(0)("JPassword") = "abc"
+        Assert.True(CType(Activator.CreateInstance(GetType(AccessOperateBasic), True), AccessOperateBasic).PUpdateDS(oUsers))
+        Assert.Equal("abc", oBasic.PSelectData("TUser", "JPassword", " where JID=2").Tables(0).Rows(0)(0))
+        File.Delete(Path.Combine(ClientData.PGetPath(), "PBasicData.sdf"))
+        Assert.False(oBasic.PUpdateDS(oUsers))
     End Sub
 End Class
