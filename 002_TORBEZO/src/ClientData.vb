@@ -129,8 +129,8 @@ Public Class ClientData
                 Try
 
                     Dim binary As Byte() = CompressDataSet.Tables("Compress").Rows(0)(0)
-                    ' The tables are cleared before decompressing, so if decoding fails the caller
-                    ' receives an empty DataSet and the error is only logged.
+                    ' The tables are cleared before decompressing, so if decoding fails the error is
+                    ' logged and the caller receives Nothing, as for a failed call.
                     CompressDataSet.Tables.Clear()
 
                     Dim decompressed As IO.MemoryStream = New IO.MemoryStream
@@ -175,7 +175,7 @@ Public Class ClientData
 
                 Catch ex As Exception
                     PWriteError(ex.ToString)
-                    Return CompressDataSet
+                    Return Nothing
                 End Try
             Else
                 Return CompressDataSet
@@ -223,11 +223,12 @@ Public Class ClientData
             iRes = oTSMobiService.PUpdateBillWithDS4(UpDataSet1, UpDataSet2, UpDataSet3, UpDataSet4, bModify, lId, sMsg, bPrint, SystemPara.iDALPara, SystemPara.iPrint)
         Catch ex As Exception
             bException = True
+            sMsg = ex.Message
         Finally
             Cursor.Current = Cursors.Default
         End Try
 
-        If iRes < 0 Then
+        If iRes < 0 OrElse bException Then
             ' -1000 means the online user limit is exceeded.
             If iRes = -1000 Then  '现在的在线交易无法超过用户数
                 MessageBox.Show("超出用户数，本软件将退出 !", "提示", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)

@@ -16,8 +16,7 @@ Imports Lorberia
 Public Class SystemLoic
     Private oAccessOperateBasic As AccessOperateBasic = AccessOperateBasic.Instance
     ''' <summary>
-    ''' Holds the finished receipt text so the socket thread started in PLocalPrint can read it,
-    ''' because that thread's entry method takes no arguments.
+    ''' Holds the finished receipt text in PLocalPrint; the socket thread is handed its own copy.
     ''' </summary>
     Private sPrint As String = ""
 #Region "计算单号"
@@ -308,7 +307,10 @@ Public Class SystemLoic
         For i = 0 To oDataSet.Tables(0).Rows.Count - 1
             ' Deleted rows are skipped because their fields cannot be written.
             If oDataSet.Tables(0).Rows(i).RowState <> DataRowState.Deleted Then
+                Dim bUnchanged As Boolean = oDataSet.Tables(0).Rows(i).RowState = DataRowState.Unchanged
                 oDataSet.Tables(0).Rows(i).Item("JOrderCol") = i
+                ' The ordinal alone is no change: an unchanged row stays unchanged.
+                If bUnchanged Then oDataSet.Tables(0).Rows(i).AcceptChanges()
             End If
         Next
         Dim arrDataRows() As Data.DataRow = oDataSet.Tables(0).Select(sCondition, "JOrderCol ASC", Data.DataViewRowState.Added Or Data.DataViewRowState.CurrentRows Or Data.DataViewRowState.Deleted Or Data.DataViewRowState.ModifiedCurrent)
@@ -342,24 +344,20 @@ Public Class SystemLoic
         StartMenu = 11
         Fonts = 14
     End Enum
-    <DllImport("coredll.dll", SetLastError:=False)> Public Shared Function SHGetSpecialFolderPath(ByVal hwndOwner As IntPtr, ByVal lpszPath As String, ByVal nFolder As CEFolders, ByVal fCreate As Boolean) As Boolean
+    <DllImport("coredll.dll", SetLastError:=False)> Public Shared Function SHGetSpecialFolderPath(ByVal hwndOwner As IntPtr, ByVal lpszPath As System.Text.StringBuilder, ByVal nFolder As CEFolders, ByVal fCreate As Boolean) As Boolean
     End Function
     Public Shared Function GetSpecialFolderPath(ByVal nFolder As CEFolders) As String
-        ' A 260-character buffer is passed for the native call to fill. Its return value is not
-        ' checked and exceptions are swallowed.
-        Dim pPath As String = New String(" "c, 260)
-        Dim nIndex As Integer
+        ' A 260-character buffer is passed for the native call to fill up to its terminating null.
+        ' A failed call gives an empty string; exceptions are swallowed.
+        Dim pPath As New System.Text.StringBuilder(260)
         Try
-            SHGetSpecialFolderPath(IntPtr.Zero, pPath, nFolder, False)
-
-            nIndex = pPath.IndexOf("\")
-            If (nIndex > -1) Then pPath = pPath.Substring(0, nIndex)
+            If Not SHGetSpecialFolderPath(IntPtr.Zero, pPath, nFolder, False) Then pPath.Length = 0
 
         Catch ex As Exception
 
         End Try
 
-        Return pPath
+        Return pPath.ToString
     End Function
 #End Region
     Public Sub PReadMachineCode(ByVal sFilePath As String)
@@ -458,7 +456,7 @@ Public Class SystemLoic
             Select Case SystemPara.iPrint
                 Case 3
                     Dim thred As New System.Threading.Thread(AddressOf PSocketCon)
-                    thred.Start()
+                    thred.Start(sPrint)
                 Case 4
                     Dim col As Char = Chr(13) '获取换行符
                     Dim myPrint As New Lorberia.Printer
@@ -619,7 +617,7 @@ Public Class SystemLoic
                                 Case "数量合计"
                                     ' Sums JGridQty over every grid row, and the "0" format rounds
                                     ' to a whole number.
-                                    dQty = objGridDS.Tables(0).Compute("SUM(JGridQty)", "")
+                                    dQty = PGetSumCol(objGridDS.Tables(0), "JGridQty", "")
                                     sPicBlock = Format(dQty, "0")
                                 Case "金额合计"
                                     dAmt = objBillDS.Tables(0).Rows(0).Item("JBillAmt")
@@ -914,23 +912,23 @@ Public Class SystemLoic
 
         Return sName
     End Function
-    Private Sub PSocketCon()
-
+    Private Sub PSocketCon(ByVal oPrint As Object)
+        Dim client As New TcpClient
         Try
-            Dim client As New TcpClient
             client.Connect(IPAddress.Parse(SystemPara.sLocalIP), SystemPara.sLocalPort)
             ' The whole receipt goes in one write as UTF-8 bytes to sLocalIP:sLocalPort.
             ' Connection and send errors are shown and logged.
-            Dim msgSend() As Byte = System.Text.Encoding.UTF8.GetBytes(sPrint)
+            Dim msgSend() As Byte = System.Text.Encoding.UTF8.GetBytes(CStr(oPrint))
             Dim ns As NetworkStream = client.GetStream()
 
             ns.Write(msgSend, 0, msgSend.Length)
 
             ns.Close()
-            client.Close()
         Catch ex As Exception
             MsgBox(ex.Message.ToString, , "警告")
             ClientData.PWriteError(ex.ToString)
+        Finally
+            client.Close()
         End Try
 
     End Sub

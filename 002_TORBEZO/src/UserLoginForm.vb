@@ -105,7 +105,7 @@ Public Class UserLoginForm
             '更新本地数据库密码
             oAccessOperateBill.PSetPwdForPOSDB()
             '获取基本档案
-            PGetBasicData()
+            If Not PGetBasicData() Then Exit Try
             '更新数据文件
             If SystemPara.iDay >= 0 Then
                 PUpdateData()
@@ -164,7 +164,7 @@ Public Class UserLoginForm
         ' On failure the operator is asked whether to download again.
         If Not bResult Then
             If MsgShow.PShowAsk(55026) Then
-                PGetBasicData()
+                bResult = PGetBasicData()
             End If
         End If
         Return bResult

@@ -130,6 +130,10 @@ Public Class OnlineTests
         Assert.False(File.Exists(Path.Combine(ClientData.PGetPath(), "PBasicDataD.sdf")))
         SystemPara.bOnline = False : SystemPara.iDay = -1
         Assert.Empty(PAnswer(Sub() Assert.True(PLogin("123").bPass)))
+        ' A download that breaks off, not tried again, is neither merged nor upgraded from.
+        SystemPara.bOnline = True : SystemPara.iDay = 7
+        ClientData.Instance.PChangeServerIP("127.0.0.1", "1")
+        Assert.Equal({PMsg(55026)}, PAnswer(Sub() PCall(New UserLoginForm, "PDownLoadData"), DialogResult.No))
     End Sub
 
     <Fact>
@@ -239,6 +243,15 @@ Public Class OnlineTests
         Dim oLines As DataTable = PServer("TStockIOGrid", " where JBillID=" & oSecond.Rows(0)("JID"))
         Assert.Equal({1, 4}, {oLines.Rows.Count, CInt(oLines.Rows(0)("JGridQty"))})
         oBrowse.Close()
+        ' Lines read back unchanged go out unchanged, and stay so here.
+        oLines.AcceptChanges()
+        Dim oSent As DataTable = New SystemLoic().PSelectFromDS(oLines.DataSet, "", True).Tables(0)
+        Assert.Equal({DataRowState.Unchanged, DataRowState.Unchanged}, {oLines.Rows(0).RowState, oSent.Rows(0).RowState})
+        ' With the server gone the save says why and fails.
+        PMakeLocalData()
+        ClientData.Instance.PChangeServerIP("127.0.0.1", "1")
+        Assert.Single(PAnswer(Sub() Assert.False(ClientData.Instance.PUpdateBillWithDS4(PLocalRow("TStockIOBill", "TStockIOBill", "JBillType=1201;JBillCode=SI0012405-000009"),
+                                                                                         PLocalRow("TStockIOGrid", "VStockIOGrid", "JGoodsID=1;JGridQty=1"), Nothing, Nothing, False, False))))
     End Sub
 
     <Fact>

@@ -85,6 +85,8 @@ Public Class PrintTests
         ' Out of paper: told once, and printing stops at the first line.
         Environment.SetEnvironmentVariable("COREDLL_PRINTER_OUT", Path.GetTempPath())
         Assert.Equal({"打印失败1,原因是：缺纸"}, PAnswer(Sub() ClientData.Instance.PTicketPrint(oBillDS, oGridDS)))
+        ' The device's folder lookup answers the whole path.
+        Assert.Equal(Environment.GetEnvironmentVariable("HOME") & "/Personal", SystemLoic.GetSpecialFolderPath(SystemLoic.CEFolders.Personal))
     End Sub
 
     ' The ticket as the Bluetooth printer gets it.
