@@ -24,8 +24,8 @@ Public Class LoginSoftWare
         Dim bHasData As Boolean = True
 
         Try
-            ClientData.PReadAStationPara()
-            ClientData.PReadPosPara()
+            bHasData = ClientData.PReadAStationPara()
+            bHasData = ClientData.PReadPosPara() And bHasData
 
             Try
                 If Not SystemPara.sUserCode Is Nothing AndAlso SystemPara.sUserCode <> "" Then
@@ -51,7 +51,7 @@ Public Class LoginSoftWare
 
             End If
         Catch ex As Exception
-
+            bHasData = False
         Finally
 
         End Try

@@ -46,6 +46,14 @@ Public Class StartTests
         Assert.Equal("localhost", SystemPara.sIP)
         Assert.Equal("8089", SystemPara.sHttpPort)
         Assert.Equal(-1, SystemPara.iDay)
+        ' Without PosPara.txt the start asks for the machine again.
+        File.Delete(Path.Combine(ClientData.PGetPath(), "PosPara.txt"))
+        Dim lForms As New List(Of String)
+        PAnswer(Sub() Call New LoginSoftWare().PReadConData(), , Sub(f)
+                                                                     lForms.Add(f.Name)
+                                                                     f.Close()
+                                                                 End Sub)
+        Assert.Equal({"SetMachine"}, lForms)
     End Sub
 
     <Fact>
