@@ -16,7 +16,11 @@ Public Class GetLanguage
         Dim oStream As Stream = oAy.GetManifestResourceStream("TORBEZO." & sFileName)
 
         Dim oDs As New DataSet()
-        oDs.ReadXml(oStream, XmlReadMode.ReadSchema)
+        Try
+            oDs.ReadXml(oStream, XmlReadMode.ReadSchema)
+        Finally
+            oStream.Close()
+        End Try
 
 
         Return oDs

@@ -95,14 +95,14 @@ Public Class InventBill
                     ss = oSaveFileDialog.FileName
                     If ss.EndsWith(".txt") = False Then ss = ss & ".txt"
                     System.IO.File.Create(ss).Close()
-                    Dim oWriter As New System.IO.StreamWriter(ss)
+                    Using oWriter As New System.IO.StreamWriter(ss)
 
-                    Dim oRow As DataRow
+                        Dim oRow As DataRow
 
-                    For Each oRow In objFileDT.Rows
-                        oWriter.WriteLine(oRow("JGoodsCode").ToString & "," & oRow("JGoodsQty").ToString)
-                    Next
-                    oWriter.Close()
+                        For Each oRow In objFileDT.Rows
+                            oWriter.WriteLine(oRow("JGoodsCode").ToString & "," & oRow("JGoodsQty").ToString)
+                        Next
+                    End Using
                     MessageBox.Show("生成成功！", "提示", MessageBoxButtons.OK, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button1)
 
                     ' Rows are cleared only after the file is written. If writing throws, the list

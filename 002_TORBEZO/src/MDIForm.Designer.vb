@@ -3,6 +3,9 @@ Partial Class MDIForm
     Inherits TORBEZO.BaseForm
 
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
         MyBase.Dispose(disposing)
     End Sub
 

@@ -597,7 +597,7 @@ Public Class MDIForm
                         oAccessOperateBill.PRunCmdbyPosDB2("Delete TOrderBill " + sOrderCon)
 
                     End If
-                    If oDSSalesGrid.Tables(0).Rows.Count > 0 Then
+                    If oDSSalesBill.Tables(0).Rows.Count > 0 Then
                         oAccessOperateBill.PRunCmdbyPosDB2("Delete TStockIOGrid where JBillID in (select JID from TStockIOBill " + sSalesCon + " )")
                         oAccessOperateBill.PRunCmdbyPosDB2("Delete tStockIOGridAux where JBillID in (select JID from TStockIOBill " + sSalesCon + " )")
                         oAccessOperateBill.PRunCmdbyPosDB2("Delete TStockIOBill " + sSalesCon)

@@ -38,8 +38,8 @@ Public Class SetServerIP
                 Try
                     Dim WSTSStartUp As New WebTSStartup.TSStartUp
                     WSTSStartUp.Url = "http://startup.example/TSStartUp.asmx"
-                    ' A non-numeric user code or a null JServerIP throws here. The Catch only logs
-                    ' it, so the user gets no message.
+                    ' A non-numeric user code or a null JServerIP throws here. The Catch logs it
+                    ' and shows 55018.
                     Dim oDS As DataSet = WSTSStartUp.PChkClientID(CInt(SystemPara.sUserCode))
                     If oDS Is Nothing OrElse oDS.Tables.Count = 0 OrElse oDS.Tables(0).Rows.Count = 0 Then
                         MsgShow.PShow(55018)
@@ -57,6 +57,7 @@ Public Class SetServerIP
                     End If
                 Catch ex As Exception
                     SystemLoic.PWriteErrorString(ex.ToString)
+                    MsgShow.PShow(55018)
                 End Try
         End Select
     End Sub
