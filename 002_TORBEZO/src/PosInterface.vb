@@ -532,10 +532,10 @@ Public Class PosInterface
             If oGoodsDS.Tables.Count > 0 Then
                 If oGoodsDS.Tables(0).Rows.Count > 0 Then
                     If flgGoods.Row >= 0 And flgGoods.Row <= flgGoods.Rows.Count - 1 Then
-                        ' Existing lines are matched on JGoodsID only, so a second unit of the
-                        ' same goods changes that line's quantity instead of adding a line.
-                        If oGridDS.Tables(0).Select("JGoodsID=" & flgGoods.Item(flgGoods.Row, "JID")).Length > 0 Then
-                            oGridDSRow = oGridDS.Tables(0).Select("JGoodsID=" & flgGoods.Item(flgGoods.Row, "JID"))(0)
+                        ' Existing lines are matched on goods and unit, so a second unit of the
+                        ' same goods is a line of its own.
+                        If oGridDS.Tables(0).Select("JGoodsID=" & flgGoods.Item(flgGoods.Row, "JID") & " and JMultiUnitID=" & flgGoods.Item(flgGoods.Row, "JMultiUnitID")).Length > 0 Then
+                            oGridDSRow = oGridDS.Tables(0).Select("JGoodsID=" & flgGoods.Item(flgGoods.Row, "JID") & " and JMultiUnitID=" & flgGoods.Item(flgGoods.Row, "JMultiUnitID"))(0)
                             ' In return mode quantities go down. A new line starts at -1, which
                             ' gives a negative amount and total.
                             If bWithDraw Then
@@ -551,6 +551,8 @@ Public Class PosInterface
                             oGridDSRow("JGridPrice") = flgGoods.Item(flgGoods.Row, "JPointSalePrice")
                             oGridDSRow("JGoodsID") = flgGoods.Item(flgGoods.Row, "JID")
                             oGridDSRow("JUnit") = flgGoods.Item(flgGoods.Row, "JUnit")
+                            oGridDSRow("JMultiUnitID") = flgGoods.Item(flgGoods.Row, "JMultiUnitID")
+                            oGridDSRow("JTransRate") = flgGoods.Item(flgGoods.Row, "JTransRate")
                             ' JPointSalePrice keeps the list price before any member discount is
                             ' applied to JGridPrice.
                             oGridDSRow("JPointSalePrice") = oGridDSRow("JGridPrice")
@@ -607,8 +609,8 @@ Public Class PosInterface
                 Exit Try
             End If
 
-            If oGridDS.Tables(0).Select("JGoodsID=" & oDS.Tables(0).Rows(0)("JID")).Length > 0 Then
-                oGridDSRow = oGridDS.Tables(0).Select("JGoodsID=" & oDS.Tables(0).Rows(0)("JID"))(0)
+            If oGridDS.Tables(0).Select("JGoodsID=" & oDS.Tables(0).Rows(0)("JID") & " and JMultiUnitID=" & oDS.Tables(0).Rows(0)("JMultiUnitID")).Length > 0 Then
+                oGridDSRow = oGridDS.Tables(0).Select("JGoodsID=" & oDS.Tables(0).Rows(0)("JID") & " and JMultiUnitID=" & oDS.Tables(0).Rows(0)("JMultiUnitID"))(0)
                 If bWithDraw Then
                     oGridDSRow("JGridQty") -= 1
                 Else

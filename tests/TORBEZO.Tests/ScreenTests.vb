@@ -372,6 +372,23 @@ Public Class ScreenTests
         Assert.Equal({150.6D, -21.8D}, oPosBill.Select().Select(Function(r) CDec(r("JBillAmt"))))
         Assert.Equal({2, 0}, oPosBill.Select().Select(Function(r) CInt(r("JCustomID"))))
         Assert.Equal({34.5D, 116.1D, -19.8D, -2D}, PLocal("TPosGrid", " order by JID").Select().Select(Function(r) CDec(r("JGridAmt"))))
+        ' A box of goods on the bill in its base unit is a line of its own, by barcode (F001) and from
+        ' the goods list (F002), each with its unit and rate.
+        For Each sCode As String In {"6901234500035", "6901234500134"}
+            PCtl(Of TextBox)(oPos, "txtGoodsCode").Text = sCode
+            PCtl(Of Button)(oPos, "btnAddGoods").PerformClick()
+        Next
+        tap.SelectedIndex = 2
+        PCtl(Of ComboBox)(oPos, "cmbType").SelectedValue = 0
+        PCtl(Of TextBox)(oPos, "txtCode").Text = "F002"
+        PCtl(Of Button)(oPos, "btnScan").PerformClick()
+        Dim flgGoods = PCtl(Of C1FlexGrid)(oPos, "flgGoods")
+        flgGoods.Select(If(CStr(flgGoods(1, "JUnit")) = "箱", 1, 2), 1)
+        PDouble(flgGoods)
+        Assert.Equal({"瓶", "箱", "箱"}, {flgBill(2, "JUnit"), flgBill(3, "JUnit"), flgBill(4, "JUnit")})
+        Assert.Equal({0, 1, 2}, {CInt(flgBill(2, "JMultiUnitID")), CInt(flgBill(3, "JMultiUnitID")), CInt(flgBill(4, "JMultiUnitID"))})
+        Assert.Equal({1D, 24D, 12D}, {CDec(flgBill(2, "JTransRate")), CDec(flgBill(3, "JTransRate")), CDec(flgBill(4, "JTransRate"))})
+        Assert.Equal("189.90", txtAmt.Text)
         oPos.Close()
     End Sub
 
