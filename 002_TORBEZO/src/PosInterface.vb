@@ -958,7 +958,7 @@ Public Class PosInterface
 
                 iResult = objClientData.PBatchUpdatePOSBill(oDSHistBill, oDSHistGrid, Nothing)
             Catch ex As Exception
-
+                MsgBox(ex.ToString)
             End Try
             If iResult > 0 Then
                 ' Local tables are emptied only after a positive result. Zero or a negative result
