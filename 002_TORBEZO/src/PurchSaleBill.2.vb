@@ -221,10 +221,9 @@ Partial Public Class PurchSaleBill
                 Else
                     objOutList = oAccessOperateBasic.PSelectData("TEmployee", "JID,JEmpCode,JEmpName", " where JID=" & objRow("JHandleID").ToString)
                 End If
-                ' Only a Nothing DataSet is skipped here, so the employee must still be found for
-                ' Rows(0). The online lookup also requires the employee to be in
-                ' SystemPara.iDeptID.
-                If Not objOutList Is Nothing Then
+                ' A Nothing DataSet or no row leaves the name empty. The online lookup finds the
+                ' employee only in SystemPara.iDeptID.
+                If Not objOutList Is Nothing AndAlso objOutList.Tables(0).Rows.Count > 0 Then
                     Me.idxJHandleID.Text = objOutList.Tables(0).Rows(0).Item("JEmpName").ToString
                 End If
             End If

@@ -424,7 +424,8 @@ Partial Public Class PurchSaleBill
         Dim objRows() As DataRow
         Dim objR As DataRow
         ' Only rows not yet in the target state are flipped to bChkState. The state and button
-        ' text switch only when the list has rows.
+        ' text switch only when the list has rows; a failed search leaves no list.
+        If objGoodsDS Is Nothing Then Return
         objRows = objGoodsDS.Tables(0).Select("JSelected=" & IIf(bChkState = False, 1, 0))
         For Each objR In objRows
             objR("JSelected") = bChkState

@@ -372,7 +372,7 @@ Partial Public Class PurchSaleBill
                     chkWithDraw.CheckState = CheckState.Unchecked
                     objBillDS.Tables(0).Rows.Clear()
                     objGridDS.Tables(0).Rows.Clear()
-                    objGoodsDS.Tables(0).Rows.Clear()
+                    If objGoodsDS IsNot Nothing Then objGoodsDS.Tables(0).Rows.Clear()
                     PInitData()
                 Else
                     bModify = True
@@ -394,7 +394,7 @@ Partial Public Class PurchSaleBill
                     chkWithDraw.CheckState = CheckState.Unchecked
                     objBillDS.Tables(0).Rows.Clear()
                     objGridDS.Tables(0).Rows.Clear()
-                    objGoodsDS.Tables(0).Rows.Clear()
+                    If objGoodsDS IsNot Nothing Then objGoodsDS.Tables(0).Rows.Clear()
                     PInitData()
                 Else
                     bModify = True

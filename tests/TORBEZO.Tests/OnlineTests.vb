@@ -208,6 +208,12 @@ Public Class OnlineTests
                                                                               f.Close()
                                                                           End Sub)
         Assert.Equal({"张记便利店", "8.9"}, {CStr(oHist.Rows(0)("JSupClientName")), CDec(oHist.Rows(0)("JGridPrice")).ToString("0.0")})
+        ' A goods search that gets no answer (the connection dropped) leaves select-all and the save working.
+        ClientData.Instance.PChangeServerIP(SystemPara.sIP, "1")
+        PCtl(Of TabControl)(oBill, "tbcBill").SelectedIndex = 2
+        Assert.Equal({"找不到该货品!"}, PAnswer(Sub() PCtl(Of Button)(oBill, "btnScan").PerformClick()))
+        PCtl(Of Button)(oBill, "btnSelAll").PerformClick()
+        ClientData.Instance.PChangeServerIP(SystemPara.sIP, SystemPara.sHttpPort)
         PCtl(Of TabControl)(oBill, "tbcBill").SelectedIndex = 3
         Assert.Equal({"原单据号已被使用，系统自动配置一新单据号给该单据！", "保存成功!"}, PAnswer(Sub() PCtl(Of Button)(oBill, "btnSave").PerformClick()))
         oBill.Close()
@@ -215,7 +221,9 @@ Public Class OnlineTests
         Dim oFirst As DataTable = PServer("TStockIOBill", " where JBillCode='" & sCode & "'")
         Dim oSecond As DataTable = PServer("TStockIOBill", " where JBillCode='" & sCode.Substring(0, sCode.Length - 6) & (iNum + 1).ToString("000000") & "'")
         Assert.Equal({2, 3}, {CInt(oFirst.Rows(0)("JSupClientID")), CInt(oSecond.Rows(0)("JSupClientID"))})
-        ' Bill browse finds the second by client and number and opens it; a changed quantity is saved back.
+        ' Bill browse finds the second by client and number and opens it, its handler now in another
+        ' department; a changed quantity is saved back.
+        ClientData.Instance.PRunCmd("UPDATE TEmployee SET JDeptID=2 WHERE JID=" & oSecond.Rows(0)("JHandleID"))
         Dim oBrowse As New BillBrowse
         oBrowse.Show()
         Dim flgBill As C1.Win.C1FlexGrid.C1FlexGrid = PCtl(Of C1.Win.C1FlexGrid.C1FlexGrid)(oBrowse, "flgBill")
@@ -238,6 +246,7 @@ Public Class OnlineTests
         Assert.Equal(4D * 8.9D, CDec(flgBill(1, "JBillAmt")))
         Dim oLines As DataTable = PServer("TStockIOGrid", " where JBillID=" & oSecond.Rows(0)("JID"))
         Assert.Equal({1, 4}, {oLines.Rows.Count, CInt(oLines.Rows(0)("JGridQty"))})
+        ClientData.Instance.PRunCmd("UPDATE TEmployee SET JDeptID=1 WHERE JID=" & oSecond.Rows(0)("JHandleID"))
         oBrowse.Close()
     End Sub
 
