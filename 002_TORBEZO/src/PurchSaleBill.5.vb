@@ -152,9 +152,8 @@ Partial Public Class PurchSaleBill
 
         If Not (flgGrid(flgGrid.Row, "JGoodsID") = 0) AndAlso objClientData.PJudgeExistGoodsAtt(flgGrid(flgGrid.Row, "JGoodsID"), "(" & CStr(flgGrid(flgGrid.Row, "JGoodsID")) & ")") Then
             Dim i As Integer = 0
-            ' Passes the first line with this goods ID, which may not be the current row when the
-            ' same goods appears under more than one unit.
-            arrRow = objGridDS.Tables(0).Select("JGoodsID=" & flgGrid(flgGrid.Row, "JGoodsID"))
+            ' Passes the current row's line: goods and unit, as each unit of a goods is its own line.
+            arrRow = objGridDS.Tables(0).Select("JGoodsID=" & flgGrid(flgGrid.Row, "JGoodsID") & " and JMultiUnitID=" & flgGrid(flgGrid.Row, "JMultiUnitID"))
             PUseColourSizeForm(ProdCodeDS, sDefaultColName, iAddOrSubFlag, arrRow(0))
             bOK = True
         End If

@@ -342,7 +342,7 @@ Partial Public Class PurchSaleBill
         If oDS Is Nothing OrElse oDS.Tables.Count = 0 OrElse oDS.Tables(0).Rows.Count = 0 Then Return Nothing
 
         '取单据默认部门类型
-        If SystemPara.iDeptType = 0 Then SystemPara.iDeptType = oDS.Tables(0).Select("JID=" & iDeptID)(0)("JDeptType")
+        If SystemPara.iDeptType = 0 AndAlso oDS.Tables(0).Select("JID=" & iDeptID).Length > 0 Then SystemPara.iDeptType = oDS.Tables(0).Select("JID=" & iDeptID)(0)("JDeptType")
 
 
         If Not oDS Is Nothing Then

@@ -129,6 +129,14 @@ Public Class ScreenTests
         Assert.Equal({1, 2}, {CInt(oBills.Rows(2)("JSecondDeptID")), CInt(oBills.Rows(2)("JMoveInStockID"))})
         Assert.StartsWith("SI_1_", CStr(oBills.Rows(1)("JCustomBillCode")))
         Assert.Equal({"精梳棉袜", "2双"}, {CStr(PLocal("TStockIOGrid", " where JBillID=2").Rows(0)("JGoodsName")), CStr(PLocal("TStockIOGrid", " where JBillID=2").Rows(0)("JMultiUnitText"))})
+        ' Logged in to a department of type 0, which is not among those a transfer goes to: none is found.
+        AccessOperateBasic.Instance.PRunCmd("INSERT INTO TDepartment VALUES (2, '002', '配送中心', 0, 1, 0, 2)")
+        SystemPara.iDeptID = 2 : SystemPara.iDeptType = 0
+        Dim oBill As PurchSaleBill = POpenBill(1205)
+        PCtl(Of TextBox)(oBill, "idxJSecondDeptID").Text = "中山"
+        Assert.Equal({"找不到纪录！"}, PAnswer(Sub() PCall(oBill, "idxJSecondDeptID_LostFocus", Nothing, EventArgs.Empty)))
+        oBill.Close()
+        SystemPara.iDeptID = 1
     End Sub
 
     <Fact>
@@ -208,6 +216,21 @@ Public Class ScreenTests
         Assert.Equal(0, oBill.ProdCodeDS.Tables(0).Select().Length)
         PCtl(Of Button)(oBill, "btnClear").PerformClick()
         Assert.Equal({1, 0}, {flgGrid.Rows.Count, oBill.objGridDS.Tables(0).Rows.Count})
+        ' T001 on two lines, in 件 and in a 包 of 10: the colours and sizes typed for the second line set its quantity.
+        AccessOperateBasic.Instance.PRunCmd("INSERT INTO TMultiUnit VALUES (3, 1, '包', 10, 0, '6901234500110', 590, 531, 500, 480, 450, 420, 390, 280)")
+        PCtl(Of TextBox)(oBill, "txtJGoodsCode").Text = "T001"
+        PCtl(Of Button)(oBill, "btnAddGoods").PerformClick()
+        For Each sUnit As String In {"件", "包"}
+            flgGoods.Select(If(CStr(flgGoods(1, "JUnit")) = sUnit, 1, 2), 2)
+            PDouble(flgGoods)
+        Next
+        PAnswer(Sub() PType(flgGrid, 2, "JGridQty", "9"c), , Sub(f)
+                                                              If Not TypeOf f Is AuxAttGridForm Then Return
+                                                              PEdit(PCtl(Of C1FlexGrid)(f, "flgAuxAttGrid"), 1, "JAuxQty_11", "2")
+                                                              PCtl(Of Button)(f, "btnOK").PerformClick()
+                                                          End Sub)
+        Assert.Equal({"件", "包"}, {flgGrid(1, "JUnit"), flgGrid(2, "JUnit")})
+        Assert.Equal({0D, 2D}, {CDec(flgGrid(1, "JGridQty")), CDec(flgGrid(2, "JGridQty"))})
         oBill.Close()
     End Sub
 
