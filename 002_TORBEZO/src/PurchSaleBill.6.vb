@@ -189,7 +189,7 @@ Partial Public Class PurchSaleBill
                             Dim MyDS As DataSet
                             '计算单据金额
                             MyDecVal1 = CType(myBillDS.Tables(0).Rows(0).Item("JBillAmt"), Decimal)
-                            sMySql = " exec CPayCollectAccGather @sMachineCode=12345678,@sDeptID ='',@sSupClientID= '" & myBillDS.Tables(0).Rows(0).Item("JSupClientID").ToString.Replace("'", "''") & "',@sReportID='61517',@sBeginDate='" & Now.Year & "-" & Now.Month & "-" & Now.Day & "',@sEndDate='" & Now.Year & "-" & Now.Month & "-" & Now.AddDays(1).Day & "',@sFields='sum(JEndamt) as JEndAmt'"
+                            sMySql = " exec CPayCollectAccGather @sMachineCode=12345678,@sDeptID ='',@sSupClientID= '" & myBillDS.Tables(0).Rows(0).Item("JSupClientID").ToString.Replace("'", "''") & "',@sReportID='61517',@sBeginDate='" & Now.Year & "-" & Now.Month & "-" & Now.Day & "',@sEndDate='" & Now.AddDays(1).Year & "-" & Now.AddDays(1).Month & "-" & Now.AddDays(1).Day & "',@sFields='sum(JEndamt) as JEndAmt'"
                             MyDS = objClientData.PRunCmd(sMySql)
 
                             If Not MyDS Is Nothing Then
@@ -385,7 +385,7 @@ Partial Public Class PurchSaleBill
                                     Case "制单人"
                                         sCodeStr = PGetInputrName(objBillDS.Tables(0).Rows(0).Item("JInputrID"))
                                     Case "备注"
-                                        sCodeStr = objBillDS.Tables(0).Rows(0).Item("JMemo")
+                                        sCodeStr = objBillDS.Tables(0).Rows(0).Item("JMemo").ToString
                                     Case "数量合计"
                                         curQty = objGridDS.Tables(0).Compute("SUM(JGridQty)", "")
                                         sCodeStr = Format(curQty, sQtyFormat)
