@@ -277,6 +277,7 @@ Partial Public Class PurchSaleBill
         objMemoForm.Memo = objRow("JMemo").ToString
         objMemoForm.ShowDialog()
         objRow("JMemo") = objMemoForm.Memo
+        objMemoForm.Dispose()
     End Sub
 
 
@@ -313,6 +314,7 @@ Partial Public Class PurchSaleBill
                 SystemPara.sJSupClient = Me.idxJSupClientID.Text.Trim()
             End If
         End If
+        objChooseForm.Dispose()
 
 
     End Sub

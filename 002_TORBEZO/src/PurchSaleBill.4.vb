@@ -125,6 +125,7 @@ Partial Public Class PurchSaleBill
                 fmChoose.objSupClientDS = objDS
                 fmChoose.ShowDialog()
                 objDR = fmChoose.objSelectRow
+                fmChoose.Dispose()
             End If
             '赋值
             If objDR Is Nothing Then
@@ -189,6 +190,7 @@ Partial Public Class PurchSaleBill
                 fmChoose.objUserDS = objDS
                 fmChoose.ShowDialog()
                 objDR = fmChoose.objSelectRow
+                fmChoose.Dispose()
             End If
             '赋值
             If objDR Is Nothing Then
@@ -228,6 +230,7 @@ Partial Public Class PurchSaleBill
             Dim passcode As New PassWordFrom()
             passcode.ShowDialog()
             bCP = passcode.bPass
+            passcode.Dispose()
             PChangePrice()
         Else
             MessageBox.Show("当前操作员已经具有改单价的权限！", "提示", MessageBoxButtons.OK, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button1)

@@ -40,9 +40,9 @@ Partial Public Class PurchSaleBill
                 ' gives 9.
                 If Int(SystemPara.iVerID / 10) = 3 Or Int(SystemPara.iVerID / 10) = 9 Then
                     If Not MyDv(X).Item("JOrderID") Is DBNull.Value Then
-                        ' Only rows with no JOrderID yet (0 or null) are numbered here, from the
-                        ' row above plus one. Rows that already have a number keep it.
-                        If MyDv.Count = 1 AndAlso MyDv(X).Item("JOrderID") = 0 Then
+                        ' Only rows with no JOrderID yet (0 or null) are numbered here: the first
+                        ' row 1, the others the row above plus one. Rows with a number keep it.
+                        If X = 0 AndAlso MyDv(X).Item("JOrderID") = 0 Then
                             MyDv(X).Item("JOrderID") = 1 '单一行情况
                         Else
                             If X > 0 AndAlso MyDv(X).Item("JOrderID") = 0 Then '排除第一行
@@ -66,7 +66,7 @@ Partial Public Class PurchSaleBill
 
             Next
         Catch ex As Exception
-
+            MsgBox(ex.Message.ToString)
         End Try
 
     End Sub
@@ -164,7 +164,7 @@ Partial Public Class PurchSaleBill
                 Dim iCreditType As Integer
                 MyClientDS = objClientData.PSelectData("TClient", "*", " Where JID = " & myBillDS.Tables(0).Rows(0).Item("JSupClientID"))
                 If MyClientDS Is Nothing Then Exit Function
-                If MyClientDS.Tables.Count <= 0 Then Exit Function
+                If MyClientDS.Tables.Count <= 0 OrElse MyClientDS.Tables(0).Rows.Count = 0 Then Exit Function
                 MyRow = MyClientDS.Tables(0).Rows(0)
 
                 iUseMark = Convert.ToInt32(MyRow("JCredUseMark"))
@@ -633,6 +633,7 @@ Partial Public Class PurchSaleBill
                 ' Stops before the character that would pass iLen, so a value is never printed
                 ' past its column.
                 If iCount > iLen Then
+                    iCount -= iChar
                     Exit For
                 Else
                     sReturn &= sChar

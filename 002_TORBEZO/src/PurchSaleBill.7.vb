@@ -538,7 +538,7 @@ Partial Public Class PurchSaleBill
             Else
                 ProdCodeDS = oAccessOperateBill.PSelectData(sAuxTableName, "*", sWhere)
             End If
-            ProdCodeDS.Tables(0).TableName = sAuxTableName
+            If ProdCodeDS IsNot Nothing Then ProdCodeDS.Tables(0).TableName = sAuxTableName
         End If
 
     End Sub
