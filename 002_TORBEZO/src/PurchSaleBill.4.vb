@@ -401,6 +401,10 @@ Partial Public Class PurchSaleBill
                             objRow("JReceivingInform") = objGoodRow("JMemo")
                         End If
                     End If
+                    ' Numbered as btnAdd numbers its lines, so each line keeps its own colour/size rows.
+                    If Not ProdCodeDS Is Nothing Then
+                        PReflashGridOrderID(objGridDS.Tables(0), ProdCodeDS.Tables(0))
+                    End If
                 End If
                 PSetQtyAmtLable()
                 SetScrollPosition()

@@ -216,21 +216,22 @@ Public Class ScreenTests
         Assert.Equal(0, oBill.ProdCodeDS.Tables(0).Select().Length)
         PCtl(Of Button)(oBill, "btnClear").PerformClick()
         Assert.Equal({1, 0}, {flgGrid.Rows.Count, oBill.objGridDS.Tables(0).Rows.Count})
-        ' T001 on two lines, in 件 and in a 包 of 10: the colours and sizes typed for the second line set its quantity.
+        ' T001 scanned in 件 and in a 包 of 10: each line's colours and sizes set its own quantity.
         AccessOperateBasic.Instance.PRunCmd("INSERT INTO TMultiUnit VALUES (3, 1, '包', 10, 0, '6901234500110', 590, 531, 500, 480, 450, 420, 390, 280)")
-        PCtl(Of TextBox)(oBill, "txtJGoodsCode").Text = "T001"
-        PCtl(Of Button)(oBill, "btnAddGoods").PerformClick()
-        For Each sUnit As String In {"件", "包"}
-            flgGoods.Select(If(CStr(flgGoods(1, "JUnit")) = sUnit, 1, 2), 2)
-            PDouble(flgGoods)
+        For Each sCode As String In {"6901234500011", "6901234500110"}
+            PCtl(Of TextBox)(oBill, "txtJGoodsCode").Text = sCode
+            PCtl(Of Button)(oBill, "btnAddGoods").PerformClick()
         Next
-        PAnswer(Sub() PType(flgGrid, 2, "JGridQty", "9"c), , Sub(f)
-                                                              If Not TypeOf f Is AuxAttGridForm Then Return
-                                                              PEdit(PCtl(Of C1FlexGrid)(f, "flgAuxAttGrid"), 1, "JAuxQty_11", "2")
-                                                              PCtl(Of Button)(f, "btnOK").PerformClick()
-                                                          End Sub)
+        For iRow As Integer = 1 To 2
+            Dim sQty As String = CStr(iRow + 1)
+            PAnswer(Sub() PType(flgGrid, iRow, "JGridQty", "9"c), , Sub(f)
+                                                                     If Not TypeOf f Is AuxAttGridForm Then Return
+                                                                     PEdit(PCtl(Of C1FlexGrid)(f, "flgAuxAttGrid"), 1, "JAuxQty_1" & iRow, sQty)
+                                                                     PCtl(Of Button)(f, "btnOK").PerformClick()
+                                                                 End Sub)
+        Next
         Assert.Equal({"件", "包"}, {flgGrid(1, "JUnit"), flgGrid(2, "JUnit")})
-        Assert.Equal({0D, 2D}, {CDec(flgGrid(1, "JGridQty")), CDec(flgGrid(2, "JGridQty"))})
+        Assert.Equal({2D, 3D}, {CDec(flgGrid(1, "JGridQty")), CDec(flgGrid(2, "JGridQty"))})
         oBill.Close()
     End Sub
 
