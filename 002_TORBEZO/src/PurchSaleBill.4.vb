@@ -125,6 +125,7 @@ Partial Public Class PurchSaleBill
                 fmChoose.objSupClientDS = objDS
                 fmChoose.ShowDialog()
                 objDR = fmChoose.objSelectRow
+                fmChoose.Dispose()
             End If
             '赋值
             If objDR Is Nothing Then
@@ -189,6 +190,7 @@ Partial Public Class PurchSaleBill
                 fmChoose.objUserDS = objDS
                 fmChoose.ShowDialog()
                 objDR = fmChoose.objSelectRow
+                fmChoose.Dispose()
             End If
             '赋值
             If objDR Is Nothing Then
@@ -228,6 +230,7 @@ Partial Public Class PurchSaleBill
             Dim passcode As New PassWordFrom()
             passcode.ShowDialog()
             bCP = passcode.bPass
+            passcode.Dispose()
             PChangePrice()
         Else
             MessageBox.Show("当前操作员已经具有改单价的权限！", "提示", MessageBoxButtons.OK, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button1)
@@ -398,6 +401,10 @@ Partial Public Class PurchSaleBill
                             objRow("JReceivingInform") = objGoodRow("JMemo")
                         End If
                     End If
+                    ' Numbered as btnAdd numbers its lines, so each line keeps its own colour/size rows.
+                    If Not ProdCodeDS Is Nothing Then
+                        PReflashGridOrderID(objGridDS.Tables(0), ProdCodeDS.Tables(0))
+                    End If
                 End If
                 PSetQtyAmtLable()
                 SetScrollPosition()
@@ -424,7 +431,8 @@ Partial Public Class PurchSaleBill
         Dim objRows() As DataRow
         Dim objR As DataRow
         ' Only rows not yet in the target state are flipped to bChkState. The state and button
-        ' text switch only when the list has rows.
+        ' text switch only when the list has rows; a failed search leaves no list.
+        If objGoodsDS Is Nothing Then Return
         objRows = objGoodsDS.Tables(0).Select("JSelected=" & IIf(bChkState = False, 1, 0))
         For Each objR In objRows
             objR("JSelected") = bChkState

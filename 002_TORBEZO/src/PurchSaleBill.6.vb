@@ -40,9 +40,9 @@ Partial Public Class PurchSaleBill
                 ' gives 9.
                 If Int(SystemPara.iVerID / 10) = 3 Or Int(SystemPara.iVerID / 10) = 9 Then
                     If Not MyDv(X).Item("JOrderID") Is DBNull.Value Then
-                        ' Only rows with no JOrderID yet (0 or null) are numbered here, from the
-                        ' row above plus one. Rows that already have a number keep it.
-                        If MyDv.Count = 1 AndAlso MyDv(X).Item("JOrderID") = 0 Then
+                        ' Only rows with no JOrderID yet (0 or null) are numbered here: the first
+                        ' row 1, the others the row above plus one. Rows with a number keep it.
+                        If X = 0 AndAlso MyDv(X).Item("JOrderID") = 0 Then
                             MyDv(X).Item("JOrderID") = 1 '单一行情况
                         Else
                             If X > 0 AndAlso MyDv(X).Item("JOrderID") = 0 Then '排除第一行
@@ -66,7 +66,7 @@ Partial Public Class PurchSaleBill
 
             Next
         Catch ex As Exception
-
+            MsgBox(ex.Message.ToString)
         End Try
 
     End Sub
@@ -164,7 +164,7 @@ Partial Public Class PurchSaleBill
                 Dim iCreditType As Integer
                 MyClientDS = objClientData.PSelectData("TClient", "*", " Where JID = " & myBillDS.Tables(0).Rows(0).Item("JSupClientID"))
                 If MyClientDS Is Nothing Then Exit Function
-                If MyClientDS.Tables.Count <= 0 Then Exit Function
+                If MyClientDS.Tables.Count <= 0 OrElse MyClientDS.Tables(0).Rows.Count = 0 Then Exit Function
                 MyRow = MyClientDS.Tables(0).Rows(0)
 
                 iUseMark = Convert.ToInt32(MyRow("JCredUseMark"))
@@ -189,7 +189,7 @@ Partial Public Class PurchSaleBill
                             Dim MyDS As DataSet
                             '计算单据金额
                             MyDecVal1 = CType(myBillDS.Tables(0).Rows(0).Item("JBillAmt"), Decimal)
-                            sMySql = " exec CPayCollectAccGather @sMachineCode=12345678,@sDeptID ='',@sSupClientID= '" & myBillDS.Tables(0).Rows(0).Item("JSupClientID").ToString.Replace("'", "''") & "',@sReportID='61517',@sBeginDate='" & Now.Year & "-" & Now.Month & "-" & Now.Day & "',@sEndDate='" & Now.Year & "-" & Now.Month & "-" & Now.AddDays(1).Day & "',@sFields='sum(JEndamt) as JEndAmt'"
+                            sMySql = " exec CPayCollectAccGather @sMachineCode=12345678,@sDeptID ='',@sSupClientID= '" & myBillDS.Tables(0).Rows(0).Item("JSupClientID").ToString.Replace("'", "''") & "',@sReportID='61517',@sBeginDate='" & Now.Year & "-" & Now.Month & "-" & Now.Day & "',@sEndDate='" & Now.AddDays(1).Year & "-" & Now.AddDays(1).Month & "-" & Now.AddDays(1).Day & "',@sFields='sum(JEndamt) as JEndAmt'"
                             MyDS = objClientData.PRunCmd(sMySql)
 
                             If Not MyDS Is Nothing Then
@@ -385,7 +385,7 @@ Partial Public Class PurchSaleBill
                                     Case "制单人"
                                         sCodeStr = PGetInputrName(objBillDS.Tables(0).Rows(0).Item("JInputrID"))
                                     Case "备注"
-                                        sCodeStr = objBillDS.Tables(0).Rows(0).Item("JMemo")
+                                        sCodeStr = objBillDS.Tables(0).Rows(0).Item("JMemo").ToString
                                     Case "数量合计"
                                         curQty = objGridDS.Tables(0).Compute("SUM(JGridQty)", "")
                                         sCodeStr = Format(curQty, sQtyFormat)
@@ -633,6 +633,7 @@ Partial Public Class PurchSaleBill
                 ' Stops before the character that would pass iLen, so a value is never printed
                 ' past its column.
                 If iCount > iLen Then
+                    iCount -= iChar
                     Exit For
                 Else
                     sReturn &= sChar

@@ -129,6 +129,14 @@ Public Class ScreenTests
         Assert.Equal({1, 2}, {CInt(oBills.Rows(2)("JSecondDeptID")), CInt(oBills.Rows(2)("JMoveInStockID"))})
         Assert.StartsWith("SI_1_", CStr(oBills.Rows(1)("JCustomBillCode")))
         Assert.Equal({"精梳棉袜", "2双"}, {CStr(PLocal("TStockIOGrid", " where JBillID=2").Rows(0)("JGoodsName")), CStr(PLocal("TStockIOGrid", " where JBillID=2").Rows(0)("JMultiUnitText"))})
+        ' Logged in to a department of type 0, which is not among those a transfer goes to: none is found.
+        AccessOperateBasic.Instance.PRunCmd("INSERT INTO TDepartment VALUES (2, '002', '配送中心', 0, 1, 0, 2)")
+        SystemPara.iDeptID = 2 : SystemPara.iDeptType = 0
+        Dim oBill As PurchSaleBill = POpenBill(1205)
+        PCtl(Of TextBox)(oBill, "idxJSecondDeptID").Text = "中山"
+        Assert.Equal({"找不到纪录！"}, PAnswer(Sub() PCall(oBill, "idxJSecondDeptID_LostFocus", Nothing, EventArgs.Empty)))
+        oBill.Close()
+        SystemPara.iDeptID = 1
     End Sub
 
     <Fact>
@@ -208,6 +216,22 @@ Public Class ScreenTests
         Assert.Equal(0, oBill.ProdCodeDS.Tables(0).Select().Length)
         PCtl(Of Button)(oBill, "btnClear").PerformClick()
         Assert.Equal({1, 0}, {flgGrid.Rows.Count, oBill.objGridDS.Tables(0).Rows.Count})
+        ' T001 scanned in 件 and in a 包 of 10: each line's colours and sizes set its own quantity.
+        AccessOperateBasic.Instance.PRunCmd("INSERT INTO TMultiUnit VALUES (3, 1, '包', 10, 0, '6901234500110', 590, 531, 500, 480, 450, 420, 390, 280)")
+        For Each sCode As String In {"6901234500011", "6901234500110"}
+            PCtl(Of TextBox)(oBill, "txtJGoodsCode").Text = sCode
+            PCtl(Of Button)(oBill, "btnAddGoods").PerformClick()
+        Next
+        For iRow As Integer = 1 To 2
+            Dim sQty As String = CStr(iRow + 1)
+            PAnswer(Sub() PType(flgGrid, iRow, "JGridQty", "9"c), , Sub(f)
+                                                                     If Not TypeOf f Is AuxAttGridForm Then Return
+                                                                     PEdit(PCtl(Of C1FlexGrid)(f, "flgAuxAttGrid"), 1, "JAuxQty_1" & iRow, sQty)
+                                                                     PCtl(Of Button)(f, "btnOK").PerformClick()
+                                                                 End Sub)
+        Next
+        Assert.Equal({"件", "包"}, {flgGrid(1, "JUnit"), flgGrid(2, "JUnit")})
+        Assert.Equal({2D, 3D}, {CDec(flgGrid(1, "JGridQty")), CDec(flgGrid(2, "JGridQty"))})
         oBill.Close()
     End Sub
 
@@ -372,6 +396,23 @@ Public Class ScreenTests
         Assert.Equal({150.6D, -21.8D}, oPosBill.Select().Select(Function(r) CDec(r("JBillAmt"))))
         Assert.Equal({2, 0}, oPosBill.Select().Select(Function(r) CInt(r("JCustomID"))))
         Assert.Equal({34.5D, 116.1D, -19.8D, -2D}, PLocal("TPosGrid", " order by JID").Select().Select(Function(r) CDec(r("JGridAmt"))))
+        ' A box of goods on the bill in its base unit is a line of its own, by barcode (F001) and from
+        ' the goods list (F002), each with its unit and rate.
+        For Each sCode As String In {"6901234500035", "6901234500134"}
+            PCtl(Of TextBox)(oPos, "txtGoodsCode").Text = sCode
+            PCtl(Of Button)(oPos, "btnAddGoods").PerformClick()
+        Next
+        tap.SelectedIndex = 2
+        PCtl(Of ComboBox)(oPos, "cmbType").SelectedValue = 0
+        PCtl(Of TextBox)(oPos, "txtCode").Text = "F002"
+        PCtl(Of Button)(oPos, "btnScan").PerformClick()
+        Dim flgGoods = PCtl(Of C1FlexGrid)(oPos, "flgGoods")
+        flgGoods.Select(If(CStr(flgGoods(1, "JUnit")) = "箱", 1, 2), 1)
+        PDouble(flgGoods)
+        Assert.Equal({"瓶", "箱", "箱"}, {flgBill(2, "JUnit"), flgBill(3, "JUnit"), flgBill(4, "JUnit")})
+        Assert.Equal({0, 1, 2}, {CInt(flgBill(2, "JMultiUnitID")), CInt(flgBill(3, "JMultiUnitID")), CInt(flgBill(4, "JMultiUnitID"))})
+        Assert.Equal({1D, 24D, 12D}, {CDec(flgBill(2, "JTransRate")), CDec(flgBill(3, "JTransRate")), CDec(flgBill(4, "JTransRate"))})
+        Assert.Equal("189.90", txtAmt.Text)
         oPos.Close()
     End Sub
 
