@@ -613,7 +613,7 @@ Public Class SystemLoic
                                 Case "制单人"
                                     sPicBlock = PGetInputrName(objBillDS.Tables(0).Rows(0).Item("JInputrID"))
                                 Case "备注"
-                                    sPicBlock = objBillDS.Tables(0).Rows(0).Item("JMemo")
+                                    sPicBlock = objBillDS.Tables(0).Rows(0).Item("JMemo").ToString
                                 Case "数量合计"
                                     ' Sums JGridQty over every grid row, and the "0" format rounds
                                     ' to a whole number.
@@ -760,7 +760,7 @@ Public Class SystemLoic
                                 Case "金额"
                                     sPicBlock = "   " & Format(drRow.Item("JGridAmt"), "0.00")
                                 Case "备注"
-                                    sPicBlock = drRow.Item("JMemo")
+                                    sPicBlock = drRow.Item("JMemo").ToString
                             End Select
                             ' Width is counted in GB2312 (code page 936) bytes, so double-byte
                             ' characters count as 2, the same rule PCutStrByCharLen uses.

@@ -68,6 +68,9 @@ Public Class PrintTests
                      "T001   纯棉圆领T恤" & vbCrLf & "6901234500011 180g   件     " & vbCrLf & "59.00      28.00  30     840.00" & vbCrLf &
                      "F001   矿泉水" & vbCrLf & "F001          550ml  箱     整箱" & vbCrLf & "40.00      36.00  5      180.00" & vbCrLf &
                      "数量:35 金额:1020.00" & vbCrLf & "备注:加急" & vbCrLf, sText)
+        ' A bill and a line with no memo print it empty.
+        oBill.Rows(0)("JMemo") = DBNull.Value : oGrid.Rows(0)("JMemo") = DBNull.Value
+        Assert.EndsWith("备注:" & vbCrLf, New SystemLoic().PGetTicketText(oBillDS, oGridDS))
     End Sub
 
     <Fact>
