@@ -70,9 +70,8 @@ namespace Lorberia
 		{
 			get
 			{
-				// Works only after a successful read; on the initial empty string, Substring
-				// throws.
-				return this.m_strRead.Substring(0, 10);
+				// Empty until a successful read.
+				return this.m_strRead.Substring(0, Math.Min(10, this.m_strRead.Length));
 			}
 		}
 
@@ -80,8 +79,9 @@ namespace Lorberia
 		{
 			get
 			{
-				// The last ten characters are the "ddd,ddddd" part preceded by one space.
-				return this.m_strRead.Substring(this.m_strRead.Length - 10);
+				// The last ten characters are the "ddd,ddddd" part preceded by one space; empty until a
+				// successful read.
+				return this.m_strRead.Substring(Math.Max(0, this.m_strRead.Length - 10));
 			}
 		}
 
@@ -110,6 +110,11 @@ namespace Lorberia
 
 		public bool Open(bool bIsLoop)
 		{
+			// A second Open while open is refused, so no handle or read thread is left behind.
+			if (this.m_IsOpen)
+			{
+				return false;
+			}
 			this.m_handle = RFID.CreateFile("RFD1:", 0xC0000000, 0, 0, 0x03, 0, 0);
 			if (this.m_handle == -1)
 			{
@@ -119,8 +124,7 @@ namespace Lorberia
 			this.m_IsOpen = true;
 			if (bIsLoop == true)
 			{
-				// The loop never ends and Close does not stop it; after Close, ReadFile fails on
-				// the closed handle and the thread keeps spinning.
+				// The loop ends once Close has let go of its thread.
 				this.m_thread = new Thread(new ThreadStart(DoWork));
 				this.m_thread.Start();
 			}
@@ -131,11 +135,11 @@ namespace Lorberia
 		{
 			byte[] buff = new byte[10];
 			int dwRead = 0;
-			while (true)
+			while (this.m_thread == Thread.CurrentThread)
 			{
 				// dwRead is not checked, so a short read still formats whatever bytes 2 to 4 hold
 				// from an earlier read or zeros.
-				if (RFID.ReadFile(this.m_handle, buff, 10, out dwRead, IntPtr.Zero) == true)
+				if (RFID.ReadFile(this.m_handle, buff, 10, out dwRead, IntPtr.Zero) == true && this.m_thread == Thread.CurrentThread)
 				{
 					// Bytes 2 to 4 form a 24-bit number; for bytes 0x01,0x02,0x03 this gives
 					// "0000066051    001,00515". The decimal total is at least ten digits, so the
@@ -170,8 +174,11 @@ namespace Lorberia
 		{
 			if (this.m_handle != -1)
 			{
-				// m_IsOpen stays true and the handle is kept after closing.
-				return RFID.CloseHandle(this.m_handle);
+				this.m_IsOpen = false;
+				this.m_thread = null;
+				bool bClosed = RFID.CloseHandle(this.m_handle);
+				this.m_handle = -1;
+				return bClosed;
 			}
 			return false;
 		}

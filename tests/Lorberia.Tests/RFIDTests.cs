@@ -32,6 +32,17 @@ public class RFIDTests
         Assert.True(oGot.WaitOne(3000));
         Assert.Equal("0000066051    001,00515", oTag.Data);
         Assert.True(oTag.Close());
+        Assert.False(oTag.IsOpen);
+        // Reopened without looping, it raises no more DataReceive.
+        Assert.True(oTag.Open(false));
+        oGot.Reset();
+        Assert.False(oGot.WaitOne(1000));
+        Assert.True(oTag.Close());
+        // A second Close leaves alone the handle that the next reader gets.
+        RFID oNext = new RFID(true);
+        Assert.False(oTag.Close());
+        Assert.True(oNext.Read());
+        oNext.Close();
     }
 
     [Fact]
@@ -41,6 +52,8 @@ public class RFIDTests
         RFID oTag = new RFID(true);
         Assert.False(oTag.Read());
         Assert.Equal("", oTag.Data);
+        Assert.Equal("", oTag.Data10);
+        Assert.Equal("", oTag.DataSpace);
         oTag.Close();
     }
 }
