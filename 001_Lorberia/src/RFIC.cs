@@ -373,7 +373,7 @@ namespace Lorberia
                 }
                 else
                 {
-                    GetError(nError);
+                    GetError(nWrittenLen);
                 }
             }
             else
@@ -397,12 +397,11 @@ namespace Lorberia
                 if (DeviceIoControl((int)m_handle, (uint)Command.SEARCH,
                     ref m_rcdata, 0, m_buf, 1024, out nlen, IntPtr.Zero))
                 {
-                    // Only the first four bytes form the card number, and "{0:X}" does not pad, so
-                    // the bytes 0x0A,0x1B,0x02,0xFF give "A1B2FF" and the length of the string
-                    // varies.
+                    // Only the first four bytes form the card number, two hex digits each, so the
+                    // bytes 0x0A,0x1B,0x02,0xFF give "0A1B02FF".
                     for (int i = 0; i < 4; i++)
                     {
-                        str += string.Format("{0:X}", m_buf[i]);
+                        str += string.Format("{0:X2}", m_buf[i]);
                     }
                     m_strError = "成功";
                     return true;
@@ -896,9 +895,9 @@ namespace Lorberia
                 rcdata.StartBlock = StartBlock;
                 rcdata.sector = Sector;
                 char[] subject = new char[128];
-                // Strings of up to 128 characters are copied in full and their length is given in
+                // Strings of up to 127 characters are copied in full and their length is given in
                 // bytes, two per character: 10 characters give nLength 20.
-                if (strsubject.Length <= 128)
+                if (strsubject.Length < 128)
                 {
                     strsubject.ToCharArray().CopyTo(subject, 0);
                     rcdata.nLength = (byte)(strsubject.Length * 2);
@@ -964,12 +963,11 @@ namespace Lorberia
                 }
                 rcdata.StartBlock = StartBlock;
                 rcdata.sector = Sector;
-                // Only the low 8 bits of the length are kept: 300 becomes 44.
-                rcdata.nLength = (byte)(nInlength & 0xff);
+                // A byte length, so a longer nInlength is cut to 255.
+                rcdata.nLength = (byte)Math.Min(nInlength, 255);
                 rcdata.subject = new byte[256];
-                // At most 256 bytes are sent; for a larger nInlength only the first 256 bytes of
-                // bufSubject are copied.
-                if (nInlength <= 256)
+                // At most 256 bytes are copied; of a larger bufSubject only its first 256 bytes.
+                if (bufSubject.Length <= 256)
                 {
                     bufSubject.CopyTo(rcdata.subject, 0);
                 }
@@ -1081,8 +1079,8 @@ namespace Lorberia
         /// <param name="dwerr"></param>
         private void GetError(int dwerr)
         {
-            // Only the two driver codes below map to failure messages; every other value leaves
-            // the text "成功".
+            // Called only after a failed request: the two driver codes below have their own
+            // messages, every other value gives "操作失败".
             switch (dwerr)
             {
                 case 0x1024:
@@ -1092,7 +1090,7 @@ namespace Lorberia
                     m_strError = "操作失败";
                     break;
                 default:
-                    m_strError = "成功";
+                    m_strError = "操作失败";
                     break;
             }
         }
@@ -1140,6 +1138,7 @@ namespace Lorberia
             {
                 CloseHandle(m_handle);
                 m_handle = -1;
+                m_IsOpen = false;
             }
         }
         public RFIC()

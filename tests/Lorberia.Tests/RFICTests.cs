@@ -19,7 +19,7 @@ public class RFICTests : IDisposable
         string sCard;
         uint uMoney;
         Assert.True(oCard.SearchCard(out sCard));
-        Assert.Equal("5A3CE91", sCard);
+        Assert.Equal("5A3C0E91", sCard);
         Assert.True(oCard.InitializePurse(1000, 4, aKey, 0));
         Assert.True(oCard.IncreasePurse(500, 4, aKey, 0));
         Assert.True(oCard.DecreasePurse(200, 4, aKey, 0));
@@ -46,6 +46,11 @@ public class RFICTests : IDisposable
         Assert.True(oCard.WriteSector(6, 0, aKey, 0, "会员 Anna", out iLen));
         Assert.True(oCard.ReadSector(6, aKey, 0, out sText, out iLen));
         Assert.Equal("会员 Anna", sText.Trim('\0'));
+        // 128 characters (256 bytes) or 256 bytes do not fit a sector, and the write says so.
+        Assert.False(oCard.WriteSector(6, 0, aKey, 0, new string('x', 128), out iLen));
+        Assert.False(oCard.WriteSector(6, 0, aKey, 0, new byte[256], 256, out iLen));
+        Assert.True(oCard.WriteSector(6, 1, aKey, 0, new byte[300], 16, out iLen));
+        Assert.Equal(16, iLen);
         Assert.True(oCard.WriteMultiBlocks(aKey, 0, Encoding.ASCII.GetBytes("first block 16..second block 17."), new byte[] { 16, 17 }, 2, out iLen));
         Assert.True(oCard.ReadMultiBlocks(0, aKey, new byte[] { 16, 17 }, 2, aBuf, 32, out iLen));
         Assert.Equal("first block 16..second block 17.", Encoding.ASCII.GetString(aBuf, 0, iLen));
@@ -84,5 +89,9 @@ public class RFICTests : IDisposable
         uint uMoney;
         Assert.Throws<Exception>(() => oClosed.ReadPurse(out uMoney, 4, aKey, 0));
         Assert.Equal("设备未打开", oClosed.Error);
+        oCard.Close();
+        Assert.False(oCard.IsOpen);
+        Assert.Throws<Exception>(() => oCard.ReadPurse(out uMoney, 4, aKey, 0));
+        Assert.Equal("设备未打开", oCard.Error);
     }
 }
