@@ -117,7 +117,11 @@ namespace Lorberia
 		public bool Open()
 		{
 			// Read and write access, no sharing and open-existing; a second open of PRT1: while
-			// held may fail and yields -1.
+			// held may fail and yields -1, so an open printer is not opened again.
+			if (this.m_IsOpen)
+			{
+				return false;
+			}
 			this.m_handle = Printer.CreateFile("PRT1:", 0xC0000000, 0x0, 0x0, 0x03, 0x0, 0);
 			if (this.m_handle == -1)
 			{
@@ -141,9 +145,10 @@ namespace Lorberia
 			{
 				return  false;
 			}
-			// The handle is not reset to -1 and m_IsOpen stays true after closing, so a second
-			// Close passes the old handle again.
-			return  Printer.CloseHandle(this.m_handle);
+			bool bClosed = Printer.CloseHandle(this.m_handle);
+			this.m_handle = -1;
+			this.m_IsOpen = false;
+			return bClosed;
 
 		}
 		
@@ -155,7 +160,7 @@ namespace Lorberia
 		private bool GetError(int uError)
 		{
 			// Codes 2 and 3 set a message; any other unknown code, including 0 when the driver
-			// writes nothing, returns false and keeps the previous message.
+			// writes nothing, returns false with "操作失败".
 			switch (uError)
 			{
 				case 0x01:
@@ -168,6 +173,7 @@ namespace Lorberia
 					this.m_strError = "温度过高";
 					return false;
 			}
+			this.m_strError = "操作失败";
 			return false;
 		}
 
@@ -287,11 +293,14 @@ namespace Lorberia
 		/// <returns></returns>
 		public bool PrintImage(Image img)
 		{
-			// A new Bitmap copy is locked and never unlocked or disposed, so each call leaves the
-			// copy held until collection.
-			Bitmap src = new Bitmap(img);
-			// The lock rectangle is always 384 pixels wide whatever the source width; LockBits
-			// throws if the image is narrower than 384.
+			// The image is drawn on a white copy 384 pixels wide, the printer's line, scaled down
+			// to that width if wider; the copy is unlocked and disposed after use.
+			Bitmap src = new Bitmap(384, img.Width > 384 ? img.Height * 384 / img.Width : img.Height);
+			using (Graphics g = Graphics.FromImage(src))
+			{
+				g.Clear(Color.White);
+				g.DrawImage(img, 0, 0, Math.Min(img.Width, 384), src.Height);
+			}
 			Rectangle rect = new Rectangle(0,0,384,src.Height);
 			// Mono's GDI+ cannot lock as Format16bppRgb565, so the 32-bit pixels are packed to RGB565 in place.
 			BitmapData bmpData = src.LockBits(rect,ImageLockMode.ReadWrite,PixelFormat.Format32bppRgb);
@@ -309,10 +318,14 @@ namespace Lorberia
 				// Format16bppRgb565 row occupies two bytes per pixel, so this count is half the
 				// locked byte size unless the stride differs.
 				Printer.DeviceIoControl(this.m_handle, (uint)Command.PRINTIMAGE, ptr,(uint)(384 * src.Height), IntPtr.Zero, 0x0, out tmp, IntPtr.Zero);
+				src.UnlockBits(bmpData);
+				src.Dispose();
 				return this.GetError(tmp);
 			}
 			else
 			{
+				src.UnlockBits(bmpData);
+				src.Dispose();
 				return false;
 			}
 		}

@@ -1,4 +1,5 @@
 using System;
+using System.Diagnostics;
 using System.Drawing;
 using System.IO;
 using Lorberia;
@@ -44,6 +45,26 @@ public class PrinterTests
         Printer oPrinter = new Printer(true);
         Assert.True(oPrinter.PrintImage(oImage));
         Assert.Equal(new[] { "IMAGE 384x8", new string('#', 48) + new string('.', 48) }, File.ReadAllLines(sOut));
+        // A narrower image prints on white, a wider one scaled down to the 384-pixel line.
+        Bitmap oNarrow = new Bitmap(192, 8);
+        Bitmap oWide = new Bitmap(768, 16);
+        using (Graphics oGraphics = Graphics.FromImage(oNarrow))
+            oGraphics.Clear(Color.Black);
+        using (Graphics oGraphics = Graphics.FromImage(oWide))
+        {
+            oGraphics.Clear(Color.White);
+            oGraphics.FillRectangle(Brushes.Black, 0, 0, 384, 16);
+        }
+        File.Delete(sOut);
+        Assert.True(oPrinter.PrintImage(oNarrow));
+        Assert.True(oPrinter.PrintImage(oWide));
+        Assert.Equal(new[] { "IMAGE 384x8", new string('#', 48) + new string('.', 48), "IMAGE 384x8", new string('#', 48) + new string('.', 48) }, File.ReadAllLines(sOut));
+        // Each print lets go of its copy of the image.
+        Bitmap oLarge = new Bitmap(384, 1000);
+        long lBefore = Process.GetCurrentProcess().WorkingSet64;
+        for (int i = 0; i < 20; i++)
+            new Printer().PrintImage(oLarge);
+        Assert.True(Process.GetCurrentProcess().WorkingSet64 - lBefore < 30000000);
     }
 
     [Fact]
