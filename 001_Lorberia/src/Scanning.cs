@@ -166,10 +166,19 @@ namespace Lorberia
 			this.m_port.PortName = "COM3:";
 			// Open on SerialPort throws if COM3 cannot be opened, so the ERCANTOPENSERIAL branch
 			// is reached only if Open returns without opening.
-			this.m_port.Open();
+			try
+			{
+				this.m_port.Open();
+			}
+			catch
+			{
+				Scanning.CloseHandle(this.m_handle);
+				throw;
+			}
 
-			// The handler is attached after Open; if Open fails via exception, the SCA1 handle
-			// stays open and m_IsOpen remains false.
+			// The handler is attached after Open, once however often the port is reopened; if
+			// Open fails via exception, the SCA1 handle is closed again and m_IsOpen remains false.
+			this.m_port.DataReceived -= new SerialDataReceivedEventHandler(m_port_DataReceived);
 			this.m_port.DataReceived += new SerialDataReceivedEventHandler(m_port_DataReceived);
 			if (this.m_port.IsOpen)
 			{

@@ -2,6 +2,7 @@ using System;
 using System.Diagnostics;
 using System.IO;
 using System.IO.Ports;
+using System.Reflection;
 using System.Text;
 using System.Threading;
 using Lorberia;
@@ -57,6 +58,19 @@ public class ScanningTests : IDisposable
         Assert.True(oScan.Open());
         Assert.False(oScan.Open());
         Assert.Equal("设备已经被打开，无法重复打开", oScan.Error);
+        // Reopened after Close, a scan is still reported once (Mono raises no DataReceived; it is raised here).
+        int iReceived = 0;
+        oScan.DataReceive += delegate { iReceived++; };
+        Assert.True(oScan.Close());
+        Assert.True(oScan.Open());
+        SerialPort oPort = (SerialPort)typeof(Scanning).GetField("m_port", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(oScan);
+        oPort.ReadTimeout = 1000;
+        oScan.ScanningStart();
+        for (int i = 0; i < 50 && oPort.BytesToRead < 13; i++)
+            Thread.Sleep(100);
+        typeof(SerialPort).GetMethod("OnDataReceived", BindingFlags.NonPublic | BindingFlags.Instance, null, new[] { typeof(SerialDataReceivedEventArgs) }, null).Invoke(oPort, new object[] { null });
+        Assert.Equal(1, iReceived);
+        Assert.Equal("6901234567892", oScan.Data);
         oScan.Close();
     }
 
