@@ -338,7 +338,6 @@ namespace Lorberia
             nWrittenLen = 0;
             if (m_IsOpen)
             {
-                int nError = 0;
                 RCDATAMULTIBLOCKS block = new RCDATAMULTIBLOCKS();
                 block.blocks = new byte[256];
                 block.key = new byte[6];

@@ -89,7 +89,5 @@ class Program
         Thread.Sleep(200);
         PShow("Scanning.ScanningStart", () => "Data: " + oScan.Data, () => oScan.Error);
         PShow("Scanning.Close", () => oScan.Close(), () => oScan.Error);
-        // The looped RFID read runs on a thread that never ends.
-        Environment.Exit(0);
     }
 }
