@@ -28,7 +28,7 @@ Public Class PassWordFrom
     End Sub
 
     Private Function PSetPassNumber(ByVal strCode As String) As String
-        Dim iStr As Byte = 0
+        Dim iStr As Integer = 0
         Dim iStart As Byte = 0
         Dim strreturn As String
         Dim iEnd As Byte = 0
@@ -36,6 +36,9 @@ Public Class PassWordFrom
         iEnd = Len(strCode)
         For iStart = 1 To iEnd
             iStr = Asc(Mid(strCode, iStart, 1))
+            ' A character outside the rule's codes 0-167 (e.g. é, or a Chinese one on the device) is
+            ' kept as typed, so it never matches a stored password, which the rule makes of codes 0-127.
+            If iStr < 0 Or iStr > 167 Then strreturn = strreturn & Mid(strCode, iStart, 1) : Continue For
             iStr = PGetIntFromInt(iStr, 3)
             strreturn = strreturn & Chr(iStr)
         Next

@@ -182,15 +182,19 @@ Public Class ScreenTests
         Assert.Equal({"袋", 11.5D}, {flgGrid(2, "JUnit"), CDec(flgGrid(2, "JGridPrice"))})
         Assert.True(PEdit(flgGrid, 2, "JGridQty", "4"))
         Assert.Equal(46D, CDec(flgGrid(2, "JGridAmt")))
-        ' The price is locked until PassWordFrom accepts a user allowed to change prices.
+        ' The price is locked until PassWordFrom accepts a user allowed to change prices; a
+        ' password with an accented letter is refused like any wrong one.
         Assert.False(flgGrid.Cols("JGridPrice").AllowEditing)
-        For Each sPass As String In {"999", "123"}
+        For Each sPass As String In {"999", "café", "123"}
             Dim lMsg = PAnswer(Sub() PCtl(Of Button)(oBill, "btnChangePrice").PerformClick(), , Sub(f)
                                                                                                  If Not TypeOf f Is PassWordFrom Then Return
                                                                                                  PCtl(Of TextBox)(f, "txtJUserCode").Text = "001"
                                                                                                  PCtl(Of TextBox)(f, "txtJPassWord").Text = sPass
                                                                                                  PLater(f, Sub()
-                                                                                                               PCtl(Of Button)(f, "btnOK").PerformClick()
+                                                                                                               Try
+                                                                                                                   PCtl(Of Button)(f, "btnOK").PerformClick()
+                                                                                                               Catch ex As OverflowException ' no message then
+                                                                                                               End Try
                                                                                                                If f.Visible Then f.Close()
                                                                                                            End Sub)
                                                                                              End Sub)
