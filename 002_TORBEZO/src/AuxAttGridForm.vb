@@ -47,35 +47,26 @@ Public Class AuxAttGridForm
         sAuxAttName1 = "JClassName1" : sAuxAttName2 = "JClassName2"
         If bAutoAuxCode = True Then
             Dim oAuxInfoDs As New DataSet
-            If iFunctionID = 1207 Then
-            Else
                 If SystemPara.bOnline = True Then
                     oAuxInfoDs = objClientData.PSelectData("TGoods", " JAuxClassID1,JAuxClassID2 ", " where JID = " & oCurGoodsRow("JGoodsID"))
                 Else
                     oAuxInfoDs = objAccessOperateBasic.PSelectData("TGoods", " JAuxClassID1,JAuxClassID2 ", " where JID = " & oCurGoodsRow("JGoodsID"))
                 End If
-            End If
             iAuxClassID1 = oAuxInfoDs.Tables(0).Rows(0)("JAuxClassID1")
             iAuxClassID2 = oAuxInfoDs.Tables(0).Rows(0)("JAuxClassID2")
         End If
         If bAutoAuxCode = True Then
-            If iFunctionID = 1207 Then
-            Else
                 If SystemPara.bOnline = True Then
                     Me.oWholeAuxAttDataSet = objClientData.PSelectData("VAuxRelation", "*", " where JClassID in (" & iAuxClassID1 & "," & iAuxClassID2 & ")")
                 Else
                     Me.oWholeAuxAttDataSet = objAccessOperateBasic.PSelectData("VAuxRelation", "*", " where JClassID in (" & iAuxClassID1 & "," & iAuxClassID2 & ")")
                 End If
-            End If
         Else
-            If iFunctionID = 1207 Then
-            Else
                 If SystemPara.bOnline = True Then
                     oWholeAuxAttDataSet = objClientData.PSelectData("VAuxRelation1", "*", " where JGoodsID = " & oCurGoodsRow("JGoodsID") & " order by JOrderID")
                 Else
                     oWholeAuxAttDataSet = objAccessOperateBasic.PSelectData("VAuxRelation1", "*", " where JGoodsID = " & oCurGoodsRow("JGoodsID") & " order by JOrderID")
                 End If
-            End If
             ' With per-goods relations the IDs only flag that a dimension exists. 0 stays for a
             ' missing one.
             If oWholeAuxAttDataSet.Tables(0).Select("JFunctionID=30020").Length > 0 Then
@@ -330,8 +321,8 @@ Public Class AuxAttGridForm
                     ' The entry is taken in the chosen pack unit and stored in base units. For
                     ' example, 3 packs at rate 12 gives 36. A rate of 0 leaves the entry
                     ' unchanged.
-                    If CInt(Me.cmbMultiUnlt.SelectedValue) <> 0 Then
-                        Me.oAuxAttGridDataTable.Rows(iRow).Item(iCol) *= CInt(Me.cmbMultiUnlt.SelectedValue)
+                    If CDec(Me.cmbMultiUnlt.SelectedValue) <> 0 Then
+                        Me.oAuxAttGridDataTable.Rows(iRow).Item(iCol) *= CDec(Me.cmbMultiUnlt.SelectedValue)
                     End If
                 End If
                 dValue = Me.oAuxAttGridDataTable.Rows(iRow).Item(iCol)
@@ -436,7 +427,7 @@ Public Class AuxAttGridForm
                                     oNewRow("JAuxAttID1") = oDataRow("JAuxAttID1")
                                     oNewRow("JAuxAttID2") = CStr(iAuxAttID2)
                                     If oAuxAttRecordDataSet.Tables(0).Columns.Contains("JGridOrderID") And Me.oCurGoodsRow.Table.Columns.Contains("JGridOrderID") Then
-                                        oNewRow("JGridOrderID") = Me.oCurGoodsRow("JGridOrderID")
+                                        oNewRow("JGridOrderID") = If(Me.oCurGoodsRow("JID") Is DBNull.Value, Me.oCurGoodsRow("JGridOrderID"), Me.oCurGoodsRow("JOrderID"))
                                     End If
                                     oAuxAttRow1 = Me.oWholeAuxAttDataSet.Tables(0).Select("JAuxAttID = " & CStr(oDataRow("JAuxAttID1")))
                                     If oAuxAttRow1.Length > 0 Then

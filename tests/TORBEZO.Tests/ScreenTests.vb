@@ -169,6 +169,21 @@ Public Class ScreenTests
         Assert.Equal({1, 0}, {iShown, If(flgGrid.IsCurrentCellInEditMode, 1, 0)})
         Assert.Equal({5D, 265.5D}, {CDec(flgGrid(1, "JGridQty")), CDec(flgGrid(1, "JGridAmt"))})
         Assert.Equal("5.00件", flgGrid(1, "JMultiUnitText"))
+        ' Function 1207 shows the same colours and sizes; a pack unit of rate 2.5 turns 2 into 5.
+        AccessOperateBasic.Instance.PRunCmd("insert into TMultiUnit (JID, JGoodsID, JUnit, JTransRate, JDefaultUnit) values (9, 1, '包', 2.5, 0)")
+        Dim dTotals As New List(Of Decimal)
+        For Each iFunc As Integer In {1207, 1201}
+            Dim oAux As New AuxAttGridForm With {.iFunctionID = iFunc, .oCurGoodsRow = oBill.objGridDS.Tables(0).Rows(0), .oAuxAttRecordDataSet = oBill.ProdCodeDS}
+            PAnswer(Sub() oAux.ShowDialog(), , Sub(f)
+                                                   If Not TypeOf f Is AuxAttGridForm Then Return
+                                                   Dim g = PCtl(Of C1FlexGrid)(f, "flgAuxAttGrid")
+                                                   If iFunc = 1201 Then PCtl(Of ComboBox)(f, "cmbMultiUnlt").SelectedIndex = 1 : PEdit(g, 1, "JAuxQty_11", "2")
+                                                   dTotals.Add(CDec(g(g.Rows.Count - 1, "JAuxQty")))
+                                                   f.Close()
+                                               End Sub)
+        Next
+        Assert.Equal({5D, 8D}, dTotals)
+        AccessOperateBasic.Instance.PRunCmd("delete from TMultiUnit where JID=9")
         Assert.Equal(2, oBill.ProdCodeDS.Tables(0).Rows.Count)
         ' Code F002 has two units, so the goods tab lists both; a double-click adds one, and the
         ' unit button of the line chooses the other.
@@ -212,6 +227,37 @@ Public Class ScreenTests
         Assert.Equal(0, oBill.ProdCodeDS.Tables(0).Select().Length)
         PCtl(Of Button)(oBill, "btnClear").PerformClick()
         Assert.Equal({1, 0}, {flgGrid.Rows.Count, oBill.objGridDS.Tables(0).Rows.Count})
+        oBill.Close()
+        ' A saved line numbered 2 keeps a colour/size cell entered after reopening under that number.
+        oBill = POpenBill(1201)
+        PChoose(Sub() PCtl(Of Button)(oBill, "btnJSupClientID").PerformClick(), 1)
+        PChoose(Sub() PCtl(Of Button)(oBill, "btnJHandleID").PerformClick(), 1)
+        PCtl(Of TabControl)(oBill, "tbcBill").SelectedIndex = 1
+        PCtl(Of TextBox)(oBill, "txtJGoodsCode").Text = "T001"
+        PCtl(Of Button)(oBill, "btnAddGoods").PerformClick()
+        Dim lCells As New List(Of Decimal)
+        Dim PAux = Sub(sCell As String, sQty As String)
+                       PAnswer(Sub() PType(PCtl(Of C1FlexGrid)(oBill, "flgGrid"), 1, "JGridQty", "9"c), , Sub(f)
+                                                                                                         If Not TypeOf f Is AuxAttGridForm Then Return
+                                                                                                         Dim g = PCtl(Of C1FlexGrid)(f, "flgAuxAttGrid")
+                                                                                                         If sQty <> "" Then PEdit(g, 1, sCell, sQty) Else lCells.Add(CDec(If(IsDBNull(g(1, sCell)), 0, g(1, sCell))))
+                                                                                                         PCtl(Of Button)(f, "btnOK").PerformClick()
+                                                                                                     End Sub)
+                   End Sub
+        PAux("JAuxQty_11", "2")
+        PCtl(Of TabControl)(oBill, "tbcBill").SelectedIndex = 3
+        Assert.Equal({"保存成功!"}, PAnswer(Sub() PCtl(Of Button)(oBill, "btnSave").PerformClick()))
+        oBill.Close()
+        Dim iID As Integer = CInt(PLocal("TStockIOBill", " order by JID desc").Rows(0)("JID"))
+        AccessOperateBill.Instance.PRunCmdbyPosDB2("update TStockIOGrid set JOrderID=2 where JBillID=" & iID)
+        AccessOperateBill.Instance.PRunCmdbyPosDB2("update TStockIOGridAux set JGridOrderID=2 where JBillID=" & iID)
+        oBill = New PurchSaleBill With {.iFunctionID = 1201, .iOperationID = 35020, .iJBillID = iID}
+        oBill.Show()
+        PCtl(Of TabControl)(oBill, "tbcBill").SelectedIndex = 1
+        PAux("JAuxQty_12", "4")
+        PAux("JAuxQty_11", "")
+        PAux("JAuxQty_12", "")
+        Assert.Equal({2D, 4D}, lCells)
         oBill.Close()
     End Sub
 
