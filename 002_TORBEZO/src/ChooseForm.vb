@@ -235,7 +235,7 @@ Public Class ChooseForm
         If Len(sString) > 0 Then
             Select Case iFunctionID
                 Case 30600
-                    sCondition = " where (JGoodsCode like '% " & sString & " %' or JGoodsName like '%" & sString & "%')"
+                    sCondition = " where (JGoodsCode like '%" & sString & "%' or JGoodsName like '%" & sString & "%')"
                 Case 30700, 30800
                     sCondition = " where (JSupClientCode like '%" & sString & "%' or JSupClientName like '%" & sString & "%' or JPyCode='" & sString & "')"
                 Case 1000
@@ -583,7 +583,7 @@ Public Class ChooseForm
         End Select
     End Sub
     ''' <summary>
-    ''' Returns Nothing when no TDepartment row has JDeptType &gt; 0. The branch is chosen by
+    ''' Returns no rows when no TDepartment row has JDeptType &gt; 0. The branch is chosen by
     ''' SystemPara.iDeptType, not by the type of the iDeptID argument. Type 1 returns the department
     ''' and its type-2 descendants. Type 2 returns the department named by its JIndieDeptID and that
     ''' department's type-2 descendants. Any other type returns only the department itself.
@@ -599,9 +599,9 @@ Public Class ChooseForm
         If TempTable Is Nothing OrElse TempTable.Tables.Count = 0 Then
             Return objDS
         ElseIf TempTable.Tables(0).Rows.Count = 0 Then
-            Return objDS
+            Return TempTable
         End If
-        If SystemPara.iDeptType = 0 Then
+        If SystemPara.iDeptType = 0 AndAlso TempTable.Tables(0).Select("JID=" & SystemPara.iDeptID).Length > 0 Then
             ' The type of the current department is read once and cached in SystemPara; a non-zero
             ' value is never refreshed here.
             SystemPara.iDeptType = TempTable.Tables(0).Select("JID=" & SystemPara.iDeptID)(0)("JDeptType")

@@ -185,6 +185,16 @@ Public Class OnlineTests
         Dim oGoods As DataRow = ScreenTests.PPick(30600, "苏打", 1, False)
         Assert.Equal({"F002", "2"}, {CStr(oGoods("JGoodsCode")), CStr(oGoods.Table.Rows.Count)})
         Assert.Equal(CDec(oGoods("JPointSalePrice")), CDec(oGoods("JSupClientPrice")))
+        ' Goods are found by part of their code too: F001 and F002, each with two units.
+        Dim iRows As Integer = 0
+        PAnswer(Sub() Call New ChooseForm With {.iFunctionID = 30600}.ShowDialog(), , Sub(f)
+                                                                                   If Not TypeOf f Is ChooseForm Then Return
+                                                                                   PCtl(Of TextBox)(f, "txtCode").Text = "F00"
+                                                                                   PCtl(Of Button)(f, "btnSeek").PerformClick()
+                                                                                   iRows = PCtl(Of C1.Win.C1FlexGrid.C1FlexGrid)(f, "flgInfo").Rows.Count
+                                                                                   PCtl(Of Button)(f, "btnExit").PerformClick()
+                                                                               End Sub)
+        Assert.Equal(5, iRows)
     End Sub
 
     <Fact>

@@ -73,6 +73,19 @@ Public Class ScreenTests
         Dim oForm As New ChooseForm With {.iFunctionID = 2000}
         PAnswer(Sub() oForm.ShowDialog(), , Sub(f) If TypeOf f Is ChooseForm Then PCtl(Of Button)(f, "btnExit").PerformClick())
         Assert.Null(oForm.objSelectRow)
+        ' No department of a type above 0, or only one other than the current department: the
+        ' branch list is empty, when shown and when searched.
+        For Each sSql As String In {"update TDepartment set JDeptType=0", "insert into TDepartment values (2, '002', '北区', 0, 0, 1, 2)"}
+            AccessOperateBasic.Instance.PRunCmd(sSql) : SystemPara.iDeptType = 0
+            Dim iRows As Integer = -1
+            PAnswer(Sub() Call New ChooseForm With {.iFunctionID = 3000}.ShowDialog(), , Sub(f)
+                                                                                      If Not TypeOf f Is ChooseForm Then Return
+                                                                                      PCtl(Of Button)(f, "btnSeek").PerformClick()
+                                                                                      iRows = PCtl(Of C1FlexGrid)(f, "flgInfo").Rows.Count
+                                                                                      PCtl(Of Button)(f, "btnExit").PerformClick()
+                                                                                  End Sub)
+            Assert.Equal(1, iRows)
+        Next
     End Sub
 
     ''' <summary>Opens a bill as MDIForm does.</summary>
