@@ -153,7 +153,7 @@ Public Class PriceHistViewer
                                         "             ) g             ON  g.JBillID = b.JID" & _
                                         "        LEFT OUTER JOIN TSupClient             ON  TSupClient.JID = b.JSupClientID" & _
                                         " WHERE  b.JBillDate >= '" & dtpBegin.Value.Date & "' " & _
-                                        "       AND b.JBillDate <= '" & dtpEnd.Value.Date.AddDays(1) & "' " & strSupClientBill & _
+                                        "       AND b.JBillDate < '" & dtpEnd.Value.Date.AddDays(1) & "' " & strSupClientBill & _
                                         "       AND b.JDeptID =  " & DeptID & _
                                         "       AND g.JGoodsID = " & GoodsID & _
                                         "       AND b.JBillType =  " & iFunctionID & _
@@ -164,9 +164,11 @@ Public Class PriceHistViewer
             objData.Tables(0).TableName = "VPriceHist"
             Me.flgPriceHist.DataBindings.Clear()
             Me.flgPriceHist.SetDataBinding(objData, "VPriceHist")
+        Else
+            MessageBox.Show("查找数据失败，请检查连接！", "提示", MessageBoxButtons.OK, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button1) : Exit Sub
         End If
         PSetGridColumn(objData)
-        ' The results tab is shown after every load, including a search with no results.
+        ' The results tab is shown after every query that answers, including one with no results.
         Me.tbcPriceHistBrowse.SelectedIndex = 1
     End Sub
 

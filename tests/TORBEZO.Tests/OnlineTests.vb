@@ -218,6 +218,12 @@ Public Class OnlineTests
                                                                               f.Close()
                                                                           End Sub)
         Assert.Equal({"张记便利店", "8.9"}, {CStr(oHist.Rows(0)("JSupClientName")), CDec(oHist.Rows(0)("JGridPrice")).ToString("0.0")})
+        ' With the server out of reach the price history says so.
+        ClientData.Instance.PChangeServerIP(SystemPara.sIP, "1")
+        Dim oViewer As New PriceHistViewer
+        Assert.Equal({"查找数据失败，请检查连接！"}, PAnswer(Sub() oViewer.Show()))
+        oViewer.Close()
+        ClientData.Instance.PChangeServerIP(SystemPara.sIP, SystemPara.sHttpPort)
         PCtl(Of TabControl)(oBill, "tbcBill").SelectedIndex = 3
         Assert.Equal({"原单据号已被使用，系统自动配置一新单据号给该单据！", "保存成功!"}, PAnswer(Sub() PCtl(Of Button)(oBill, "btnSave").PerformClick()))
         oBill.Close()
