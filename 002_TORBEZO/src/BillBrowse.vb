@@ -9,6 +9,7 @@ Public Class BillBrowse
     Dim objBillDS As DataSet
     Dim objSystemLogic As New SystemLoic
     Dim iFunctionID As Integer       '功能编号，确定是销售单据或是采购单据
+    Dim iBillFunctionID As Integer   '列表中单据的类型（最近一次查询时的功能编号）
     Dim oAccessOperateBasic As AccessOperateBasic = AccessOperateBasic.Instance()
     Dim oAccessOperateBill As AccessOperateBill = AccessOperateBill.Instance()
 
@@ -106,6 +107,7 @@ Public Class BillBrowse
             sCondition(1) = " and JSupClientID=" + (objRow("JID")).ToString
             Me.idxJSupClientID.Text = (objRow("JSupClientName")).ToString
         End If
+        frmChoose.Dispose()
     End Sub
 
     Private Sub idxJSupClientID_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -150,10 +152,11 @@ Public Class BillBrowse
                 Else
                     '弹出选择窗口
                     frmChoose = New ChooseForm
-                    frmChoose.iFunctionID = 30700
+                    frmChoose.iFunctionID = iSupFunctionID
                     frmChoose.objSupClientDS = ds
                     frmChoose.ShowDialog()
                     objRow = frmChoose.objSelectRow
+                    frmChoose.Dispose()
 
                 End If
                 ' The text and sCondition(1) are cleared or set together. This keeps the visible
@@ -182,6 +185,7 @@ Public Class BillBrowse
             sCondition(2) = " and JHandleID=" + (objRow("JID")).ToString
             Me.idxJHandleID.Text = (objRow("JEmpName")).ToString
         End If
+        frmChoose.Dispose()
     End Sub
 
     Private Sub idxJHandleID_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -216,6 +220,7 @@ Public Class BillBrowse
                     frmChoose.objUserDS = ds
                     frmChoose.ShowDialog()
                     objRow = frmChoose.objSelectRow
+                    frmChoose.Dispose()
                 End If
 
                 If objRow Is Nothing Then
@@ -241,6 +246,7 @@ Public Class BillBrowse
             sCondition(3) = " and JInputrID=" + (objRow("JID")).ToString
             Me.idxJInputID.Text = (objRow("JUserName")).ToString
         End If
+        frmChoose.Dispose()
     End Sub
 
     Private Sub idxJInputID_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -278,6 +284,7 @@ Public Class BillBrowse
                     frmChoose.objUserDS = ds
                     frmChoose.ShowDialog()
                     objRow = frmChoose.objSelectRow
+                    frmChoose.Dispose()
 
                 End If
                 If objRow Is Nothing Then
@@ -295,7 +302,7 @@ Public Class BillBrowse
     Private Sub btnSeek_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSeek.Click
         Dim sSqlTableName As String
         Dim sSqlFieldName As String
-        objBillDS = New DataSet
+        Dim oDS As DataSet
         ' The pickers are compared by date only, so their time of day cannot reject a same-day
         ' range.
         If Me.dtpBegin.Value.Date > Me.dtpEnd.Value.Date Then
@@ -330,14 +337,16 @@ Public Class BillBrowse
         Try
             Cursor.Current = Cursors.WaitCursor
             If SystemPara.bOnline Then
-                objBillDS = objClientData.PSelectData(sSqlTableName, sSqlFieldName, sSqlCmd)          '过滤数据
+                oDS = objClientData.PSelectData(sSqlTableName, sSqlFieldName, sSqlCmd)          '过滤数据
             Else
-                objBillDS = oAccessOperateBill.PSelectData(sSqlTableName, sSqlFieldName, sSqlCmd)          '过滤数据
+                oDS = oAccessOperateBill.PSelectData(sSqlTableName, sSqlFieldName, sSqlCmd)          '过滤数据
             End If
 
 
-            ' A failed query is swallowed here. The grid keeps its previous binding and the tab
-            ' still switches.
+            ' A failed query is shown, and the list, its bill type, the tab and the criteria stay
+            ' as they were.
+            If oDS Is Nothing Then MessageBox.Show("查找数据失败，请检查连接！", "提示", MessageBoxButtons.OK, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button1) : Return
+            objBillDS = oDS : iBillFunctionID = iFunctionID
             Call PBindFlg()
         Catch ex As Exception
 
@@ -489,7 +498,7 @@ Public Class BillBrowse
         If flgBill.Row > 0 Then
             Dim frmBill As New PurchSaleBill
             '设置流程条件，单据类型
-            frmBill.iFunctionID = CInt(Me.cmbJBillType.SelectedValue)
+            frmBill.iFunctionID = iBillFunctionID
             frmBill.iOperationID = 35020        '浏览的编辑状态
             frmBill.iJBillID = CInt(flgBill(flgBill.Row, "JID")) '根据行号返回主键值
             If SystemPara.bOnline AndAlso frmBill.iFunctionID = 1201 Then '联网 重设有没收款单绑定（销售） 
@@ -501,7 +510,7 @@ Public Class BillBrowse
             If frmBill.bModify Then '更新列表
                 Dim oDS As DataSet
                 If SystemPara.bOnline Then
-                    Select Case iFunctionID
+                    Select Case iBillFunctionID
                         Case 1101, 1201, 1205, 1102, 1202
                             sSqlTableName = "VStockIOBillBrow"
                             sSqlFieldName = "JID,JBillDate,JBillCode,JBillAmt,JInputrName,JChkrID,JPayCollID,JUseState"
@@ -512,7 +521,7 @@ Public Class BillBrowse
                     oDS = objClientData.PSelectData(sSqlTableName, sSqlFieldName, " where JID=" & frmBill.iJBillID.ToString)
 
                 Else
-                    Select Case iFunctionID
+                    Select Case iBillFunctionID
                         Case 1101, 1201, 1205, 1102, 1202
                             sSqlTableName = "TStockIOBill"
                             sSqlFieldName = "JID,JBillDate,JCustomBillCode,JBillAmt"
@@ -558,7 +567,7 @@ Public Class BillBrowse
             ' Only this exact pair of settings goes to PExcelPrint. Every other combination builds
             ' datasets and uses PTicketPrint.
             If SystemPara.iPrint = 3 And SystemPara.iPrintStyle = 1 Then
-                objClientData.PExcelPrint(CInt(flgBill(flgBill.Row, "JID")), iFunctionID)
+                objClientData.PExcelPrint(CInt(flgBill(flgBill.Row, "JID")), iBillFunctionID)
             Else
                 PGetBrowBill(CInt(flgBill(flgBill.Row, "JID")), oDSBill, oDSGrid)
                 objClientData.PTicketPrint(oDSBill, oDSGrid)
@@ -588,7 +597,7 @@ Public Class BillBrowse
             End If
             ' Enter moves focus to the next tab stop inside the current tab page, wrapping at the
             ' end.
-            Me.SelectNextControl(Me.tbcBillBrowse.TabPages(Me.tbcBillBrowse.SelectedIndex), True, True, True, True)
+            Me.tbcBillBrowse.TabPages(Me.tbcBillBrowse.SelectedIndex).SelectNextControl(Me.ActiveControl, True, True, True, True)
         End If
     End Sub
 
@@ -615,7 +624,7 @@ Public Class BillBrowse
                     btnPrint.Visible = True                        '联网可打印
                 Case 1205
                     '零售单
-                    pnlJSupClientID.Visible = False
+                    pnlJSupClientID.Visible = False : idxJSupClientID.Text = ""
                     pnlJHandleID.Visible = True
                     pnlJInputID.Visible = True
                     btnPrint.Visible = True                        '联网可打印
@@ -628,13 +637,13 @@ Public Class BillBrowse
                     btnPrint.Visible = True                        '联网可打印
                 Case 1102
                     '采购退货单
-                    pnlJSupClientID.Visible = False
+                    pnlJSupClientID.Visible = False : idxJSupClientID.Text = ""
                     pnlJHandleID.Visible = True
                     pnlJInputID.Visible = True
                     btnPrint.Visible = True                        '联网可打印
                 Case 1202
                     '销售退货单
-                    pnlJSupClientID.Visible = False
+                    pnlJSupClientID.Visible = False : idxJSupClientID.Text = ""
                     pnlJHandleID.Visible = True
                     pnlJInputID.Visible = True
                     btnPrint.Visible = True                        '联网可打印
@@ -696,7 +705,7 @@ Public Class BillBrowse
             Dim iBillID As Integer = CInt(flgBill(flgBill.Row, "JID"))
             Dim sBillTable As String
             Dim sGridTable As String
-            Select Case iFunctionID
+            Select Case iBillFunctionID
                 Case 1101, 1201, 1205, 1102, 1202
                     sBillTable = "TStockIOBill"
                     sGridTable = "TStockIOGrid"
@@ -727,7 +736,7 @@ Public Class BillBrowse
         Dim sBillTable As String
         Dim sGridTable As String
         Try
-            Select Case iFunctionID
+            Select Case iBillFunctionID
                 Case 1101, 1201, 1205, 1102, 1202
                     sBillTable = "VStockIOBillBrow"
                     sGridTable = "VStockIOGrid"
@@ -740,8 +749,8 @@ Public Class BillBrowse
                 oDSGrid = objClientData.PSelectData(sGridTable, "*", " where JBillID=" & iJID)
             End If
             '供于打印使用
-            SystemPara.sJSupClient = CStr(oDSBill.Tables(0).Rows(0)("JSupClientName"))
-            SystemPara.sJHandle = CStr(oDSBill.Tables(0).Rows(0)("JEmpName"))
+            SystemPara.sJSupClient = oDSBill.Tables(0).Rows(0)("JSupClientName").ToString
+            SystemPara.sJHandle = oDSBill.Tables(0).Rows(0)("JEmpName").ToString
         Catch ex As Exception
             MsgBox(ex.ToString)
             ClientData.PWriteError(ex.ToString)

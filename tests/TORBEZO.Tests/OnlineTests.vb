@@ -240,6 +240,16 @@ Public Class OnlineTests
         PCtl(Of TextBox)(oBrowse, "txtJBillCode").Text = (iNum + 1).ToString("000000")
         PCtl(Of Button)(oBrowse, "btnSeek").PerformClick()
         Assert.Equal({2, CInt(oSecond.Rows(0)("JID"))}, {flgBill.Rows.Count, CInt(flgBill(1, "JID"))})
+        ' With the server out of reach a search says so, and the list, the tab and the criteria stay.
+        Dim tbc As TabControl = PCtl(Of TabControl)(oBrowse, "tbcBillBrowse")
+        tbc.SelectedIndex = 0
+        PCtl(Of TextBox)(oBrowse, "txtJBillCode").Text = "X"
+        ClientData.Instance.PChangeServerIP(SystemPara.sIP, "1")
+        Assert.Equal({"查找数据失败，请检查连接！"}, PAnswer(Sub() PCtl(Of Button)(oBrowse, "btnSeek").PerformClick()))
+        ClientData.Instance.PChangeServerIP(SystemPara.sIP, SystemPara.sHttpPort)
+        Assert.Equal({"X", "0", "2"}, {PCtl(Of TextBox)(oBrowse, "txtJBillCode").Text, CStr(tbc.SelectedIndex), CStr(flgBill.Rows.Count)})
+        PCtl(Of TextBox)(oBrowse, "txtJBillCode").Text = ""
+        tbc.SelectedIndex = 1
         flgBill.Select(1, 1)
         Dim lTexts As List(Of String) = PAnswer(Sub() ScreenTests.PDouble(flgBill), , Sub(f)
                                                                                     If Not TypeOf f Is PurchSaleBill Then Return
@@ -254,6 +264,15 @@ Public Class OnlineTests
         Assert.Equal(4D * 8.9D, CDec(flgBill(1, "JBillAmt")))
         Dim oLines As DataTable = PServer("TStockIOGrid", " where JBillID=" & oSecond.Rows(0)("JID"))
         Assert.Equal({1, 4}, {oLines.Rows.Count, CInt(oLines.Rows(0)("JGridQty"))})
+        ' A retail bill has no client, so its ticket gets no client name rather than the last one.
+        Assert.Contains("保存成功!", ScreenTests.PNewBill(1205, 0, 1, "S001", "1"))
+        PCtl(Of ComboBox)(oBrowse, "cmbJBillType").SelectedValue = 1205
+        tbc.SelectedIndex = 0
+        PCtl(Of Button)(oBrowse, "btnSeek").PerformClick()
+        flgBill.Select(1, 1)
+        SystemPara.sJSupClient = "张记便利店"
+        Assert.All(PAnswer(Sub() PCtl(Of Button)(oBrowse, "btnPrint").PerformClick()), Sub(sMsg) Assert.DoesNotContain("Exception", sMsg))
+        Assert.Equal("", SystemPara.sJSupClient)
         oBrowse.Close()
     End Sub
 

@@ -287,6 +287,8 @@ Public Class ScreenTests
         PNewBill(1201, 2, 1, "S001", "2")
         PNewBill(1201, 3, 2, "S001", "3")
         PNewBill(1101, 2, 2, "S001", "1")
+        PNewBill(1205, 2, 1, "S001", "1")
+        PNewBill(1301, 2, 1, "S001", "1")
         Dim sCode As String = CStr(PLocal("TStockIOBill", " where JID=2").Rows(0)("JCustomBillCode"))
         Dim oBrowse As New BillBrowse
         oBrowse.Show()
@@ -295,6 +297,14 @@ Public Class ScreenTests
         PCtl(Of ComboBox)(oBrowse, "cmbJBillType").SelectedValue = 1201
         btnSeek.PerformClick()
         Assert.Equal({3, 1}, {flgBill.Rows.Count, tbc.SelectedIndex})
+        ' A client picked for sales does not filter the retail bills, which have no client box.
+        tbc.SelectedIndex = 0
+        PChoose(Sub() PCtl(Of Button)(oBrowse, "btnJSupClientID").PerformClick(), 3)
+        PCtl(Of ComboBox)(oBrowse, "cmbJBillType").SelectedValue = 1205
+        btnSeek.PerformClick()
+        Assert.Equal(2, flgBill.Rows.Count)
+        PCtl(Of ComboBox)(oBrowse, "cmbJBillType").SelectedValue = 1201
+        btnSeek.PerformClick()
         tbc.SelectedIndex = 0
         PChoose(Sub() PCtl(Of Button)(oBrowse, "btnJSupClientID").PerformClick(), 3)
         PChoose(Sub() PCtl(Of Button)(oBrowse, "btnJHandleID").PerformClick(), 2)
@@ -319,6 +329,11 @@ Public Class ScreenTests
         PCtl(Of DateTimePicker)(oBrowse, "dtpBegin").Value = Now
         PCtl(Of DateTimePicker)(oBrowse, "dtpEnd").Value = Now
         btnSeek.PerformClick()
+        ' A refused date range keeps the list, which the change below updates.
+        tbc.SelectedIndex = 0
+        PCtl(Of DateTimePicker)(oBrowse, "dtpBegin").Value = Now.AddDays(1)
+        Assert.Equal({"起始日期不能大于结束日期！"}, PAnswer(Sub() btnSeek.PerformClick()))
+        tbc.SelectedIndex = 1
         ' Open bill 2, change its quantity to 4 and save: the list shows the new amount.
         flgBill.Select(2, 1)
         Dim lMsg = PAnswer(Sub() PDouble(flgBill), , Sub(f)
@@ -338,6 +353,11 @@ Public Class ScreenTests
         PAnswer(Sub() PCtl(Of Button)(oBrowse, "btnDelBill").PerformClick(), DialogResult.Yes)
         Assert.Equal(2, flgBill.Rows.Count)
         Assert.Equal({0, 0}, {PLocal("TStockIOBill", " where JID=2").Rows.Count, PLocal("TStockIOGrid", " where JBillID=2").Rows.Count})
+        ' With an order type chosen after the search, the listed sales bill is still the one deleted.
+        PCtl(Of ComboBox)(oBrowse, "cmbJBillType").SelectedValue = 1301
+        flgBill.Select(1, 1)
+        PAnswer(Sub() PCtl(Of Button)(oBrowse, "btnDelBill").PerformClick(), DialogResult.Yes)
+        Assert.Equal({0, 1}, {PLocal("TStockIOBill", " where JBillType=1201").Rows.Count, PLocal("TOrderBill", "").Rows.Count})
         oBrowse.Close()
     End Sub
 
