@@ -189,6 +189,16 @@ Public Class OnlineTests
         Dim oGoods As DataRow = ScreenTests.PPick(30600, "苏打", 1, False)
         Assert.Equal({"F002", "2"}, {CStr(oGoods("JGoodsCode")), CStr(oGoods.Table.Rows.Count)})
         Assert.Equal(CDec(oGoods("JPointSalePrice")), CDec(oGoods("JSupClientPrice")))
+        ' Goods are found by part of their code too: F001 and F002, each with two units.
+        Dim iRows As Integer = 0
+        PAnswer(Sub() Call New ChooseForm With {.iFunctionID = 30600}.ShowDialog(), , Sub(f)
+                                                                                   If Not TypeOf f Is ChooseForm Then Return
+                                                                                   PCtl(Of TextBox)(f, "txtCode").Text = "F00"
+                                                                                   PCtl(Of Button)(f, "btnSeek").PerformClick()
+                                                                                   iRows = PCtl(Of C1.Win.C1FlexGrid.C1FlexGrid)(f, "flgInfo").Rows.Count
+                                                                                   PCtl(Of Button)(f, "btnExit").PerformClick()
+                                                                               End Sub)
+        Assert.Equal(5, iRows)
     End Sub
 
     <Fact>
@@ -217,6 +227,10 @@ Public Class OnlineTests
         PCtl(Of TabControl)(oBill, "tbcBill").SelectedIndex = 2
         Assert.Equal({"找不到该货品!"}, PAnswer(Sub() PCtl(Of Button)(oBill, "btnScan").PerformClick()))
         PCtl(Of Button)(oBill, "btnSelAll").PerformClick()
+        ' With the server out of reach the price history says so.
+        Dim oViewer As New PriceHistViewer
+        Assert.Equal({"查找数据失败，请检查连接！"}, PAnswer(Sub() oViewer.Show()))
+        oViewer.Close()
         ClientData.Instance.PChangeServerIP(SystemPara.sIP, SystemPara.sHttpPort)
         PCtl(Of TabControl)(oBill, "tbcBill").SelectedIndex = 3
         Assert.Equal({"原单据号已被使用，系统自动配置一新单据号给该单据！", "保存成功!"}, PAnswer(Sub() PCtl(Of Button)(oBill, "btnSave").PerformClick()))
@@ -236,6 +250,16 @@ Public Class OnlineTests
         PCtl(Of TextBox)(oBrowse, "txtJBillCode").Text = (iNum + 1).ToString("000000")
         PCtl(Of Button)(oBrowse, "btnSeek").PerformClick()
         Assert.Equal({2, CInt(oSecond.Rows(0)("JID"))}, {flgBill.Rows.Count, CInt(flgBill(1, "JID"))})
+        ' With the server out of reach a search says so, and the list, the tab and the criteria stay.
+        Dim tbc As TabControl = PCtl(Of TabControl)(oBrowse, "tbcBillBrowse")
+        tbc.SelectedIndex = 0
+        PCtl(Of TextBox)(oBrowse, "txtJBillCode").Text = "X"
+        ClientData.Instance.PChangeServerIP(SystemPara.sIP, "1")
+        Assert.Equal({"查找数据失败，请检查连接！"}, PAnswer(Sub() PCtl(Of Button)(oBrowse, "btnSeek").PerformClick()))
+        ClientData.Instance.PChangeServerIP(SystemPara.sIP, SystemPara.sHttpPort)
+        Assert.Equal({"X", "0", "2"}, {PCtl(Of TextBox)(oBrowse, "txtJBillCode").Text, CStr(tbc.SelectedIndex), CStr(flgBill.Rows.Count)})
+        PCtl(Of TextBox)(oBrowse, "txtJBillCode").Text = ""
+        tbc.SelectedIndex = 1
         flgBill.Select(1, 1)
         Dim lTexts As List(Of String) = PAnswer(Sub() ScreenTests.PDouble(flgBill), , Sub(f)
                                                                                     If Not TypeOf f Is PurchSaleBill Then Return
@@ -251,6 +275,15 @@ Public Class OnlineTests
         Dim oLines As DataTable = PServer("TStockIOGrid", " where JBillID=" & oSecond.Rows(0)("JID"))
         Assert.Equal({1, 4}, {oLines.Rows.Count, CInt(oLines.Rows(0)("JGridQty"))})
         ClientData.Instance.PRunCmd("UPDATE TEmployee SET JDeptID=1 WHERE JID=" & oSecond.Rows(0)("JHandleID"))
+        ' A retail bill has no client, so its ticket gets no client name rather than the last one.
+        Assert.Contains("保存成功!", ScreenTests.PNewBill(1205, 0, 1, "S001", "1"))
+        PCtl(Of ComboBox)(oBrowse, "cmbJBillType").SelectedValue = 1205
+        tbc.SelectedIndex = 0
+        PCtl(Of Button)(oBrowse, "btnSeek").PerformClick()
+        flgBill.Select(1, 1)
+        SystemPara.sJSupClient = "张记便利店"
+        Assert.All(PAnswer(Sub() PCtl(Of Button)(oBrowse, "btnPrint").PerformClick()), Sub(sMsg) Assert.DoesNotContain("Exception", sMsg))
+        Assert.Equal("", SystemPara.sJSupClient)
         oBrowse.Close()
         ' Lines read back unchanged go out unchanged, and stay so here.
         oLines.AcceptChanges()

@@ -73,6 +73,19 @@ Public Class ScreenTests
         Dim oForm As New ChooseForm With {.iFunctionID = 2000}
         PAnswer(Sub() oForm.ShowDialog(), , Sub(f) If TypeOf f Is ChooseForm Then PCtl(Of Button)(f, "btnExit").PerformClick())
         Assert.Null(oForm.objSelectRow)
+        ' No department of a type above 0, or only one other than the current department: the
+        ' branch list is empty, when shown and when searched.
+        For Each sSql As String In {"update TDepartment set JDeptType=0", "insert into TDepartment values (2, '002', '北区', 0, 0, 1, 2)"}
+            AccessOperateBasic.Instance.PRunCmd(sSql) : SystemPara.iDeptType = 0
+            Dim iRows As Integer = -1
+            PAnswer(Sub() Call New ChooseForm With {.iFunctionID = 3000}.ShowDialog(), , Sub(f)
+                                                                                      If Not TypeOf f Is ChooseForm Then Return
+                                                                                      PCtl(Of Button)(f, "btnSeek").PerformClick()
+                                                                                      iRows = PCtl(Of C1FlexGrid)(f, "flgInfo").Rows.Count
+                                                                                      PCtl(Of Button)(f, "btnExit").PerformClick()
+                                                                                  End Sub)
+            Assert.Equal(1, iRows)
+        Next
     End Sub
 
     ''' <summary>Opens a bill as MDIForm does.</summary>
@@ -177,6 +190,21 @@ Public Class ScreenTests
         Assert.Equal({1, 0}, {iShown, If(flgGrid.IsCurrentCellInEditMode, 1, 0)})
         Assert.Equal({5D, 265.5D}, {CDec(flgGrid(1, "JGridQty")), CDec(flgGrid(1, "JGridAmt"))})
         Assert.Equal("5.00件", flgGrid(1, "JMultiUnitText"))
+        ' Function 1207 shows the same colours and sizes; a pack unit of rate 2.5 turns 2 into 5.
+        AccessOperateBasic.Instance.PRunCmd("insert into TMultiUnit (JID, JGoodsID, JUnit, JTransRate, JDefaultUnit) values (9, 1, '包', 2.5, 0)")
+        Dim dTotals As New List(Of Decimal)
+        For Each iFunc As Integer In {1207, 1201}
+            Dim oAux As New AuxAttGridForm With {.iFunctionID = iFunc, .oCurGoodsRow = oBill.objGridDS.Tables(0).Rows(0), .oAuxAttRecordDataSet = oBill.ProdCodeDS}
+            PAnswer(Sub() oAux.ShowDialog(), , Sub(f)
+                                                   If Not TypeOf f Is AuxAttGridForm Then Return
+                                                   Dim g = PCtl(Of C1FlexGrid)(f, "flgAuxAttGrid")
+                                                   If iFunc = 1201 Then PCtl(Of ComboBox)(f, "cmbMultiUnlt").SelectedIndex = 1 : PEdit(g, 1, "JAuxQty_11", "2")
+                                                   dTotals.Add(CDec(g(g.Rows.Count - 1, "JAuxQty")))
+                                                   f.Close()
+                                               End Sub)
+        Next
+        Assert.Equal({5D, 8D}, dTotals)
+        AccessOperateBasic.Instance.PRunCmd("delete from TMultiUnit where JID=9")
         Assert.Equal(2, oBill.ProdCodeDS.Tables(0).Rows.Count)
         ' Code F002 has two units, so the goods tab lists both; a double-click adds one, and the
         ' unit button of the line chooses the other.
@@ -190,15 +218,19 @@ Public Class ScreenTests
         Assert.Equal({"袋", 11.5D}, {flgGrid(2, "JUnit"), CDec(flgGrid(2, "JGridPrice"))})
         Assert.True(PEdit(flgGrid, 2, "JGridQty", "4"))
         Assert.Equal(46D, CDec(flgGrid(2, "JGridAmt")))
-        ' The price is locked until PassWordFrom accepts a user allowed to change prices.
+        ' The price is locked until PassWordFrom accepts a user allowed to change prices; a
+        ' password with an accented letter is refused like any wrong one.
         Assert.False(flgGrid.Cols("JGridPrice").AllowEditing)
-        For Each sPass As String In {"999", "123"}
+        For Each sPass As String In {"999", "café", "123"}
             Dim lMsg = PAnswer(Sub() PCtl(Of Button)(oBill, "btnChangePrice").PerformClick(), , Sub(f)
                                                                                                  If Not TypeOf f Is PassWordFrom Then Return
                                                                                                  PCtl(Of TextBox)(f, "txtJUserCode").Text = "001"
                                                                                                  PCtl(Of TextBox)(f, "txtJPassWord").Text = sPass
                                                                                                  PLater(f, Sub()
-                                                                                                               PCtl(Of Button)(f, "btnOK").PerformClick()
+                                                                                                               Try
+                                                                                                                   PCtl(Of Button)(f, "btnOK").PerformClick()
+                                                                                                               Catch ex As OverflowException ' no message then
+                                                                                                               End Try
                                                                                                                If f.Visible Then f.Close()
                                                                                                            End Sub)
                                                                                              End Sub)
@@ -233,6 +265,37 @@ Public Class ScreenTests
         Assert.Equal({"件", "包"}, {flgGrid(1, "JUnit"), flgGrid(2, "JUnit")})
         Assert.Equal({2D, 3D}, {CDec(flgGrid(1, "JGridQty")), CDec(flgGrid(2, "JGridQty"))})
         oBill.Close()
+        ' A saved line numbered 2 keeps a colour/size cell entered after reopening under that number.
+        oBill = POpenBill(1201)
+        PChoose(Sub() PCtl(Of Button)(oBill, "btnJSupClientID").PerformClick(), 1)
+        PChoose(Sub() PCtl(Of Button)(oBill, "btnJHandleID").PerformClick(), 1)
+        PCtl(Of TabControl)(oBill, "tbcBill").SelectedIndex = 1
+        PCtl(Of TextBox)(oBill, "txtJGoodsCode").Text = "T001"
+        PCtl(Of Button)(oBill, "btnAddGoods").PerformClick()
+        Dim lCells As New List(Of Decimal)
+        Dim PAux = Sub(sCell As String, sQty As String)
+                       PAnswer(Sub() PType(PCtl(Of C1FlexGrid)(oBill, "flgGrid"), 1, "JGridQty", "9"c), , Sub(f)
+                                                                                                         If Not TypeOf f Is AuxAttGridForm Then Return
+                                                                                                         Dim g = PCtl(Of C1FlexGrid)(f, "flgAuxAttGrid")
+                                                                                                         If sQty <> "" Then PEdit(g, 1, sCell, sQty) Else lCells.Add(CDec(If(IsDBNull(g(1, sCell)), 0, g(1, sCell))))
+                                                                                                         PCtl(Of Button)(f, "btnOK").PerformClick()
+                                                                                                     End Sub)
+                   End Sub
+        PAux("JAuxQty_11", "2")
+        PCtl(Of TabControl)(oBill, "tbcBill").SelectedIndex = 3
+        Assert.Equal({"保存成功!"}, PAnswer(Sub() PCtl(Of Button)(oBill, "btnSave").PerformClick()))
+        oBill.Close()
+        Dim iID As Integer = CInt(PLocal("TStockIOBill", " order by JID desc").Rows(0)("JID"))
+        AccessOperateBill.Instance.PRunCmdbyPosDB2("update TStockIOGrid set JOrderID=2 where JBillID=" & iID)
+        AccessOperateBill.Instance.PRunCmdbyPosDB2("update TStockIOGridAux set JGridOrderID=2 where JBillID=" & iID)
+        oBill = New PurchSaleBill With {.iFunctionID = 1201, .iOperationID = 35020, .iJBillID = iID}
+        oBill.Show()
+        PCtl(Of TabControl)(oBill, "tbcBill").SelectedIndex = 1
+        PAux("JAuxQty_12", "4")
+        PAux("JAuxQty_11", "")
+        PAux("JAuxQty_12", "")
+        Assert.Equal({2D, 4D}, lCells)
+        oBill.Close()
     End Sub
 
     ''' <summary>A click on the "..." button at the right edge of a cell.</summary>
@@ -248,6 +311,8 @@ Public Class ScreenTests
         PNewBill(1201, 2, 1, "S001", "2")
         PNewBill(1201, 3, 2, "S001", "3")
         PNewBill(1101, 2, 2, "S001", "1")
+        PNewBill(1205, 2, 1, "S001", "1")
+        PNewBill(1301, 2, 1, "S001", "1")
         Dim sCode As String = CStr(PLocal("TStockIOBill", " where JID=2").Rows(0)("JCustomBillCode"))
         Dim oBrowse As New BillBrowse
         oBrowse.Show()
@@ -256,6 +321,14 @@ Public Class ScreenTests
         PCtl(Of ComboBox)(oBrowse, "cmbJBillType").SelectedValue = 1201
         btnSeek.PerformClick()
         Assert.Equal({3, 1}, {flgBill.Rows.Count, tbc.SelectedIndex})
+        ' A client picked for sales does not filter the retail bills, which have no client box.
+        tbc.SelectedIndex = 0
+        PChoose(Sub() PCtl(Of Button)(oBrowse, "btnJSupClientID").PerformClick(), 3)
+        PCtl(Of ComboBox)(oBrowse, "cmbJBillType").SelectedValue = 1205
+        btnSeek.PerformClick()
+        Assert.Equal(2, flgBill.Rows.Count)
+        PCtl(Of ComboBox)(oBrowse, "cmbJBillType").SelectedValue = 1201
+        btnSeek.PerformClick()
         tbc.SelectedIndex = 0
         PChoose(Sub() PCtl(Of Button)(oBrowse, "btnJSupClientID").PerformClick(), 3)
         PChoose(Sub() PCtl(Of Button)(oBrowse, "btnJHandleID").PerformClick(), 2)
@@ -280,6 +353,11 @@ Public Class ScreenTests
         PCtl(Of DateTimePicker)(oBrowse, "dtpBegin").Value = Now
         PCtl(Of DateTimePicker)(oBrowse, "dtpEnd").Value = Now
         btnSeek.PerformClick()
+        ' A refused date range keeps the list, which the change below updates.
+        tbc.SelectedIndex = 0
+        PCtl(Of DateTimePicker)(oBrowse, "dtpBegin").Value = Now.AddDays(1)
+        Assert.Equal({"起始日期不能大于结束日期！"}, PAnswer(Sub() btnSeek.PerformClick()))
+        tbc.SelectedIndex = 1
         ' Open bill 2, change its quantity to 4 and save: the list shows the new amount.
         flgBill.Select(2, 1)
         Dim lMsg = PAnswer(Sub() PDouble(flgBill), , Sub(f)
@@ -299,6 +377,11 @@ Public Class ScreenTests
         PAnswer(Sub() PCtl(Of Button)(oBrowse, "btnDelBill").PerformClick(), DialogResult.Yes)
         Assert.Equal(2, flgBill.Rows.Count)
         Assert.Equal({0, 0}, {PLocal("TStockIOBill", " where JID=2").Rows.Count, PLocal("TStockIOGrid", " where JBillID=2").Rows.Count})
+        ' With an order type chosen after the search, the listed sales bill is still the one deleted.
+        PCtl(Of ComboBox)(oBrowse, "cmbJBillType").SelectedValue = 1301
+        flgBill.Select(1, 1)
+        PAnswer(Sub() PCtl(Of Button)(oBrowse, "btnDelBill").PerformClick(), DialogResult.Yes)
+        Assert.Equal({0, 1}, {PLocal("TStockIOBill", " where JBillType=1201").Rows.Count, PLocal("TOrderBill", "").Rows.Count})
         oBrowse.Close()
     End Sub
 
