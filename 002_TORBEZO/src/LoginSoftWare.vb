@@ -219,6 +219,8 @@ Public Class LoginSoftWare
         iTmpLength = CByte(Len(strCode))
 
         For i = 1 To iTmpLength
+            ' A character outside the rule's codes 0-167 is kept as typed, as PassWordFrom keeps it.
+            If Asc(Mid(strCode, i, 1)) < 0 Or Asc(Mid(strCode, i, 1)) > 167 Then strTmp = strTmp & Mid(strCode, i, 1) : Continue For
             iTmp = CByte(Asc(Mid(strCode, i, 1)))
             iTmp = CByte(PGetIntFromInt(iTmp, 3))
 

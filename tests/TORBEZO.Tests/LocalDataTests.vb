@@ -67,6 +67,8 @@ Public Class LocalDataTests
         Dim lTexts As List(Of String) = PAnswer(Sub() oForm.ShowDialog(), DialogResult.OK,
             Sub(f) PSteps(f, PLogin(f, "", ""), PLogin(f, "001", "456"), PLogin(f, "005", "123"), PLogin(f, "001", "123")))
         Assert.Equal({PMsg(55022), PMsg(55023), PMsg(55023)}, lTexts)
+        ' A password with a letter outside the rule's codes is only a wrong one.
+        Assert.NotEqual(oForm.oLoginSoftWare.PSetPassNumber("123"), oForm.oLoginSoftWare.PSetPassNumber("café"))
         Assert.True(oForm.bPass)
         Assert.Equal(1, SystemPara.iInputID)
         Assert.Equal(1, SystemPara.iUserGroup)
