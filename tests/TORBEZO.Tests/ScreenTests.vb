@@ -265,6 +265,7 @@ Public Class ScreenTests
         Assert.Equal({"件", "包"}, {flgGrid(1, "JUnit"), flgGrid(2, "JUnit")})
         Assert.Equal({2D, 3D}, {CDec(flgGrid(1, "JGridQty")), CDec(flgGrid(2, "JGridQty"))})
         oBill.Close()
+        AccessOperateBasic.Instance.PRunCmd("delete from TMultiUnit where JID=3")
         ' A saved line numbered 2 keeps a colour/size cell entered after reopening under that number.
         oBill = POpenBill(1201)
         PChoose(Sub() PCtl(Of Button)(oBill, "btnJSupClientID").PerformClick(), 1)
