@@ -294,7 +294,7 @@ Public Class AccessOperateBill
         Dim OutCon As String
 
         Try
-            InCon = "Data Source=" & Path.GetDirectoryName(New Uri(Assembly.GetExecutingAssembly().GetName(False).CodeBase).LocalPath) & "\" & sDB
+            InCon = "Data Source=" & ClientData.PGetPath() & "\" & sDB
 
             OutCon = InCon & ";Case Sensitive=true"
 
@@ -308,7 +308,7 @@ Public Class AccessOperateBill
     Public Function PTextMobileDB(ByVal sDBname As String, ByVal sTbName As String) As DataSet
         Dim objDataSet As New DataSet
         Dim objDataAdapter As SqlCeDataAdapter
-        Dim sCon As String = Path.GetDirectoryName(New Uri(Assembly.GetExecutingAssembly().GetName(False).CodeBase).LocalPath)
+        Dim sCon As String = ClientData.PGetPath()
         objDataAdapter = New SqlCeDataAdapter("select * from " & sTbName, "Data Source=" & sCon & "\" & sDBname)
         objDataAdapter.Fill(objDataSet)
         Return objDataSet
