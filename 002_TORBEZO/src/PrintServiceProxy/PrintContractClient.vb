@@ -3,11 +3,11 @@ Option Explicit On
 Imports System
 Imports System.ServiceModel
 Imports System.ServiceModel.Channels
-Imports TORBEZO.PrintServicePoxy
+Imports TORBEZO.PrintServiceProxy
 Imports TORBEZO.ServiceProxy
 
 
-Namespace PrintServicePoxy
+Namespace PrintServiceProxy
     ''' <summary>
     ''' Carries a fault's text as a plain string instead of a typed fault detail.
     ''' </summary>
