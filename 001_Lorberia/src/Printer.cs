@@ -193,9 +193,9 @@ namespace Lorberia
 		/// <returns></returns>
 		public bool SetGrayLevel(uint uLevel)
 		{
-			int tmp = 0;
+			int status = 0;
 			return this.m_handle != -1 &&
-				Printer.DeviceIoControl(this.m_handle, (uint)Command.SETSPEED, "", uLevel, IntPtr.Zero, 0, out tmp, IntPtr.Zero);
+				Printer.DeviceIoControl(this.m_handle, (uint)Command.SETSPEED, "", uLevel, IntPtr.Zero, 0, out status, IntPtr.Zero);
 		}
 		
 		/// <summary>
@@ -205,13 +205,13 @@ namespace Lorberia
 		/// <returns></returns>
 		public bool Step(uint uStep)
 		{
-			int tmp = 0;
+			int status = 0;
 			if (this.m_handle != -1)
 			{
 				// The DeviceIoControl result is ignored; success depends only on the status code
-				// written to tmp, where 1 means success.
-				Printer.DeviceIoControl(this.m_handle, (uint)Command.STEP, "", uStep, IntPtr.Zero, 0x0, out tmp, IntPtr.Zero);
-				return this.GetError(tmp);
+				// written to status, where 1 means success.
+				Printer.DeviceIoControl(this.m_handle, (uint)Command.STEP, "", uStep, IntPtr.Zero, 0x0, out status, IntPtr.Zero);
+				return this.GetError(status);
 			}
 			else
 			{
@@ -226,9 +226,9 @@ namespace Lorberia
 		/// <returns></returns>
 		public bool SetSpace(uint uSpace)
 		{
-			int tmp = 0;
+			int status = 0;
 			return this.m_handle != -1 &&
-				Printer.DeviceIoControl(this.m_handle, (uint)Command.SETSPACE, "", uSpace, IntPtr.Zero, 0x0, out tmp, IntPtr.Zero);
+				Printer.DeviceIoControl(this.m_handle, (uint)Command.SETSPACE, "", uSpace, IntPtr.Zero, 0x0, out status, IntPtr.Zero);
 		}
 		
 		/// <summary>
@@ -237,11 +237,11 @@ namespace Lorberia
 		/// <returns></returns>
 		public bool ToNextPage()
 		{
-			int tmp = 0;
+			int status = 0;
 			if (this.m_handle != -1)
 			{
-				Printer.DeviceIoControl(this.m_handle, (uint)Command.GOTONEXTMARK, "", 0x0, IntPtr.Zero, 0x0, out tmp, IntPtr.Zero);
-				return this.GetError(tmp);
+				Printer.DeviceIoControl(this.m_handle, (uint)Command.GOTONEXTMARK, "", 0x0, IntPtr.Zero, 0x0, out status, IntPtr.Zero);
+				return this.GetError(status);
 			}
 			return false;
 		}
@@ -252,11 +252,11 @@ namespace Lorberia
 		/// <returns></returns>
 		public bool ReturnToNextLine()
 		{
-			int tmp = 0;
+			int status = 0;
 			if (this.m_handle != -1)
 			{
-				Printer.DeviceIoControl(this.m_handle, (uint)Command.WRITEANDRETURN, "", 0x0, IntPtr.Zero, 0x0, out tmp, IntPtr.Zero);
-				return this.GetError(tmp);
+				Printer.DeviceIoControl(this.m_handle, (uint)Command.WRITEANDRETURN, "", 0x0, IntPtr.Zero, 0x0, out status, IntPtr.Zero);
+				return this.GetError(status);
 			}
 			else
 			{
@@ -272,13 +272,13 @@ namespace Lorberia
 		/// <returns></returns>
 		public bool WriteString(string str, uint uFontHeight)
 		{
-			int tmp = 0;
+			int status = 0;
 			if (this.m_handle != -1)
 			{
 				// The font height travels in the output-length argument and the character count in
 				// the input-size argument; the driver reads them from these positions.
-				Printer.DeviceIoControl(this.m_handle, (uint)Command.WRITESTRING, str, (uint)str.Length, IntPtr.Zero, uFontHeight, out tmp, IntPtr.Zero);
-				return this.GetError(tmp);
+				Printer.DeviceIoControl(this.m_handle, (uint)Command.WRITESTRING, str, (uint)str.Length, IntPtr.Zero, uFontHeight, out status, IntPtr.Zero);
+				return this.GetError(status);
 			}
 			else
 			{
@@ -310,17 +310,17 @@ namespace Lorberia
 				int p = Marshal.ReadInt32(ptr, i * 4);
 				Marshal.WriteInt16(ptr, i * 2, (short)(((p >> 8) & 0xF800) | ((p >> 5) & 0x7E0) | ((p >> 3) & 0x1F)));
 			}
-			int tmp=0;
+			int status = 0;
 
 			if (this.m_handle != -1)
 			{
 				// The input length is taken as 384 times the height, while a 384-pixel
 				// Format16bppRgb565 row occupies two bytes per pixel, so this count is half the
 				// locked byte size unless the stride differs.
-				Printer.DeviceIoControl(this.m_handle, (uint)Command.PRINTIMAGE, ptr,(uint)(384 * src.Height), IntPtr.Zero, 0x0, out tmp, IntPtr.Zero);
+				Printer.DeviceIoControl(this.m_handle, (uint)Command.PRINTIMAGE, ptr,(uint)(384 * src.Height), IntPtr.Zero, 0x0, out status, IntPtr.Zero);
 				src.UnlockBits(bmpData);
 				src.Dispose();
-				return this.GetError(tmp);
+				return this.GetError(status);
 			}
 			else
 			{

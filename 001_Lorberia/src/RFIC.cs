@@ -282,7 +282,7 @@ namespace Lorberia
                 block.blocks = new byte[256];
                 block.key = new byte[6];
                 // 14 * 16 * 16 = 3584 bytes, the same as the SizeConst of subject.
-                block.subject = new byte[(uint)14 * 16 * 16];
+                block.subject = new byte[14 * 16 * 16];
                 block.keymode = keyMode;
                 // A key of the wrong length throws an exception instead of returning false, unlike
                 // the block-count check below.
@@ -302,7 +302,7 @@ namespace Lorberia
                 bufBlocks.CopyTo(block.blocks, 0);
                 // The count is cast to a byte, so a count of 256 or more wraps (300 becomes 44).
                 block.nCountBlock = (byte)nInCountBlocks;
-                if (DeviceIoControl((int)m_handle, (uint)Command.READMULTIBLOCKS,
+                if (DeviceIoControl(m_handle, (uint)Command.READMULTIBLOCKS,
                     ref block, sizeof(byte), bufSubject, (uint)nOutlength, out nReadLen, IntPtr.Zero))
                 {
                     m_strError = "成功";
@@ -312,7 +312,7 @@ namespace Lorberia
                 {
                     // On failure the driver reports its status code through the returned length,
                     // which GetError maps to a message.
-                    GetError((int)nReadLen);
+                    GetError(nReadLen);
                 }
             }
             else
@@ -341,7 +341,7 @@ namespace Lorberia
                 RCDATAMULTIBLOCKS block = new RCDATAMULTIBLOCKS();
                 block.blocks = new byte[256];
                 block.key = new byte[6];
-                block.subject = new byte[(uint)14 * 16 * 16];
+                block.subject = new byte[14 * 16 * 16];
                 block.keymode = keyMode;
                 if (key.Length != 6)
                     throw new Exception("密码必须是6位");
@@ -364,7 +364,7 @@ namespace Lorberia
                 }
                 bufBlocks.CopyTo(block.blocks, 0);
                 block.nCountBlock = (byte)nInCountBlocks;
-                if (DeviceIoControl((int)m_handle, (uint)Command.WRITEMULTIBLOCKS,
+                if (DeviceIoControl(m_handle, (uint)Command.WRITEMULTIBLOCKS,
                     ref block, sizeof(byte), m_buf, 1024, out nWrittenLen, IntPtr.Zero))
                 {
                     m_strError = "成功";
@@ -393,7 +393,7 @@ namespace Lorberia
             if (m_IsOpen)
             {
                 int nlen = 0;
-                if (DeviceIoControl((int)m_handle, (uint)Command.SEARCH,
+                if (DeviceIoControl(m_handle, (uint)Command.SEARCH,
                     ref m_rcdata, 0, m_buf, 1024, out nlen, IntPtr.Zero))
                 {
                     // Only the first four bytes form the card number, two hex digits each, so the
@@ -429,7 +429,7 @@ namespace Lorberia
             if (m_IsOpen)
             {
                 nlen = 0;
-                if (DeviceIoControl((int)m_handle, (uint)Command.SEARCH,
+                if (DeviceIoControl(m_handle, (uint)Command.SEARCH,
                     ref m_rcdata, 0, m_buf, 1024, out nlen, IntPtr.Zero))
                 {
                     // At most nOutLen bytes are copied, but nlen still reports the full count
@@ -446,7 +446,7 @@ namespace Lorberia
                 }
                 else
                 {
-                    GetError((int)nlen);
+                    GetError(nlen);
                 }
             }
             else
@@ -484,7 +484,7 @@ namespace Lorberia
                 }
                 m_rcdata.unlMoney = uMoney;
                 //IO控制码， 输入参数， 输入参数的大小，输出缓冲区， 输入缓冲区的大小
-                if (DeviceIoControl((int)m_handle, (uint)Command.INITWALLET,
+                if (DeviceIoControl(m_handle, (uint)Command.INITWALLET,
                     ref m_rcdata, sizeof(byte), m_buf, 1024, out nLen, IntPtr.Zero))
                 {
                     m_strError = "成功";
@@ -525,7 +525,7 @@ namespace Lorberia
                 }
                 m_rcdata.unlMoney = uMoney;
                 //IO控制码， 输入参数， 输入参数的大小，输出缓冲区， 输入缓冲区的大小
-                if (DeviceIoControl((int)m_handle, (uint)Command.INCREASE,
+                if (DeviceIoControl(m_handle, (uint)Command.INCREASE,
                     ref m_rcdata, sizeof(byte), m_buf, 1024, out nLen, IntPtr.Zero))
                 {
                     m_strError = "成功";
@@ -568,7 +568,7 @@ namespace Lorberia
                 }
                 m_rcdata.unlMoney = uMoney;
                 //IO控制码， 输入参数， 输入参数的大小，输出缓冲区， 输入缓冲区的大小
-                if (DeviceIoControl((int)m_handle, (uint)Command.DECREASE,
+                if (DeviceIoControl(m_handle, (uint)Command.DECREASE,
                     ref m_rcdata, sizeof(byte), m_buf, 1024, out nLen, IntPtr.Zero))
                 {
                     m_strError = "成功";
@@ -613,7 +613,7 @@ namespace Lorberia
                 // the purse value between them.
                 m_rcdata.newblock = DesBlock;
                 //IO控制码， 输入参数， 输入参数的大小，输出缓冲区， 输入缓冲区的大小
-                if (DeviceIoControl((int)m_handle, (uint)Command.BACKUPWALLET,
+                if (DeviceIoControl(m_handle, (uint)Command.BACKUPWALLET,
                     ref m_rcdata, sizeof(byte), m_buf, 1024, out nLen, IntPtr.Zero))
                 {
                     m_strError = "成功";
@@ -658,12 +658,12 @@ namespace Lorberia
                 // uMoney is already 0 here, so a read request always sends a zero amount.
                 m_rcdata.unlMoney = uMoney;
                 //IO控制码， 输入参数， 输入参数的大小，输出缓冲区， 输入缓冲区的大小
-                if (DeviceIoControl((int)m_handle, (uint)Command.READWALLET,
+                if (DeviceIoControl(m_handle, (uint)Command.READWALLET,
                     ref m_rcdata, sizeof(byte), m_buf, 1024, out nLen, IntPtr.Zero))
                 {
                     // The balance is assembled little-endian from the first four output bytes:
                     // 0x10,0x27,0x00,0x00 gives 0x2710 = 10000.
-                    uMoney = (uint)m_buf[0] + (uint)m_buf[1] * 256 + (uint)m_buf[2] * (uint)256 * 256 + (uint)m_buf[3] * (uint)256 * 256 * 256;
+                    uMoney = (uint)m_buf[0] + (uint)m_buf[1] * 256 + (uint)m_buf[2] * 256 * 256 + (uint)m_buf[3] * 256 * 256 * 256;
                     m_strError = "成功";
                     return true;
                 }
@@ -704,7 +704,7 @@ namespace Lorberia
                 }
                 m_rcdata.block = Block;
                 //IO控制码， 输入参数， 输入参数的大小，输出缓冲区， 输入缓冲区的大小
-                if (DeviceIoControl((int)m_handle, (uint)Command.READBLOCK,
+                if (DeviceIoControl(m_handle, (uint)Command.READBLOCK,
                     ref m_rcdata, sizeof(byte), bufSubject, (uint)nOutlength, out nLen, IntPtr.Zero))
                 {
                     m_strError = "成功";
@@ -753,7 +753,7 @@ namespace Lorberia
                     m_rcdata.subject[i] = bufSubject[i];
                 }
                 //IO控制码， 输入参数， 输入参数的大小，输出缓冲区， 输入缓冲区的大小
-                if (DeviceIoControl((int)m_handle, (uint)Command.WRITEBLOCK,
+                if (DeviceIoControl(m_handle, (uint)Command.WRITEBLOCK,
                     ref m_rcdata, sizeof(byte), m_buf, 1024, out nLen, IntPtr.Zero))
                 {
                     m_strError = "成功";
@@ -797,7 +797,7 @@ namespace Lorberia
                 }
                 m_rcdata.sector = Sector;
                 //IO控制码， 输入参数， 输入参数的大小，输出缓冲区， 输入缓冲区的大小
-                if (DeviceIoControl((int)m_handle, (uint)Command.READSECTOR,
+                if (DeviceIoControl(m_handle, (uint)Command.READSECTOR,
                     ref m_rcdata, sizeof(byte), bufSubject, (uint)nOutlength, out nReadLen, IntPtr.Zero))
                 {
                     m_strError = "成功";
@@ -846,7 +846,7 @@ namespace Lorberia
                 byte[] subject = new byte[256];
                 uint length = (uint)subject.Length;
                 //IO控制码， 输入参数， 输入参数的大小，输出缓冲区， 输入缓冲区的大小
-                if (DeviceIoControl((int)m_handle, (uint)Command.READSECTOR,
+                if (DeviceIoControl(m_handle, (uint)Command.READSECTOR,
                     ref m_rcdata, sizeof(byte), subject, length, out nReadLen, IntPtr.Zero))
                 {
                     m_strError = "成功";
@@ -914,7 +914,7 @@ namespace Lorberia
                 }
                 rcdata.subject = Encoding.Unicode.GetBytes(subject);
                 //IO控制码， 输入参数， 输入参数的大小，输出缓冲区， 输入缓冲区的大小
-                if (DeviceIoControl((int)m_handle, (uint)Command.WRITESECTOR,
+                if (DeviceIoControl(m_handle, (uint)Command.WRITESECTOR,
                     ref rcdata, sizeof(byte), m_buf, 1024, out nWrittenLen, IntPtr.Zero))
                 {
                     m_strError = "成功";
@@ -978,7 +978,7 @@ namespace Lorberia
                     }
                 }
                 //IO控制码， 输入参数， 输入参数的大小，输出缓冲区， 输入缓冲区的大小
-                if (DeviceIoControl((int)m_handle, (uint)Command.WRITESECTOR,
+                if (DeviceIoControl(m_handle, (uint)Command.WRITESECTOR,
                     ref rcdata, sizeof(byte), m_buf, 1024, out nWrittenLen, IntPtr.Zero))
                 {
                     m_strError = "成功";
@@ -1035,7 +1035,7 @@ namespace Lorberia
                 keyB.CopyTo(rcdata.keyB, 0);
                 Control.CopyTo(rcdata.control, 0);
                 rcdata.sector = Sector;
-                if (DeviceIoControl((int)m_handle, (uint)Command.WRITEKEY,
+                if (DeviceIoControl(m_handle, (uint)Command.WRITEKEY,
                         ref rcdata, sizeof(byte), m_buf, 1024, out nWrittenLen, IntPtr.Zero))
                 {
                     m_strError = "成功";

@@ -7,7 +7,7 @@ namespace Lorberia
 	public class RFID
 	{
 		public delegate void eventhandle(object sender, EventArgs e);
-		private event eventhandle m_eventarg;
+		private event eventhandle m_dataReceive;
 		private bool	m_IsOpen;
 
 
@@ -15,11 +15,11 @@ namespace Lorberia
 		{
 			add
 			{
-				this.m_eventarg += value;
+				this.m_dataReceive += value;
 			}
 			remove
 			{
-				this.m_eventarg -= value;
+				this.m_dataReceive -= value;
 			}
 		}
 
@@ -145,10 +145,10 @@ namespace Lorberia
 					// "0000066051    001,00515". The decimal total is at least ten digits, so the
 					// string is always at least 23 characters long.
 					m_strRead = string.Format("{0:D10}    {1:D3},{2:D5}",buff[2]*0x10000+buff[3]*0x100+buff[4],buff[2],buff[3]*0x100+buff[4]);
-					if (m_eventarg != null)
+					if (m_dataReceive != null)
 					{
 						// Raised on the background thread with null sender and args.
-						m_eventarg(null, null);
+						m_dataReceive(null, null);
 					}
 				}
 			}

@@ -22,7 +22,7 @@ namespace Lorberia
 			ERCLOSESERIALERROR = 0X06,  //关闭串口COM3失败
 		}
 		public delegate void eventhandle(object sender, EventArgs e);
-		private event eventhandle m_eventarg;
+		private event eventhandle m_dataReceive;
 		private bool	m_IsOpen;
 		private SerialPort m_port = new SerialPort();   
 		private int m_handle = -1;
@@ -32,11 +32,11 @@ namespace Lorberia
 		{
 			add
 			{
-				this.m_eventarg += value;
+				this.m_dataReceive += value;
 			}
 			remove
 			{
-				this.m_eventarg -= value;
+				this.m_dataReceive -= value;
 			}
 		}
 
@@ -199,9 +199,9 @@ namespace Lorberia
 			// Runs on the serial port's worker thread; subscribers to DataReceive are called on
 			// that thread and receive null sender and args.
 			m_readData = this.m_port.ReadExisting();
-			if (this.m_eventarg != null)
+			if (this.m_dataReceive != null)
 			{
-				this.m_eventarg(null, null);
+				this.m_dataReceive(null, null);
 			}
 		}
 
@@ -217,13 +217,13 @@ namespace Lorberia
 
 		public bool Close()
 		{
-			bool tmp = false;
+			bool bClosed = false;
 			// The handle is closed before the port; if the port was already closed, false is
 			// returned even though the handle was closed, and m_IsOpen stays true.
 			if (this.m_IsOpen && this.m_handle != -1)
 			{
-				tmp = Scanning.CloseHandle(this.m_handle);
-				if (tmp == false)
+				bClosed = Scanning.CloseHandle(this.m_handle);
+				if (bClosed == false)
 				{
 					this.GetError(ERROR.ERCLOSESCAERROR);
 				}
