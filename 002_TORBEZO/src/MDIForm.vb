@@ -403,14 +403,13 @@ Public Class MDIForm
         End Try
     End Sub
     Private Sub PUpdateInfoRead(ByVal oDSTrack As DataSet)
-        Dim nCount As Integer
         Dim oDS1 As DataSet = oDSTrack.Copy
         oDS1.Tables(0).Columns.Remove("JUserName")
         Try
             For Each oDR As DataRow In oDS1.Tables(0).Rows
                 oDR("JReadID") = 1
             Next
-            nCount = oClientData.PUpdate(oDS1)
+            oClientData.PUpdate(oDS1)
         Catch ex As Exception
 
         End Try
@@ -631,12 +630,12 @@ Public Class MDIForm
             MsgShow.PShow(55040)
         Catch ex As Exception
             ClientData.PWriteError(ex.ToString)
-            MsgBox(ex.Message.ToString)
+            MsgBox(ex.Message)
         End Try
 
     End Sub
     Private Sub PGetOrderBill(ByRef oDSBill As DataSet, ByRef oDSGrid As DataSet, ByRef oDSGridAux As DataSet, ByRef sCondtion As String)
-        Dim sTable As String = "TOrderBill", sTableGrid As String = "TOrderGrid"
+        Dim sTable As String = "TOrderBill"
         ' The condition starts as " where 1=2 " so it selects nothing until a checked box appends
         ' " or JBillType=...". With both order boxes checked it reads " where 1=2  or
         ' JBillType=1301 or JBillType=1302". It is returned ByRef and reused by the deletes after
@@ -653,7 +652,7 @@ Public Class MDIForm
         oDSGridAux = oAccessOperateBill.PRunCmd("select tg.* FROM TOrderGridAux tg LEFT OUTER JOIN TOrderBill tb ON tb.JID=tg.JBillID " + sCondtion)
     End Sub
     Private Sub PGetSalesBill(ByRef oDSBill As DataSet, ByRef oDSGrid As DataSet, ByRef oDSGridAux As DataSet, ByRef sCondtion As String)
-        Dim sTable As String = "TStockIOBill", sTableGrid As String = "TStockIOGrid"
+        Dim sTable As String = "TStockIOBill"
         sCondtion = " where 1=2 "
         If chkPcCheck.Checked = True Then
             sCondtion += " or JBillType=1101"
@@ -718,7 +717,7 @@ Public Class MDIForm
                 bSuccess = True
             Catch ex As Exception
                 SystemLoic.PWriteErrorString(ex.ToString)
-                MsgBox(ex.Message.ToString, , "警告")
+                MsgBox(ex.Message, , "警告")
             End Try
             Return bSuccess
         Else
