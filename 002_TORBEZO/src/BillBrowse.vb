@@ -7,7 +7,6 @@ Public Class BillBrowse
 
     Dim objClientData As ClientData = ClientData.Instance()
     Dim objBillDS As DataSet
-    Dim objSystemLogic As New SystemLoic
     Dim iFunctionID As Integer       '功能编号，确定是销售单据或是采购单据
     Dim iBillFunctionID As Integer   '列表中单据的类型（最近一次查询时的功能编号）
     Dim oAccessOperateBasic As AccessOperateBasic = AccessOperateBasic.Instance()
@@ -196,12 +195,12 @@ Public Class BillBrowse
         Dim ds As DataSet
         Dim frmChoose As ChooseForm
         Dim objRow As DataRow
-        Dim sTxt As String
-        sTxt = Trim(Me.idxJHandleID.Text)
-        If Len(sTxt) > 0 Then
-            If sIndexString <> sTxt Then
+        Dim sEmpName As String
+        sEmpName = Trim(Me.idxJHandleID.Text)
+        If Len(sEmpName) > 0 Then
+            If sIndexString <> sEmpName Then
                 '重新过滤
-                Dim sSqlText As String = sTxt.Replace("'", "''")
+                Dim sSqlText As String = sEmpName.Replace("'", "''")
                 If SystemPara.bOnline Then
                     ds = objClientData.PSelectData("TEmployee", "*", " where (JEmpCode like '%" & sSqlText & "%' or JEmpName like '%" & sSqlText & "%') and JDeptID=" & SystemPara.iDeptID & "")
                 Else
@@ -363,10 +362,10 @@ Public Class BillBrowse
     ''' Joins every slot in order. A slot never assigned is Nothing and adds no text.
     ''' </summary>
     Private Function PGetCondition() As String
-        Dim i As String
+        Dim sPart As String
         Dim sResult As String = ""
-        For Each i In sCondition            '组合过滤条件
-            sResult += i
+        For Each sPart In sCondition            '组合过滤条件
+            sResult += sPart
         Next
         Return sResult
     End Function
