@@ -159,11 +159,11 @@ Public Class ChooseForm
                 PBindFlg(objUserDS)
             Case 3000
                 If objSelectDept Is Nothing Then
-                    Dim objTmpDS As DataSet = PGetSecondDeptByMoveBill(SystemPara.iDeptID)
+                    Dim objDeptDS As DataSet = PGetSecondDeptByMoveBill(SystemPara.iDeptID)
                     ' Clone copies only the schema, so the Merge then fills it with just the rows
                     ' matching the filter.
-                    objSelectDept = objTmpDS.Clone
-                    Dim objRows() As DataRow = objTmpDS.Tables(0).Select("JClassCode like '%" & PQuoteText(sJDept) & "%' or JClassName like '%" & PQuoteText(sJDept) & "%'")
+                    objSelectDept = objDeptDS.Clone
+                    Dim objRows() As DataRow = objDeptDS.Tables(0).Select("JClassCode like '%" & PQuoteText(sJDept) & "%' or JClassName like '%" & PQuoteText(sJDept) & "%'")
                     objSelectDept.Merge(objRows)
 
 
@@ -227,27 +227,27 @@ Public Class ChooseForm
     End Sub
 
     Private Sub btnSeek_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSeek.Click
-        Dim sString As String = PQuoteText(Trim(txtCode.Text))
+        Dim sSearchText As String = PQuoteText(Trim(txtCode.Text))
         Dim sCondition As String = ""
 
         ' Blank or all-space input leaves sCondition empty, so the search returns the whole
         ' unfiltered list. For 3000, Select("") returns every row.
-        If Len(sString) > 0 Then
+        If Len(sSearchText) > 0 Then
             Select Case iFunctionID
                 Case 30600
-                    sCondition = " where (JGoodsCode like '%" & sString & "%' or JGoodsName like '%" & sString & "%')"
+                    sCondition = " where (JGoodsCode like '%" & sSearchText & "%' or JGoodsName like '%" & sSearchText & "%')"
                 Case 30700, 30800
-                    sCondition = " where (JSupClientCode like '%" & sString & "%' or JSupClientName like '%" & sString & "%' or JPyCode='" & sString & "')"
+                    sCondition = " where (JSupClientCode like '%" & sSearchText & "%' or JSupClientName like '%" & sSearchText & "%' or JPyCode='" & sSearchText & "')"
                 Case 1000
-                    sCondition = " where (JUserCode like '%" & sString & "%' or JUserName like '%" & sString & "%')"
+                    sCondition = " where (JUserCode like '%" & sSearchText & "%' or JUserName like '%" & sSearchText & "%')"
                 Case 2000
-                    sCondition = " where (JEmpCode like '%" & sString & "%' or JEmpName like '%" & sString & "%')"
+                    sCondition = " where (JEmpCode like '%" & sSearchText & "%' or JEmpName like '%" & sSearchText & "%')"
                 Case 3000
                     ' There is no "where" here because for 3000 this string goes to
                     ' DataTable.Select as a filter expression, not into SQL.
-                    sCondition = " JClassCode like '%" & sString & "%' or JClassName like '%" & sString & "%'"
+                    sCondition = " JClassCode like '%" & sSearchText & "%' or JClassName like '%" & sSearchText & "%'"
                 Case 4000
-                    sCondition = " where (JClassCode like '%" & sString & "%' or JClassName like '%" & sString & "%') and JDeptID=" & SystemPara.iSelectDeptID & " and JID<>" & SystemPara.iStockID & " "
+                    sCondition = " where (JClassCode like '%" & sSearchText & "%' or JClassName like '%" & sSearchText & "%') and JDeptID=" & SystemPara.iSelectDeptID & " and JID<>" & SystemPara.iStockID & " "
             End Select
         End If
 
@@ -257,7 +257,7 @@ Public Class ChooseForm
                 Select Case iFunctionID
                     Case 30600
                         ' The condition is quoted a second time because it travels inside the
-                        ' quoted @sMoblieCondition literal. For input O'Neil, sString holds
+                        ' quoted @sMoblieCondition literal. For input O'Neil, sSearchText holds
                         ' O''Neil, and the text sent here holds O''''Neil, which the server reads
                         ' back as O''Neil inside the condition.
                         objGoodsDS = objClientData.PRunCmd("CCoreGoodsStockCost @NeedCost=0,@sStockID=" & SystemPara.iStockID & " ,@sMoblieCondition=' " & PQuoteText(sCondition) & "',@sSupClientPriceType='" & iPriceType.ToString & "'")
@@ -281,9 +281,9 @@ Public Class ChooseForm
                         objUserDS.Tables(0).TableName = "temployee"
                         PBindFlg(objUserDS)
                     Case 3000
-                        Dim objTmpDS As DataSet = PGetSecondDeptByMoveBill(SystemPara.iDeptID)
-                        objSelectDept = objTmpDS.Clone
-                        Dim objRows() As DataRow = objTmpDS.Tables(0).Select(sCondition)
+                        Dim objDeptDS As DataSet = PGetSecondDeptByMoveBill(SystemPara.iDeptID)
+                        objSelectDept = objDeptDS.Clone
+                        Dim objRows() As DataRow = objDeptDS.Tables(0).Select(sCondition)
                         objSelectDept.Merge(objRows)
 
                         objSelectDept.Tables(0).TableName = "TDepartment"
@@ -312,9 +312,9 @@ Public Class ChooseForm
                         objUserDS.Tables(0).TableName = "temployee"
                         PBindFlg(objUserDS)
                     Case 3000
-                        Dim objTmpDS As DataSet = PGetSecondDeptByMoveBill(SystemPara.iDeptID)
-                        objSelectDept = objTmpDS.Clone
-                        Dim objRows() As DataRow = objTmpDS.Tables(0).Select(sCondition)
+                        Dim objDeptDS As DataSet = PGetSecondDeptByMoveBill(SystemPara.iDeptID)
+                        objSelectDept = objDeptDS.Clone
+                        Dim objRows() As DataRow = objDeptDS.Tables(0).Select(sCondition)
                         objSelectDept.Merge(objRows)
 
                         objSelectDept.Tables(0).TableName = "TDepartment"
@@ -591,50 +591,50 @@ Public Class ChooseForm
     Protected Function PGetSecondDeptByMoveBill(ByVal iDeptID As Integer) As DataSet '获得二级部门
         Dim objDS As DataSet = Nothing
         Dim rows() As DataRow
-        Dim TempTable As DataSet = Nothing
-        Dim TempTable1() As DataRow
+        Dim objDeptDS As DataSet = Nothing
+        Dim objIndieRows() As DataRow
 
-        TempTable = If(SystemPara.bOnline, objClientData.PSelectData("TDepartment", "JID,JClassCode,JClassName,JParentID,JDeptType,JIndieDeptID ", " where JDeptType > 0"), _
+        objDeptDS = If(SystemPara.bOnline, objClientData.PSelectData("TDepartment", "JID,JClassCode,JClassName,JParentID,JDeptType,JIndieDeptID ", " where JDeptType > 0"), _
                        oAccessOperateBasic.PSelectData("TDepartment", "*", " where JDeptType > 0"))
-        If TempTable Is Nothing OrElse TempTable.Tables.Count = 0 Then
+        If objDeptDS Is Nothing OrElse objDeptDS.Tables.Count = 0 Then
             Return objDS
-        ElseIf TempTable.Tables(0).Rows.Count = 0 Then
-            Return TempTable
+        ElseIf objDeptDS.Tables(0).Rows.Count = 0 Then
+            Return objDeptDS
         End If
-        If SystemPara.iDeptType = 0 AndAlso TempTable.Tables(0).Select("JID=" & SystemPara.iDeptID).Length > 0 Then
+        If SystemPara.iDeptType = 0 AndAlso objDeptDS.Tables(0).Select("JID=" & SystemPara.iDeptID).Length > 0 Then
             ' The type of the current department is read once and cached in SystemPara; a non-zero
             ' value is never refreshed here.
-            SystemPara.iDeptType = TempTable.Tables(0).Select("JID=" & SystemPara.iDeptID)(0)("JDeptType")
+            SystemPara.iDeptType = objDeptDS.Tables(0).Select("JID=" & SystemPara.iDeptID)(0)("JDeptType")
         End If
 
-        If Not TempTable Is Nothing Then
-            objDS = TempTable.Clone
-            If TempTable.Tables(0).Rows.Count > 0 Then
+        If Not objDeptDS Is Nothing Then
+            objDS = objDeptDS.Clone
+            If objDeptDS.Tables(0).Rows.Count > 0 Then
 
                 Select Case SystemPara.iDeptType
                     Case 1
                         '传入的部门是个部类的话，则传入本身
-                        rows = TempTable.Tables(0).Select("JID=" & iDeptID)
+                        rows = objDeptDS.Tables(0).Select("JID=" & iDeptID)
                         If rows.Length > 0 Then
                             objDS.Merge(rows)
                             ' The walk reads from a copy, so merging into objDS never changes the
                             ' table being searched.
-                            PFindChileRows(TempTable.Copy, iDeptID, objDS)
+                            PFindChileRows(objDeptDS.Copy, iDeptID, objDS)
                         End If
                     Case 2
                         '传入的部门是个部类的话，则传入父本身
-                        rows = TempTable.Tables(0).Select("JID=" & iDeptID)
+                        rows = objDeptDS.Tables(0).Select("JID=" & iDeptID)
                         If rows.Length > 0 Then
                             ' A type-2 department lists from its JIndieDeptID department downward,
                             ' not from itself.
-                            TempTable1 = TempTable.Tables(0).Select("JID=" & CStr(rows(0)("JIndieDeptID")))
-                            If TempTable1.Length > 0 Then
-                                objDS.Merge(TempTable1)
-                                PFindChileRows(TempTable.Copy, TempTable1(0)("JID"), objDS)
+                            objIndieRows = objDeptDS.Tables(0).Select("JID=" & CStr(rows(0)("JIndieDeptID")))
+                            If objIndieRows.Length > 0 Then
+                                objDS.Merge(objIndieRows)
+                                PFindChileRows(objDeptDS.Copy, objIndieRows(0)("JID"), objDS)
                             End If
                         End If
                     Case Else
-                        rows = TempTable.Tables(0).Select("JID=" & iDeptID)
+                        rows = objDeptDS.Tables(0).Select("JID=" & iDeptID)
                         If rows.Length > 0 Then
                             objDS.Merge(rows)
                         End If
