@@ -89,13 +89,13 @@ Public Class InventBill
         If objFileDT.Rows.Count > 0 Then
             oSaveFileDialog.FileName = "数据采集_" & Date.Today.Year.ToString & Date.Today.Month.ToString & Date.Today.Day.ToString
             If oSaveFileDialog.ShowDialog = DialogResult.OK Then
-                Dim ss As String
+                Dim sFileName As String
 
                 Try
-                    ss = oSaveFileDialog.FileName
-                    If ss.EndsWith(".txt") = False Then ss = ss & ".txt"
-                    System.IO.File.Create(ss).Close()
-                    Using oWriter As New System.IO.StreamWriter(ss)
+                    sFileName = oSaveFileDialog.FileName
+                    If sFileName.EndsWith(".txt") = False Then sFileName = sFileName & ".txt"
+                    System.IO.File.Create(sFileName).Close()
+                    Using oWriter As New System.IO.StreamWriter(sFileName)
 
                         Dim oRow As DataRow
 
@@ -129,9 +129,7 @@ Public Class InventBill
     End Sub
 
     Private Sub txtJGoodsCode_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtJGoodsCode.KeyPress
-        Dim keyAsc As Integer = Asc(e.KeyChar)
-
-        Select Case keyAsc
+        Select Case Asc(e.KeyChar)
             Case 13 ' CR
                 ' Enter works as Add. Handled stops the CR from reaching the text box.
                 Call btnAdd_Click(Nothing, Nothing)
