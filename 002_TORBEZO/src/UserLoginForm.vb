@@ -225,7 +225,6 @@ Public Class UserLoginForm
             ' nothing is changed and the function returns False.
             If File.Exists(ClientData.PGetPath() & "\PBasicData.sdf") AndAlso File.Exists(ClientData.PGetPath() & "\PBasicDataD.sdf") Then
                 Dim tStrList As String() = {"TGoods", "VMemberCard", "TSupClient", "TEmployee", "TBasicSort", "TPosBillHist", "TUser", "TPosPara", "TDepartment", "TStock", "TMobilePOSFunction", "TSystemPara"}
-                Dim tStr As String = ""
                 Dim tDalDownLoad As New AccessDownLoadBasic
                 For Each Item As String In tStrList
                     Dim ts As DataSet = tDalDownLoad.PSelectData(Item, " * ", "")
@@ -236,21 +235,21 @@ Public Class UserLoginForm
                         Exit Function
                     End If
 
-                    Dim ttt As String = "0"
+                    Dim sJIDList As String = "0"
                     For Each dr As DataRow In ts.Tables(0).Rows
-                        ttt = ttt & "," & dr("JID")
+                        sJIDList = sJIDList & "," & dr("JID")
                         ' Deletes in batches of about 800 JIDs. For example, 2000 rows give
                         ' deletes after rows 0 to 800 and 801 to 1600, and the remaining 399 go at
                         ' the end. The "0" seed keeps the IN list non-empty even when the table
                         ' has no rows.
                         If ts.Tables(0).Rows.IndexOf(dr) <> 0 AndAlso ts.Tables(0).Rows.IndexOf(dr) Mod 800 = 0 Then
-                            oAccessOperateBasic.PDeleteDataRS(Item, "*", " where JID in (" & ttt & ")")
-                            ttt = "0"
+                            oAccessOperateBasic.PDeleteDataRS(Item, "*", " where JID in (" & sJIDList & ")")
+                            sJIDList = "0"
                         End If
                     Next
                     ' The remaining batch is deleted before the insert, so downloaded rows replace
                     ' local rows with the same JID instead of being added twice.
-                    oAccessOperateBasic.PDeleteDataRS(Item, "*", " where JID in (" & ttt & ")")
+                    oAccessOperateBasic.PDeleteDataRS(Item, "*", " where JID in (" & sJIDList & ")")
                     oAccessOperateBasic.PInsertDataRS(ts)
                 Next
                 Return True
@@ -270,8 +269,8 @@ Public Class UserLoginForm
     End Sub
 
     Private Sub InputPanel1_EnabledChanged(ByVal sender As Object, ByVal e As EventArgs) Handles InputPanel1.EnabledChanged
-        Dim tStr As String = PlatformDetector.GetPlatform.ToString
-        If tStr = "PocketPC" OrElse tStr = "Smartphone" Then
+        Dim sPlatform As String = PlatformDetector.GetPlatform.ToString
+        If sPlatform = "PocketPC" OrElse sPlatform = "Smartphone" Then
             If InputPanel1.Enabled Then
                 ' On PocketPC and Smartphone the content panel shrinks to the area left above the
                 ' soft keyboard.
@@ -279,7 +278,7 @@ Public Class UserLoginForm
             Else
                 pnlContent.Height = Me.ClientSize.Height
             End If
-        ElseIf tStr = "WindowsCE" Then
+        ElseIf sPlatform = "WindowsCE" Then
 
         End If
     End Sub
