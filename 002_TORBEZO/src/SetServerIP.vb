@@ -66,9 +66,9 @@ Public Class SetServerIP
         SystemPara.iDALPara(1) = Convert.ToInt32(SystemPara.sUnitCode)
         SystemPara.iDALPara(2) = SystemPara.iMachineID
         Try
-            Dim oClinetData As ClientData = ClientData.Instance()
-            oClinetData.PChangeServerIP(SystemPara.sIP, SystemPara.sHttpPort)
-            oDS = oClinetData.PSelectData("TSystemPara", "top 1 * ", "")
+            Dim oClientData As ClientData = ClientData.Instance()
+            oClientData.PChangeServerIP(SystemPara.sIP, SystemPara.sHttpPort)
+            oDS = oClientData.PSelectData("TSystemPara", "top 1 * ", "")
             ' POpenCon's earlier +20 is discarded here; a successful read ends at 60 + 20 = 80.
             ProgressBar.Value = 0
             ProgressBar.Value += 60
