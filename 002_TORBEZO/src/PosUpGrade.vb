@@ -8,10 +8,10 @@ Public Class PosUpGrade
     Private sDBPath As String = Path.GetDirectoryName(New Uri(Reflection.Assembly.GetExecutingAssembly().GetName(False).CodeBase).LocalPath) & "\\"
 
     Public Function PUpdatePOSDB() As Boolean
-        Dim bRe As Boolean = False
+        Dim bResult As Boolean = False
         ' Both database files must sit beside the assembly, or False is returned with nothing
         ' changed.
-        If File.Exists(sDBPath & "PBasicData.sdf") = False OrElse File.Exists(sDBPath & "POSDB.sdf") = False Then Return bRe
+        If File.Exists(sDBPath & "PBasicData.sdf") = False OrElse File.Exists(sDBPath & "POSDB.sdf") = False Then Return bResult
         Try
 
 
@@ -40,12 +40,12 @@ Public Class PosUpGrade
                     Next
                 End If
             Next
-            bRe = True
+            bResult = True
         Catch ex As Exception
             Throw ex
         End Try
 
-        Return bRe
+        Return bResult
     End Function
     Private Function PCreateTable(ByVal oDSSchema As DataSet) As String
         Dim sResult As String = ""
