@@ -1,5 +1,6 @@
 Public Class MDIFormMenuItem
-    Inherits MenuItem : Private intPtrHandle As IntPtr
+    Inherits MenuItem
+    Private intPtrHandle As IntPtr
     Public Property Handle() As IntPtr
         Get
             Return intPtrHandle
