@@ -275,10 +275,10 @@ Public Class MDIForm
                     ' Bill browse and stock count are single instance. An existing form of that
                     ' type is brought to the front instead of a new one.
                     If PChkFormIsCreate(GetType(BillBrowse)) = False Then
-                        Dim osfrmPurchSaleQuery As New BillBrowse
-                        AddHandler osfrmPurchSaleQuery.Closed, AddressOf PDelListForm
-                        AddHandler osfrmPurchSaleQuery.Load, AddressOf PAddListForm
-                        osfrmPurchSaleQuery.Show()
+                        Dim osfrmBillBrowse As New BillBrowse
+                        AddHandler osfrmBillBrowse.Closed, AddressOf PDelListForm
+                        AddHandler osfrmBillBrowse.Load, AddressOf PAddListForm
+                        osfrmBillBrowse.Show()
                     End If
                 Else
                     MsgShow.PShow(55027)
