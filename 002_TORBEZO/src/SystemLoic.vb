@@ -26,8 +26,7 @@ Public Class SystemLoic
     ''' gives prefix &amp; "007" &amp; yy &amp; "03-000042".
     ''' </summary>
     Public Function PGetBillCode(ByVal dCurDate As DateTime, ByVal iFuncID As Integer, ByVal iDeptID As Integer) As String
-        Dim sCode As String = Nothing
-        Dim sBillHandel, sYear, sDept As String
+        Dim sBillHandel, sDept As String
         Dim iMonth As Integer = dCurDate.Month
         ' Department ids above 19277 show the message and call Application.Exit.
         If iDeptID > 19277 Then
@@ -54,8 +53,7 @@ Public Class SystemLoic
         Dim sBillNum As String = PAddBillNum(iDeptID, iFuncID, dCurDate.Year, iMonth)
         Dim sMonth As String = ToLenStr(iMonth, 2, "0")
 
-        sCode = sBillHandel & sDept & Right(dCurDate.Year, 2) & sMonth & "-" & sBillNum
-        Return sCode
+        Return sBillHandel & sDept & Right(dCurDate.Year, 2) & sMonth & "-" & sBillNum
     End Function
     ''' <summary>
     ''' Returns the next number only. The stored JBillLastNO is not advanced here, so two calls
@@ -261,15 +259,15 @@ Public Class SystemLoic
     '@     CREATION DATE:    2008-06-12
 
     Public Function PGetGridSum(ByVal myDT As DataTable, ByVal sExpresstion As String, Optional ByVal sCon As String = "") As Decimal
-        Dim obj As Object
+        Dim oSum As Object
 
         ' Compute returns DBNull when no row matches or every value is null, and that is mapped to
         ' 0 here.
-        obj = myDT.Compute(sExpresstion, sCon)
-        If IsDBNull(obj) Then
-            obj = 0
+        oSum = myDT.Compute(sExpresstion, sCon)
+        If IsDBNull(oSum) Then
+            oSum = 0
         End If
-        Return obj
+        Return oSum
     End Function
 
 
@@ -287,13 +285,13 @@ Public Class SystemLoic
     '@     CREATION DATE:    2008-06-12
 
     Public Function PGetSumCol(ByVal objDT As DataTable, ByVal sColName As String, ByVal sFilter As String) As Decimal
-        Dim obj As Object
+        Dim oSum As Object
 
-        obj = objDT.Compute("sum(" & sColName & ")", sFilter)
-        If IsDBNull(obj) Then
-            obj = 0
+        oSum = objDT.Compute("sum(" & sColName & ")", sFilter)
+        If IsDBNull(oSum) Then
+            oSum = 0
         End If
-        Return obj
+        Return oSum
     End Function
 
     '@     PURPOSE:          删除不是刚删除或新增的行
