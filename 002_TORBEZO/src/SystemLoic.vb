@@ -59,11 +59,11 @@ Public Class SystemLoic
     ''' Returns the next number only. The stored JBillLastNO is not advanced here, so two calls
     ''' before it is saved return the same number. With no TBillNumber row the result is "000001".
     ''' </summary>
-    Private Function PAddBillNum(ByVal iDept As Integer, ByVal iBillInfoID As Integer, ByVal iYear As String, ByVal sMonth As String) As String
+    Private Function PAddBillNum(ByVal iDept As Integer, ByVal iBillInfoID As Integer, ByVal sYear As String, ByVal sMonth As String) As String
         Dim iLast As Integer
         Dim myDs As New DataSet
         Dim myWhere As String
-        myWhere = " Where JDeptID =" & iDept & " and JBillInfoID =" & iBillInfoID & " and JMonthNO = " & sMonth & " and JYear =" & iYear.ToString
+        myWhere = " Where JDeptID =" & iDept & " and JBillInfoID =" & iBillInfoID & " and JMonthNO = " & sMonth & " and JYear =" & sYear
         Dim myClientdata As ClientData = ClientData.Instance
         myDs = myClientdata.PSelectData("TBillNumber", "*", myWhere)
         If myDs.Tables(0).Rows.Count > 0 Then
@@ -456,24 +456,24 @@ Public Class SystemLoic
                     Dim thred As New System.Threading.Thread(AddressOf PSocketCon)
                     thred.Start(sPrint)
                 Case 4
-                    Dim col As Char = Chr(13) '获取换行符
+                    Dim cNewLine As Char = Chr(13) '获取换行符
                     Dim myPrint As New Lorberia.Printer
                     If myPrint.IsOpen = False Then myPrint.Open()
                     Dim j As Integer
                     ' Splitting on CR leaves the LF at the start of each piece, which is stripped
                     ' below. Blank template lines are therefore not printed.
-                    Dim tPrintArray() As String = sPrint.Split(col)
+                    Dim tPrintArray() As String = sPrint.Split(cNewLine)
 
                     For j = 0 To tPrintArray.Length - 1
                         Dim line As String = tPrintArray(j)
-                        Dim sTitle As String = ""
+                        Dim sPrintLine As String = ""
                         If line.Trim() = "" Then Continue For
 
                         'T80蓝牙打印机换行符不是chr(13),故要替换;不替换的话不会换行,一大段都打印在同一行.
-                        sTitle = line.Replace(Chr(13), "").Replace(Chr(10), "")
+                        sPrintLine = line.Replace(Chr(13), "").Replace(Chr(10), "")
                         ' The first write or line-feed failure stops the loop. The printer is
                         ' still closed afterwards.
-                        If Not myPrint.WriteString(sTitle, 20) Then
+                        If Not myPrint.WriteString(sPrintLine, 20) Then
                             MessageBox.Show("打印失败1,原因是：" & myPrint.Error)
                             Exit For
                         End If
@@ -709,9 +709,9 @@ Public Class SystemLoic
             drRow = myGridDT.Rows(i)
             ''单行
 
-            Dim ReadLine As StringReader = New StringReader(sBlockFormat)
-            While ReadLine.Peek() <> -1
-                sOneLine = ReadLine.ReadLine
+            Dim strReader As StringReader = New StringReader(sBlockFormat)
+            While strReader.Peek() <> -1
+                sOneLine = strReader.ReadLine
                 If sOneLine = "" Then
                     Continue While
                 End If
@@ -792,7 +792,7 @@ Public Class SystemLoic
                 sBlock += vbCrLf
                 sPrnText += sBlock
             End While
-            ReadLine.Close()
+            strReader.Close()
         Next
 
         Return sPrnText
