@@ -206,21 +206,21 @@ Public Class ClientData
     Public Function PUpdateBillWithDS4(ByVal UpDataSet1 As DataSet, ByVal UpDataSet2 As DataSet, ByVal UpDataSet3 As DataSet, ByVal UpDataSet4 As DataSet, ByVal bModify As Boolean, ByVal bPrint As Boolean) As Boolean
         Dim sMsg As String = ""
         Dim bResult As Boolean = True
-        Dim iTmpBill As Integer
+        Dim iLocalBillNum As Integer
         If SystemPara.bOnline Then
             ' Takes the last 6 characters of the bill code as a number, e.g. "BL000123" gives 123.
             ' Offline it stays 0.
-            iTmpBill = Microsoft.VisualBasic.Right(UpDataSet1.Tables(0).Rows(0).Item("JBillCode").ToString, 6)
+            iLocalBillNum = Microsoft.VisualBasic.Right(UpDataSet1.Tables(0).Rows(0).Item("JBillCode").ToString, 6)
         End If
 
         PReBuildDS(UpDataSet2)
         Dim bException As Boolean
         Dim iRes As Integer
-        Dim lId As Integer
+        Dim iBillNum As Integer
         Try
             bException = False
             Cursor.Current = Cursors.WaitCursor
-            iRes = oTSMobiService.PUpdateBillWithDS4(UpDataSet1, UpDataSet2, UpDataSet3, UpDataSet4, bModify, lId, sMsg, bPrint, SystemPara.iDALPara, SystemPara.iPrint)
+            iRes = oTSMobiService.PUpdateBillWithDS4(UpDataSet1, UpDataSet2, UpDataSet3, UpDataSet4, bModify, iBillNum, sMsg, bPrint, SystemPara.iDALPara, SystemPara.iPrint)
         Catch ex As Exception
             bException = True
             sMsg = ex.Message
@@ -239,14 +239,14 @@ Public Class ClientData
             MessageBox.Show(sMsg, "提示", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
             bResult = False
         Else
-            ' A non-negative result is the new record ID, and lId is the bill number the server
+            ' A non-negative result is the new record ID, and iBillNum is the bill number the server
             ' stored.
             iVID = iRes
-            sRetBillCode = lId.ToString
+            sRetBillCode = iBillNum.ToString
             If UpDataSet1.Tables(0).Rows(0).Item("JID") Is DBNull.Value Then
                 ' A new bill (JID null) that came back with a different number than the local one
                 ' was renumbered by the server. Edited bills are not reported.
-                If (lId = iTmpBill) Or (bModify = True) Then
+                If (iBillNum = iLocalBillNum) Or (bModify = True) Then
 
                 Else
                     MessageBox.Show("原单据号已被使用，系统自动配置一新单据号给该单据！", "提示", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
@@ -258,7 +258,6 @@ Public Class ClientData
         Return bResult
     End Function
     Private Sub PSumGridAmt(ByRef UpDataSet1 As DataSet, ByVal UpDataSet2 As DataSet)
-        Dim sTableName As String = UpDataSet1.Tables(0).TableName
         If UpDataSet1.Tables(0).Columns.Contains("JBillAmt") Then
             Dim decTmp As Decimal
             Dim oLoic As New SystemLoic
