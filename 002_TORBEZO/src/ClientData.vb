@@ -133,13 +133,13 @@ Public Class ClientData
                     ' logged and the caller receives Nothing, as for a failed call.
                     CompressDataSet.Tables.Clear()
 
-                    Dim decompressed As IO.MemoryStream = New IO.MemoryStream
-                    decompressed.Write(binary, 0, binary.Length)
-                    decompressed.Position = 0
+                    Dim compressed As IO.MemoryStream = New IO.MemoryStream
+                    compressed.Write(binary, 0, binary.Length)
+                    compressed.Position = 0
 
                     Dim xml As Byte()
                     ' leaveOpen is True because the source stream is closed separately below.
-                    Dim gzipstr As IO.Compression.GZipStream = New IO.Compression.GZipStream(decompressed, System.IO.Compression.CompressionMode.Decompress, True)
+                    Dim gzipstr As IO.Compression.GZipStream = New IO.Compression.GZipStream(compressed, System.IO.Compression.CompressionMode.Decompress, True)
 
                     Dim destination As IO.MemoryStream = New IO.MemoryStream
 
@@ -158,17 +158,13 @@ Public Class ClientData
 
                     gzipstr.Close()
                     destination.Close()
-                    decompressed.Close()
+                    compressed.Close()
 
                     Dim ms2 As IO.MemoryStream = New IO.MemoryStream(saveBuffer)
 
 
-                    Dim ds As Object
-
                     Dim myformater As System.Xml.Serialization.XmlSerializer = New System.Xml.Serialization.XmlSerializer(GetType(DataSet))
-                    ds = myformater.Deserialize(ms2)
-
-                    CompressDataSet = ds
+                    CompressDataSet = myformater.Deserialize(ms2)
 
 
                     Return CompressDataSet
@@ -506,17 +502,17 @@ Public Class ClientData
 
             If Not prt.IsOpen Then prt.Open()
 
-            Dim sTmp As String
-            Dim sRes As String
+            Dim sLine As String
+            Dim sPrintLine As String
             ' Split with a string argument uses only its first character (CR), so the LF left on
             ' each line is stripped below. Blank lines are skipped.
-            For Each sTmp In sPrintText.Split(vbCrLf)
-                sRes = ""
-                If sTmp.Trim = "" Then Continue For
-                sRes = sTmp.Replace(vbCr, "").Replace(vbLf, "")
+            For Each sLine In sPrintText.Split(vbCrLf)
+                sPrintLine = ""
+                If sLine.Trim = "" Then Continue For
+                sPrintLine = sLine.Replace(vbCr, "").Replace(vbLf, "")
 
                 ' Printing stops at the first failed line. The lines already sent stay printed.
-                If Not prt.WriteString(sRes, 20) Then
+                If Not prt.WriteString(sPrintLine, 20) Then
                     MessageBox.Show("打印失败1,原因是：" & prt.Error)
                     Exit For
                 End If
