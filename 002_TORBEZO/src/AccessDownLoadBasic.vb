@@ -6,9 +6,7 @@ Public Class AccessDownLoadBasic
     Private objDataAdapter As New SqlCeDataAdapter
 
     Private Function PGetConnectString() As String
-        Dim strCon As String
-        strCon = "Data Source=" + Path.GetDirectoryName(New Uri(Assembly.GetExecutingAssembly().GetName(False).CodeBase).LocalPath) + "\PBasicDataD.sdf;Persist Security Info=False;password=YOUR_DB_PASSWORD;"
-        Return strCon
+        Return "Data Source=" + Path.GetDirectoryName(New Uri(Assembly.GetExecutingAssembly().GetName(False).CodeBase).LocalPath) + "\PBasicDataD.sdf;Persist Security Info=False;password=YOUR_DB_PASSWORD;"
     End Function
 
     Public Function PSelectData(ByVal sVTName As String, ByVal sFields As String, ByVal sVSelectCondition As String) As DataSet

@@ -32,9 +32,7 @@ Public Class AccessOperateBill
         objDataAdapter = New SqlCeDataAdapter
     End Sub
     Private Function PGetConnectString() As String
-        Dim strCon As String
-        strCon = "Data Source=" + Path.GetDirectoryName(New Uri(Assembly.GetExecutingAssembly().GetName(False).CodeBase).LocalPath) + "\\POSDB.sdf;Persist Security Info=False;password=YOUR_DB_PASSWORD;"
-        Return strCon
+        Return "Data Source=" + Path.GetDirectoryName(New Uri(Assembly.GetExecutingAssembly().GetName(False).CodeBase).LocalPath) + "\\POSDB.sdf;Persist Security Info=False;password=YOUR_DB_PASSWORD;"
     End Function
     <DllImport("TSDLLDriver.dll")> _
     Private Shared Function PGetIntFromInt(ByVal iRand As Integer, ByVal iCase As Integer) As Integer
