@@ -38,21 +38,21 @@ Public Class AccessOperateBill
     Private Shared Function PGetIntFromInt(ByVal iRand As Integer, ByVal iCase As Integer) As Integer
     End Function
     Public Function PGetPassNumber(ByVal strCode As String) As String
-        Dim intHSK As Byte
-        Dim strLDLSP As String
-        Dim RQETGG1 As Byte
+        Dim intCode As Byte
+        Dim strPass As String
+        Dim intLen As Byte
         Dim i As Byte
         Dim strChar As String
-        strLDLSP = ""
-        RQETGG1 = Len(strCode)
-        For i = 1 To RQETGG1
+        strPass = ""
+        intLen = Len(strCode)
+        For i = 1 To intLen
             strChar = Mid(strCode, i, 1)
-            intHSK = Asc(strChar)
-            intHSK = PGetIntFromInt(intHSK, 3)
-            strLDLSP = strLDLSP + Chr(intHSK)
+            intCode = Asc(strChar)
+            intCode = PGetIntFromInt(intCode, 3)
+            strPass = strPass + Chr(intCode)
         Next i
 
-        PGetPassNumber = strLDLSP
+        PGetPassNumber = strPass
 
     End Function
 
