@@ -54,12 +54,12 @@ Public Class AccessOperateBasic
             If Not System.IO.File.Exists(sPathName) Then
                 System.IO.File.Create(sPathName).Close()
             End If
-            Dim s1 As New System.IO.FileInfo(sPathName)
+            Dim oFileInfo As New System.IO.FileInfo(sPathName)
             Dim writer As System.IO.StreamWriter
-            If (s1.Length / 1024) > 2048 Then
-                writer = s1.CreateText
+            If (oFileInfo.Length / 1024) > 2048 Then
+                writer = oFileInfo.CreateText
             Else
-                writer = s1.AppendText
+                writer = oFileInfo.AppendText
             End If
             writer.WriteLine("---------------------------------------------------------")
             writer.WriteLine(Now.ToString)
