@@ -5,7 +5,7 @@
 Public Class PosInterface
     Inherits BaseForm
     Dim objClientData As ClientData = ClientData.Instance
-    Dim oSystemLoigc As New SystemLoic
+    Dim oSystemLoic As New SystemLoic
     Private oMemberDS As New DataSet
     Private oGoodsDS As New DataSet
     Private oBillDS As New DataSet
@@ -232,10 +232,10 @@ Public Class PosInterface
             ' cannot be added to the clone directly.
             Dim iRow As Integer
             For iRow = 0 To ds.Tables("TBasicSort").Rows.Count - 1
-                Dim irows As DataRow
-                irows = oGoodsClassTable.NewRow
-                irows.ItemArray = ds.Tables("TBasicSort").Rows(iRow).ItemArray
-                oGoodsClassTable.Rows.Add(irows)
+                Dim oClassRow As DataRow
+                oClassRow = oGoodsClassTable.NewRow
+                oClassRow.ItemArray = ds.Tables("TBasicSort").Rows(iRow).ItemArray
+                oGoodsClassTable.Rows.Add(oClassRow)
             Next
             oItemDS.Tables.Add(oGoodsClassTable)
             '流水号
@@ -414,9 +414,9 @@ Public Class PosInterface
     ''' a tree, because a cycle would recurse without end.
     ''' </summary>
     Private Sub PGetClassID(ByVal oDSClass As DataSet, ByRef iJID As String)
-        Dim ixRow As DataRow
-        For Each ixRow In oDSClass.Tables(0).Select("JParentID=" & iJID)
-            Dim sChildID As String = ixRow("JID").ToString
+        Dim oRow As DataRow
+        For Each oRow In oDSClass.Tables(0).Select("JParentID=" & iJID)
+            Dim sChildID As String = oRow("JID").ToString
             PGetClassID(oDSClass, sChildID)
             iJID = iJID & "," & sChildID
         Next
@@ -672,7 +672,7 @@ Public Class PosInterface
     Private Sub PColumnSum()
         ' The sum goes to txtAmt, and its TextChanged handler copies it into lblCollect. Checkout
         ' reads the total from lblCollect, so the total must pass through txtAmt.
-        txtAmt.Text = Format(oSystemLoigc.PGetGridSum(oGridDS.Tables(0), "Sum(JGridAmt)", ""), SystemPara.sAmtFormat)
+        txtAmt.Text = Format(oSystemLoic.PGetGridSum(oGridDS.Tables(0), "Sum(JGridAmt)", ""), SystemPara.sAmtFormat)
 
     End Sub
     '结帐
@@ -1036,10 +1036,10 @@ Public Class PosInterface
     Private Sub SetScrollPosition()
         Try
             If flgBill.Rows.Count > 1 Then
-                Dim i As Integer
-                i = flgBill.Rows.Count * 17
-                If i >= flgBill.Height - 5 Then
-                    flgBill.ScrollPosition = New Point(0, Math.Ceiling(Math.Abs(i - flgBill.Height) / 17) * -40)
+                Dim iRowsHeight As Integer
+                iRowsHeight = flgBill.Rows.Count * 17
+                If iRowsHeight >= flgBill.Height - 5 Then
+                    flgBill.ScrollPosition = New Point(0, Math.Ceiling(Math.Abs(iRowsHeight - flgBill.Height) / 17) * -40)
                 End If
             End If
         Catch ex As Exception
