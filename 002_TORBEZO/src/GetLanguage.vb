@@ -11,9 +11,9 @@ Public Class GetLanguage
     End Sub
     Private Shared Function PReadSourcFile(ByVal sFileName As String) As DataSet
 
-        Dim oAy As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
+        Dim oAssembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
 
-        Dim oStream As Stream = oAy.GetManifestResourceStream("TORBEZO." & sFileName)
+        Dim oStream As Stream = oAssembly.GetManifestResourceStream("TORBEZO." & sFileName)
 
         Dim oDs As New DataSet()
         Try
@@ -33,9 +33,9 @@ Public Class GetLanguage
         If oLanguageDS Is Nothing Then
             PReadLanguageFile()
         End If
-        Dim row() As DataRow = oLanguageDS.Tables(0).Select("JID=" & iLangID)
-        If row.Length > 0 Then
-            Return row(0)(SystemPara.sLang)
+        Dim aoRows() As DataRow = oLanguageDS.Tables(0).Select("JID=" & iLangID)
+        If aoRows.Length > 0 Then
+            Return aoRows(0)(SystemPara.sLang)
         Else
             Return String.Empty
         End If
@@ -50,9 +50,9 @@ Public Class GetLanguage
         End If
 
         'オブジェクトのｺﾚｸｼｮﾝ作成
-        Dim col As Control
-        For Each col In oParentCtrl.Controls
-            PConvertControlText(col)
+        Dim oChildCtrl As Control
+        For Each oChildCtrl In oParentCtrl.Controls
+            PConvertControlText(oChildCtrl)
         Next
     End Sub
 
