@@ -85,25 +85,25 @@ Public Class LoginSoftWare
                     If Not DataSetStock Is Nothing AndAlso DataSetStock.Tables.Count > 0 AndAlso DataSetStock.Tables(0).Rows.Count > 0 Then
                         SystemPara.iDeptID = CInt(DataSetStock.Tables(0).Rows(0).Item("JDeptID"))
 
-                        Dim dsTmp As DataSet
-                        dsTmp = dataClient.PSelectData("TSystemPara", "JID,JPara", "  where JID in(41031,41001,41002,41006,41007,41022,41054,41018) order by JID")
-                        If Not dsTmp Is Nothing Then
-                            For Each datarowTemp As DataRow In dsTmp.Tables(0).Rows
-                                Select Case datarowTemp.Item("JID")
+                        Dim dsSystemPara As DataSet
+                        dsSystemPara = dataClient.PSelectData("TSystemPara", "JID,JPara", "  where JID in(41031,41001,41002,41006,41007,41022,41054,41018) order by JID")
+                        If Not dsSystemPara Is Nothing Then
+                            For Each datarowPara As DataRow In dsSystemPara.Tables(0).Rows
+                                Select Case datarowPara.Item("JID")
                                     Case 41001
-                                        SystemPara.sPriceFormat = "##,##0." & StrDup(CInt(datarowTemp.Item("JPara")), "0")
+                                        SystemPara.sPriceFormat = "##,##0." & StrDup(CInt(datarowPara.Item("JPara")), "0")
                                     Case 41002
-                                        SystemPara.sQtyFormat = "##,##0." & StrDup(CInt(datarowTemp.Item("JPara")), "0")
+                                        SystemPara.sQtyFormat = "##,##0." & StrDup(CInt(datarowPara.Item("JPara")), "0")
                                     Case 41006
-                                        SystemPara.iCurYear = datarowTemp.Item("JPara")
+                                        SystemPara.iCurYear = datarowPara.Item("JPara")
                                     Case 41007
-                                        SystemPara.iCurMonth = datarowTemp.Item("JPara")
+                                        SystemPara.iCurMonth = datarowPara.Item("JPara")
                                     Case 41022
-                                        SystemPara.iUseClientCredID = datarowTemp.Item("JPara")
+                                        SystemPara.iUseClientCredID = datarowPara.Item("JPara")
                                     Case 41018
-                                        SystemPara.iVerID = datarowTemp.Item("JPara")
+                                        SystemPara.iVerID = datarowPara.Item("JPara")
                                     Case 41031
-                                        If datarowTemp.Item("JPara") = 0 Then
+                                        If datarowPara.Item("JPara") = 0 Then
                                             SystemPara.bAutoAuxCode = True
                                         Else
                                             SystemPara.bAutoAuxCode = False
@@ -143,22 +143,22 @@ Public Class LoginSoftWare
                     Return bGet
                 End If
 
-                For Each datarowTemp As DataRow In ds.Tables(0).Rows
-                    Select Case datarowTemp.Item("JID")
+                For Each datarowPara As DataRow In ds.Tables(0).Rows
+                    Select Case datarowPara.Item("JID")
                         Case 41001
-                            SystemPara.sPriceFormat = "##,##0." & StrDup(CInt(datarowTemp.Item("JPara")), "0")
+                            SystemPara.sPriceFormat = "##,##0." & StrDup(CInt(datarowPara.Item("JPara")), "0")
                         Case 41002
-                            SystemPara.sQtyFormat = "##,##0." & StrDup(CInt(datarowTemp.Item("JPara")), "0")
+                            SystemPara.sQtyFormat = "##,##0." & StrDup(CInt(datarowPara.Item("JPara")), "0")
                         Case 41006
-                            SystemPara.iCurYear = datarowTemp.Item("JPara")
+                            SystemPara.iCurYear = datarowPara.Item("JPara")
                         Case 41007
-                            SystemPara.iCurMonth = datarowTemp.Item("JPara")
+                            SystemPara.iCurMonth = datarowPara.Item("JPara")
                         Case 41022
-                            SystemPara.iUseClientCredID = datarowTemp.Item("JPara")
+                            SystemPara.iUseClientCredID = datarowPara.Item("JPara")
                         Case 41018
-                            SystemPara.iVerID = datarowTemp.Item("JPara")
+                            SystemPara.iVerID = datarowPara.Item("JPara")
                         Case 41031
-                            If datarowTemp.Item("JPara") = 0 Then
+                            If datarowPara.Item("JPara") = 0 Then
                                 SystemPara.bAutoAuxCode = True
                             Else
                                 SystemPara.bAutoAuxCode = False
