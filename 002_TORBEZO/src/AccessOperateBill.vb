@@ -32,29 +32,27 @@ Public Class AccessOperateBill
         objDataAdapter = New SqlCeDataAdapter
     End Sub
     Private Function PGetConnectString() As String
-        Dim strCon As String
-        strCon = "Data Source=" + Path.GetDirectoryName(New Uri(Assembly.GetExecutingAssembly().GetName(False).CodeBase).LocalPath) + "\\POSDB.sdf;Persist Security Info=False;password=YOUR_DB_PASSWORD;"
-        Return strCon
+        Return "Data Source=" + Path.GetDirectoryName(New Uri(Assembly.GetExecutingAssembly().GetName(False).CodeBase).LocalPath) + "\\POSDB.sdf;Persist Security Info=False;password=YOUR_DB_PASSWORD;"
     End Function
     <DllImport("TSDLLDriver.dll")> _
     Private Shared Function PGetIntFromInt(ByVal iRand As Integer, ByVal iCase As Integer) As Integer
     End Function
     Public Function PGetPassNumber(ByVal strCode As String) As String
-        Dim intHSK As Byte
-        Dim strLDLSP As String
-        Dim RQETGG1 As Byte
+        Dim intCode As Byte
+        Dim strPass As String
+        Dim intLen As Byte
         Dim i As Byte
         Dim strChar As String
-        strLDLSP = ""
-        RQETGG1 = Len(strCode)
-        For i = 1 To RQETGG1
+        strPass = ""
+        intLen = Len(strCode)
+        For i = 1 To intLen
             strChar = Mid(strCode, i, 1)
-            intHSK = Asc(strChar)
-            intHSK = PGetIntFromInt(intHSK, 3)
-            strLDLSP = strLDLSP + Chr(intHSK)
+            intCode = Asc(strChar)
+            intCode = PGetIntFromInt(intCode, 3)
+            strPass = strPass + Chr(intCode)
         Next i
 
-        PGetPassNumber = strLDLSP
+        PGetPassNumber = strPass
 
     End Function
 

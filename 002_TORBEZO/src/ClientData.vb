@@ -133,13 +133,13 @@ Public Class ClientData
                     ' logged and the caller receives Nothing, as for a failed call.
                     CompressDataSet.Tables.Clear()
 
-                    Dim decompressed As IO.MemoryStream = New IO.MemoryStream
-                    decompressed.Write(binary, 0, binary.Length)
-                    decompressed.Position = 0
+                    Dim compressed As IO.MemoryStream = New IO.MemoryStream
+                    compressed.Write(binary, 0, binary.Length)
+                    compressed.Position = 0
 
                     Dim xml As Byte()
                     ' leaveOpen is True because the source stream is closed separately below.
-                    Dim gzipstr As IO.Compression.GZipStream = New IO.Compression.GZipStream(decompressed, System.IO.Compression.CompressionMode.Decompress, True)
+                    Dim gzipstr As IO.Compression.GZipStream = New IO.Compression.GZipStream(compressed, System.IO.Compression.CompressionMode.Decompress, True)
 
                     Dim destination As IO.MemoryStream = New IO.MemoryStream
 
@@ -158,17 +158,13 @@ Public Class ClientData
 
                     gzipstr.Close()
                     destination.Close()
-                    decompressed.Close()
+                    compressed.Close()
 
                     Dim ms2 As IO.MemoryStream = New IO.MemoryStream(saveBuffer)
 
 
-                    Dim ds As Object
-
                     Dim myformater As System.Xml.Serialization.XmlSerializer = New System.Xml.Serialization.XmlSerializer(GetType(DataSet))
-                    ds = myformater.Deserialize(ms2)
-
-                    CompressDataSet = ds
+                    CompressDataSet = myformater.Deserialize(ms2)
 
 
                     Return CompressDataSet
@@ -206,21 +202,21 @@ Public Class ClientData
     Public Function PUpdateBillWithDS4(ByVal UpDataSet1 As DataSet, ByVal UpDataSet2 As DataSet, ByVal UpDataSet3 As DataSet, ByVal UpDataSet4 As DataSet, ByVal bModify As Boolean, ByVal bPrint As Boolean) As Boolean
         Dim sMsg As String = ""
         Dim bResult As Boolean = True
-        Dim iTmpBill As Integer
+        Dim iLocalBillNum As Integer
         If SystemPara.bOnline Then
             ' Takes the last 6 characters of the bill code as a number, e.g. "BL000123" gives 123.
             ' Offline it stays 0.
-            iTmpBill = Microsoft.VisualBasic.Right(UpDataSet1.Tables(0).Rows(0).Item("JBillCode").ToString, 6)
+            iLocalBillNum = Microsoft.VisualBasic.Right(UpDataSet1.Tables(0).Rows(0).Item("JBillCode").ToString, 6)
         End If
 
         PReBuildDS(UpDataSet2)
         Dim bException As Boolean
         Dim iRes As Integer
-        Dim lId As Integer
+        Dim iBillNum As Integer
         Try
             bException = False
             Cursor.Current = Cursors.WaitCursor
-            iRes = oTSMobiService.PUpdateBillWithDS4(UpDataSet1, UpDataSet2, UpDataSet3, UpDataSet4, bModify, lId, sMsg, bPrint, SystemPara.iDALPara, SystemPara.iPrint)
+            iRes = oTSMobiService.PUpdateBillWithDS4(UpDataSet1, UpDataSet2, UpDataSet3, UpDataSet4, bModify, iBillNum, sMsg, bPrint, SystemPara.iDALPara, SystemPara.iPrint)
         Catch ex As Exception
             bException = True
             sMsg = ex.Message
@@ -239,14 +235,14 @@ Public Class ClientData
             MessageBox.Show(sMsg, "提示", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
             bResult = False
         Else
-            ' A non-negative result is the new record ID, and lId is the bill number the server
+            ' A non-negative result is the new record ID, and iBillNum is the bill number the server
             ' stored.
             iVID = iRes
-            sRetBillCode = lId.ToString
+            sRetBillCode = iBillNum.ToString
             If UpDataSet1.Tables(0).Rows(0).Item("JID") Is DBNull.Value Then
                 ' A new bill (JID null) that came back with a different number than the local one
                 ' was renumbered by the server. Edited bills are not reported.
-                If (lId = iTmpBill) Or (bModify = True) Then
+                If (iBillNum = iLocalBillNum) Or (bModify = True) Then
 
                 Else
                     MessageBox.Show("原单据号已被使用，系统自动配置一新单据号给该单据！", "提示", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
@@ -258,7 +254,6 @@ Public Class ClientData
         Return bResult
     End Function
     Private Sub PSumGridAmt(ByRef UpDataSet1 As DataSet, ByVal UpDataSet2 As DataSet)
-        Dim sTableName As String = UpDataSet1.Tables(0).TableName
         If UpDataSet1.Tables(0).Columns.Contains("JBillAmt") Then
             Dim decTmp As Decimal
             Dim oLoic As New SystemLoic
@@ -507,17 +502,17 @@ Public Class ClientData
 
             If Not prt.IsOpen Then prt.Open()
 
-            Dim sTmp As String
-            Dim sRes As String
+            Dim sLine As String
+            Dim sPrintLine As String
             ' Split with a string argument uses only its first character (CR), so the LF left on
             ' each line is stripped below. Blank lines are skipped.
-            For Each sTmp In sPrintText.Split(vbCrLf)
-                sRes = ""
-                If sTmp.Trim = "" Then Continue For
-                sRes = sTmp.Replace(vbCr, "").Replace(vbLf, "")
+            For Each sLine In sPrintText.Split(vbCrLf)
+                sPrintLine = ""
+                If sLine.Trim = "" Then Continue For
+                sPrintLine = sLine.Replace(vbCr, "").Replace(vbLf, "")
 
                 ' Printing stops at the first failed line. The lines already sent stay printed.
-                If Not prt.WriteString(sRes, 20) Then
+                If Not prt.WriteString(sPrintLine, 20) Then
                     MessageBox.Show("打印失败1,原因是：" & prt.Error)
                     Exit For
                 End If
