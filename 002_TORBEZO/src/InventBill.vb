@@ -225,7 +225,7 @@ Public Class InventBill
 
     End Sub
 
-    Private Sub flgBill_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles flgGrid.Resize
+    Private Sub flgGrid_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles flgGrid.Resize
         SetScrollPosition()
     End Sub
 

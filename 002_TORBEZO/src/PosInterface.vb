@@ -408,17 +408,17 @@ Public Class PosInterface
         Return sParentID
     End Function
     ''' <summary>
-    ''' Appends to iJID the ID of every class below it, depth first. Because iJID is ByRef, each
+    ''' Appends to sClassIDs the ID of every class below it, depth first. Because sClassIDs is ByRef, each
     ''' child's own descendants come back in sChildID before it is appended. Example: for "5", where
     ''' 5 has children 7 and 9 and 7 has child 12, the result is "5,7,12,9". Parent links must form
     ''' a tree, because a cycle would recurse without end.
     ''' </summary>
-    Private Sub PGetClassID(ByVal oDSClass As DataSet, ByRef iJID As String)
+    Private Sub PGetClassID(ByVal oDSClass As DataSet, ByRef sClassIDs As String)
         Dim oRow As DataRow
-        For Each oRow In oDSClass.Tables(0).Select("JParentID=" & iJID)
+        For Each oRow In oDSClass.Tables(0).Select("JParentID=" & sClassIDs)
             Dim sChildID As String = oRow("JID").ToString
             PGetClassID(oDSClass, sChildID)
-            iJID = iJID & "," & sChildID
+            sClassIDs = sClassIDs & "," & sChildID
         Next
     End Sub
     '搜索产品
@@ -879,7 +879,7 @@ Public Class PosInterface
             flgGoods.Rows(flgGoods.Row).Selected = False
         End If
     End Sub
-    Private Sub ProcessCmdKey(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtGoodsCode.KeyPress
+    Private Sub txtGoodsCode_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtGoodsCode.KeyPress
         Select Case Asc(e.KeyChar)
 
             Case Keys.Enter
