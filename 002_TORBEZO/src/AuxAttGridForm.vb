@@ -305,7 +305,7 @@ Public Class AuxAttGridForm
     ''' the grand total.
     ''' </summary>
     Private Sub PEditAuxQty()
-        Dim iRow As Integer, iCol As Integer, iSumValue As Decimal, dValue As Decimal
+        Dim iRow As Integer, iCol As Integer, dSumValue As Decimal, dValue As Decimal
         ' The grid keeps one fixed header row and no fixed columns (PChangeGridStyle), so grid row
         ' minus 1 is the data row and the grid column index is the DataTable column index.
         iRow = Me.flgAuxAttGrid.Row - 1 : iCol = Me.flgAuxAttGrid.Col
@@ -336,23 +336,23 @@ Public Class AuxAttGridForm
             For Each oDataRow As DataRow In Me.oAuxAttGridDataTable.Rows
                 If Not IsDBNull(oDataRow("JAuxAttID1")) Then
                     If Not IsDBNull(oDataRow(iCol)) Then
-                        iSumValue += oDataRow(iCol)
+                        dSumValue += oDataRow(iCol)
                     End If
                 End If
             Next
-            Me.oAuxAttGridDataTable.Rows(Me.iRowCount - 1).Item(iCol) = iSumValue
-            iSumValue = 0
+            Me.oAuxAttGridDataTable.Rows(Me.iRowCount - 1).Item(iCol) = dSumValue
+            dSumValue = 0
             For Each oColumn As DataColumn In Me.oAuxAttGridDataTable.Columns
                 If oColumn.ColumnName Like Me.sQtyColName & "_*" Then
                     If Not IsDBNull(Me.oAuxAttGridDataTable.Rows(iRow).Item(oColumn)) Then
-                        iSumValue += Me.oAuxAttGridDataTable.Rows(iRow).Item(oColumn)
+                        dSumValue += Me.oAuxAttGridDataTable.Rows(iRow).Item(oColumn)
                     End If
                     ' This relies on every total-row cell being non-null, as set in PDispAuxQty.
                     Me.oAuxAttGridDataTable.Rows(Me.iRowCount - 1).Item(Me.sQtyColName) += Me.oAuxAttGridDataTable.Rows(Me.iRowCount - 1).Item(oColumn)
                 End If
             Next
-            Me.oAuxAttGridDataTable.Rows(iRow).Item(Me.sQtyColName) = iSumValue
-            iSumValue = 0
+            Me.oAuxAttGridDataTable.Rows(iRow).Item(Me.sQtyColName) = dSumValue
+            dSumValue = 0
         End If
     End Sub
     Private Sub flgAuxAttGrid_EnterCell(ByVal sender As Object, ByVal e As System.EventArgs) Handles flgAuxAttGrid.EnterCell
@@ -421,7 +421,6 @@ Public Class AuxAttGridForm
                                 End If
                                 If oAuxAttRow.Length = 0 Then
                                     oNewRow = oAuxAttRecordDataSet.Tables(0).NewRow
-                                    Dim oSettingSys As New SystemLoic
                                     SystemLoic.PClearRows(oNewRow, 0)
                                     oNewRow("JGoodsID") = Me.oCurGoodsRow("JGoodsID")
                                     oNewRow("JAuxAttID1") = oDataRow("JAuxAttID1")
