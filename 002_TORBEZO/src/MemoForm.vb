@@ -31,11 +31,9 @@ Public Class MemoForm
     End Sub
 
     Private Sub InputPanel1_EnabledChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles InputPanel1.EnabledChanged
-        Dim s As String
-        s = PlatformDetector.GetPlatform.ToString()
         ' The platform is matched by its name as text. Any other name, like WindowsCE, leaves
         ' pnlfrm at its current height.
-        Select Case s
+        Select Case PlatformDetector.GetPlatform.ToString()
             Case "PocketPC", "Smartphone"
                 If InputPanel1.Enabled Then
                     ' VisibleDesktop is the screen area the open keyboard does not cover.
