@@ -1,6 +1,6 @@
 Public Class PassWordFrom
     Public bPass As Boolean = False
-    Private objClentData As ClientData = ClientData.Instance()
+    Private objClientData As ClientData = ClientData.Instance()
     Public Sub New()
         InitializeComponent()
         ' Add any initialization after the InitializeComponent() call.
@@ -15,7 +15,7 @@ Public Class PassWordFrom
             Exit Sub
         End If
         sPass = PSetPassNumber(sPass)
-        Dim oData As Object = If(SystemPara.bOnline, objClentData, AccessOperateBasic.Instance())
+        Dim oData As Object = If(SystemPara.bOnline, objClientData, AccessOperateBasic.Instance())
         Dim ds As DataSet = oData.PSelectData("TUser", "JID", " where JPDAChangePrice=1 and JUserCode='" & Replace(sJUserCode, "'", "''") & "' and  JPassWord='" & Replace(sPass, "'", "''") & "'")
         If Not ds Is Nothing Then
             If ds.Tables(0).Rows.Count > 0 Then
