@@ -75,7 +75,7 @@ Partial Public Class PurchSaleBill
                 Else
                     PGetBillCodeOffNet()
                 End If
-                PSetDefaultClent()
+                PSetDefaultClient()
 
             Case 35020
                 If SystemPara.bOnline Then

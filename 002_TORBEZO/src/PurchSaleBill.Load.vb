@@ -92,7 +92,7 @@ Partial Public Class PurchSaleBill
         If Not SystemPara.bOnline Then btnPriceHist.Visible = False
     End Sub
 
-    Private Sub PSetDefaultClent()
+    Private Sub PSetDefaultClient()
         If SystemPara.sUserCode = "1000013268" OrElse SystemPara.sUserCode = "1000089368" OrElse SystemPara.sUserCode = "1000130868" Then
             If iDefaultClientID = 0 Then
                 Dim ds As DataSet = objClientData.PSelectData(sSupTableName, "JID,JPriceType", " where JSupClientName= '流动客户'  ")
