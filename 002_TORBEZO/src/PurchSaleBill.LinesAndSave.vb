@@ -151,7 +151,6 @@ Partial Public Class PurchSaleBill
         End If
 
         If Not (flgGrid(flgGrid.Row, "JGoodsID") = 0) AndAlso objClientData.PJudgeExistGoodsAtt(flgGrid(flgGrid.Row, "JGoodsID"), "(" & CStr(flgGrid(flgGrid.Row, "JGoodsID")) & ")") Then
-            Dim i As Integer = 0
             ' Passes the current row's line: goods and unit, as each unit of a goods is its own line.
             arrRow = objGridDS.Tables(0).Select("JGoodsID=" & flgGrid(flgGrid.Row, "JGoodsID") & " and JMultiUnitID=" & flgGrid(flgGrid.Row, "JMultiUnitID"))
             PUseColourSizeForm(ProdCodeDS, sDefaultColName, iAddOrSubFlag, arrRow(0))
@@ -234,14 +233,14 @@ Partial Public Class PurchSaleBill
         txtAmt.Update()
     End Sub
     Private Sub PReComputeAmt()
-        Dim objDecAmt As Decimal = 0
+        Dim decBillAmt As Decimal = 0
         For Each objRow1 As DataRow In objGridDS.Tables(0).Select
             objRow1("JGridAmt") = CDec(objRow1("JGridQty")) * CDec(objRow1("JGridPrice"))
-            objDecAmt += CDec(objRow1("JGridAmt"))
+            decBillAmt += CDec(objRow1("JGridAmt"))
             objRow1.EndEdit()
         Next
         ' The bill total is written to the header row, so that row must exist.
-        objBillDS.Tables(0).Rows(0)("JBillAmt") = objDecAmt
+        objBillDS.Tables(0).Rows(0)("JBillAmt") = decBillAmt
     End Sub
     Private Sub PSaveBill(ByVal iUpdateType As Integer)
         Dim objDS As DataSet                                                    '后台操作数据集
@@ -285,7 +284,7 @@ Partial Public Class PurchSaleBill
 
         ' Moves focus off the current page so a cell or box still being edited commits its value
         ' to the dataset before the checks and copies below read it.
-        SelectNextControl(CType(tbcBill.TabPages(tbcBill.SelectedIndex), Control), True, True, True, True)
+        SelectNextControl(tbcBill.TabPages(tbcBill.SelectedIndex), True, True, True, True)
 
         txtJGoodsCode.Focus()
 
