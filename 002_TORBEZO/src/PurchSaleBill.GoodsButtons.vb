@@ -213,9 +213,9 @@ Partial Public Class PurchSaleBill
         If iOperationID = 35010 Then
             objGridDS.Tables(0).Rows.Clear()
         Else
-            Dim objRow As System.Data.DataRow
-            For Each objRow In objGridDS.Tables(0).Select
-                objRow.Delete()
+            Dim objGridRow As System.Data.DataRow
+            For Each objGridRow In objGridDS.Tables(0).Select
+                objGridRow.Delete()
             Next
         End If
         PSetQtyAmtLable()
@@ -276,7 +276,7 @@ Partial Public Class PurchSaleBill
         Dim sCode As String  '条码
         Dim sSqlCode As String
         Dim arrRows() As DataRow
-        Dim objGoodRow, objRow As DataRow
+        Dim objGoodRow, objGridRow As DataRow
         ' JNoUse=0 keeps disabled goods out of every search.
         strCon = " where JNoUse=0"
         sCode = txtCode.Text.Trim
@@ -371,34 +371,34 @@ Partial Public Class PurchSaleBill
                     arrRows(0)("JGridAmt") = CDec(arrRows(0)("JGridPrice")) * CDec(arrRows(0)("JGridQty"))
                     arrRows(0)("JMultiUnitText") = arrRows(0)("JGridQty") & arrRows(0)("JUnit")
                 Else
-                    objRow = SystemLoic.PInsertRows(objGridDS)
-                    SystemLoic.PClearRows(objRow, 0)
-                    objSystemLogic.PRowToRowBySameCol(objGoodRow, objRow, False)
-                    objRow("JGridPrice") = PGetClientPrice(objGoodRow)   '销售单价
+                    objGridRow = SystemLoic.PInsertRows(objGridDS)
+                    SystemLoic.PClearRows(objGridRow, 0)
+                    objSystemLogic.PRowToRowBySameCol(objGoodRow, objGridRow, False)
+                    objGridRow("JGridPrice") = PGetClientPrice(objGoodRow)   '销售单价
                     ' Keeps the looked-up price beside JGridPrice, which stays editable once price
                     ' editing is unlocked.
-                    objRow("JOriginalPrice") = objRow("JGridPrice")   '原始价格
+                    objGridRow("JOriginalPrice") = objGridRow("JGridPrice")   '原始价格
                     If bWithDraw Then
                         If SystemPara.iVerID <> 60 Then
-                            objRow("JGridQty") = -1
+                            objGridRow("JGridQty") = -1
                         Else
-                            objRow("JGridQty") = 0
+                            objGridRow("JGridQty") = 0
                         End If
                     Else
                         If SystemPara.iVerID <> 60 Then
-                            objRow("JGridQty") = 1
+                            objGridRow("JGridQty") = 1
                         Else
-                            objRow("JGridQty") = 0
+                            objGridRow("JGridQty") = 0
                         End If
                     End If
-                    objRow("JGridAmt") = CDec(objRow("JGridPrice")) * CDec(objRow("JGridQty"))
-                    objRow("JTransRate") = objGoodRow("JTransRate")
-                    objRow("JMultiUnitID") = objGoodRow("JMultiUnitID")
-                    objRow("JMultiUnitText") = objRow("JGridQty") & objGoodRow("JUnit")
+                    objGridRow("JGridAmt") = CDec(objGridRow("JGridPrice")) * CDec(objGridRow("JGridQty"))
+                    objGridRow("JTransRate") = objGoodRow("JTransRate")
+                    objGridRow("JMultiUnitID") = objGoodRow("JMultiUnitID")
+                    objGridRow("JMultiUnitText") = objGridRow("JGridQty") & objGoodRow("JUnit")
                     '添加JReceivingInform赋值
-                    If objRow.Table.Columns.Contains("JReceivingInform") Then
+                    If objGridRow.Table.Columns.Contains("JReceivingInform") Then
                         If objGoodRow.Table.Columns.Contains("JMemo") Then
-                            objRow("JReceivingInform") = objGoodRow("JMemo")
+                            objGridRow("JReceivingInform") = objGoodRow("JMemo")
                         End If
                     End If
                     ' Numbered as btnAdd numbers its lines, so each line keeps its own colour/size rows.

@@ -258,15 +258,13 @@ Partial Public Class PurchSaleBill
             Else
                 objList = oAccessOperateBasic.PSelectData("tsupclient", "*", " where JID = " & iSupClientID)
             End If
-            ' This local objRow hides the form's bill row, so inside this method objRow is the
-            ' supplier row and the bill row is not touched.
-            Dim objRow As DataRow = objList.Tables(0).Rows(0)
+            Dim objSupClientRow As DataRow = objList.Tables(0).Rows(0)
 
-            idxJSupClientID.Text = objRow("JSupClientName").ToString
-            lblJSupClientClassID.Text = objRow("JClassName").ToString
-            lblJSupClientEndAmt2.Text = Format(objRow("jendamt"), SystemPara.sAmtFormat)
-            lblJSupClientCredAmt2.Text = Format(objRow("jcredamt"), SystemPara.sAmtFormat)
-            iPriceType = objRow("JPriceType")
+            idxJSupClientID.Text = objSupClientRow("JSupClientName").ToString
+            lblJSupClientClassID.Text = objSupClientRow("JClassName").ToString
+            lblJSupClientEndAmt2.Text = Format(objSupClientRow("jendamt"), SystemPara.sAmtFormat)
+            lblJSupClientCredAmt2.Text = Format(objSupClientRow("jcredamt"), SystemPara.sAmtFormat)
+            iPriceType = objSupClientRow("JPriceType")
         End If
 
     End Sub

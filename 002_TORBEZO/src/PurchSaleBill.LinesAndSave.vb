@@ -19,13 +19,13 @@ Partial Public Class PurchSaleBill
         Else
             arrRow = objGoodsDS.Tables(0).Select("JSelected=1")
         End If
-        For Each objRow As DataRow In arrRow
+        For Each objGoodsRow As DataRow In arrRow
             Dim arrRows() As DataRow
             Dim objGridRow As DataRow
 
             ' A goods item already on the bill in the same unit is merged into that line rather
             ' than added as a new one.
-            arrRows = objGridDS.Tables(0).Select("JGoodsID=" & objRow("JGoodsID") & "and JMultiUnitID=" & objRow("JMultiUnitID"))
+            arrRows = objGridDS.Tables(0).Select("JGoodsID=" & objGoodsRow("JGoodsID") & "and JMultiUnitID=" & objGoodsRow("JMultiUnitID"))
             If arrRows.Length > 0 Then
                 If bWithDraw Then
                     ' In version 60, the form does not step the quantity by one. New lines start
@@ -46,8 +46,8 @@ Partial Public Class PurchSaleBill
             Else
                 objGridRow = SystemLoic.PInsertRows(objGridDS)
                 SystemLoic.PClearRows(objGridRow, 0)
-                objSystemLogic.PRowToRowBySameCol(objRow, objGridRow, False)
-                objGridRow("JGridPrice") = PGetClientPrice(objRow)
+                objSystemLogic.PRowToRowBySameCol(objGoodsRow, objGridRow, False)
+                objGridRow("JGridPrice") = PGetClientPrice(objGoodsRow)
                 '由于JDiscRate字段可以直接修改然后计算应付金额  实收金额  实际折扣单价，所以先保存原价
                 objGridRow("JOriginalPrice") = objGridRow("JGridPrice")
                 If bWithDraw Then
@@ -65,13 +65,13 @@ Partial Public Class PurchSaleBill
 
                 End If
                 objGridRow("JGridAmt") = CDec(objGridRow("JGridPrice")) * CDec(objGridRow("JGridQty"))
-                objGridRow("JTransRate") = objRow("JTransRate")
-                objGridRow("JMultiUnitID") = objRow("JMultiUnitID")
-                objGridRow("JMultiUnitText") = objGridRow("JGridQty") & objRow("JUnit")
+                objGridRow("JTransRate") = objGoodsRow("JTransRate")
+                objGridRow("JMultiUnitID") = objGoodsRow("JMultiUnitID")
+                objGridRow("JMultiUnitText") = objGridRow("JGridQty") & objGoodsRow("JUnit")
 
                 '这部分主要是针对服装所添加的代码
-                If objGridRow.Table.Columns.Contains("JReceivingInform") AndAlso objRow.Table.Columns.Contains("JMemo") Then
-                    objGridRow("JReceivingInform") = objRow("JMemo")
+                If objGridRow.Table.Columns.Contains("JReceivingInform") AndAlso objGoodsRow.Table.Columns.Contains("JMemo") Then
+                    objGridRow("JReceivingInform") = objGoodsRow("JMemo")
                 End If
 
             End If
@@ -408,8 +408,8 @@ Partial Public Class PurchSaleBill
     ''' Sets JGridOrderID on every row that matches the filter.
     ''' </summary>
     Private Sub PReflashGridOrderID(ByRef oProcDT As DataTable, ByVal sCon As String, ByVal iOrderID As Integer)
-        For Each objRow As DataRow In oProcDT.Select(sCon)
-            objRow("JGridOrderID") = iOrderID
+        For Each objCSRow As DataRow In oProcDT.Select(sCon)
+            objCSRow("JGridOrderID") = iOrderID
         Next
     End Sub
 
