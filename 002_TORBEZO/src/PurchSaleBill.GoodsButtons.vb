@@ -81,7 +81,7 @@ Partial Public Class PurchSaleBill
         Dim sSqlCode As String
         Dim objDS As DataSet '数据集
         Dim objDR As DataRow '数据行
-        Dim sTempStr As String
+        Dim sFunctionCon As String
         Dim fmChoose As ChooseForm
         sTmpCode = Trim(idxJSupClientID.Text)
         If Len(sTmpCode) > 0 Then
@@ -91,21 +91,21 @@ Partial Public Class PurchSaleBill
                 Exit Sub
             End If
             '查找
-            sTempStr = ""
+            sFunctionCon = ""
             ' 1101 and 1301 search only JFunctionID 30800 records, and 1201 and 1302 only 30700.
             ' Other functions search all records.
             Select Case iFunctionID
                 Case 1101, 1301 '1101零售，1301退货
-                    sTempStr = " AND JFunctionID = 30800"
+                    sFunctionCon = " AND JFunctionID = 30800"
                 Case 1201, 1302
-                    sTempStr = " AND JFunctionID = 30700"
+                    sFunctionCon = " AND JFunctionID = 30700"
             End Select
             ' Doubles single quotes for the SQL literal, e.g. O'Neil becomes O''Neil.
             sSqlCode = sTmpCode.Replace("'", "''")
             If SystemPara.bOnline Then
-                objDS = objClientData.PSelectData(sSupTableName, "*", " where (JSupClientCode like '%" & sSqlCode & "%' or JSupClientName like '%" & sSqlCode & "%' or JPyCode='" & sSqlCode & "') " & sTempStr)
+                objDS = objClientData.PSelectData(sSupTableName, "*", " where (JSupClientCode like '%" & sSqlCode & "%' or JSupClientName like '%" & sSqlCode & "%' or JPyCode='" & sSqlCode & "') " & sFunctionCon)
             Else
-                objDS = oAccessOperateBasic.PSelectData("TSupClient", "*", " where (JSupClientCode like '%" & sSqlCode & "%' or JSupClientName like '%" & sSqlCode & "%' or JPyCode='" & sSqlCode & "') " & sTempStr)
+                objDS = oAccessOperateBasic.PSelectData("TSupClient", "*", " where (JSupClientCode like '%" & sSqlCode & "%' or JSupClientName like '%" & sSqlCode & "%' or JPyCode='" & sSqlCode & "') " & sFunctionCon)
             End If
             If objDS Is Nothing Then
                 MessageBox.Show("查找数据失败，请检查连接！", "提示", MessageBoxButtons.OK, MessageBoxIcon.Asterisk, MessageBoxDefaultButton.Button1)
