@@ -88,16 +88,16 @@ Partial Public Class PurchSaleBill
     ''' For example, parent 5 with child 7, whose child is 9, gives "5,7,9". The parent links must
     ''' form a tree, or the recursion never ends.
     ''' </summary>
-    Private Sub PGetClassID(ByVal oDSClass As DataSet, ByRef iJID As String)
+    Private Sub PGetClassID(ByVal oDSClass As DataSet, ByRef sClassIDs As String)
         Dim oRow As DataRow
         Dim oRows() As DataRow
 
-        oRows = oDSClass.Tables(0).Select("JParentID=" & iJID)
+        oRows = oDSClass.Tables(0).Select("JParentID=" & sClassIDs)
 
         For Each oRow In oRows
             Dim sChildIDs As String = CStr(oRow("JID"))
             PGetClassID(oDSClass, sChildIDs)
-            iJID &= "," & sChildIDs
+            sClassIDs &= "," & sChildIDs
         Next
     End Sub
 
@@ -410,12 +410,12 @@ Partial Public Class PurchSaleBill
     Private Sub SetScrollPosition()
         Try
             If flgGrid.Rows.Count > 1 Then
-                Dim pv_RowsHeight As Integer = flgGrid.Rows.Count * 17
-                If pv_RowsHeight >= (flgGrid.Height - 5) Then
+                Dim iRowsHeight As Integer = flgGrid.Rows.Count * 17
+                If iRowsHeight >= (flgGrid.Height - 5) Then
                     ' Rows are taken as 17 pixels high. For example, 20 rows (340) in a 200-pixel
                     ' grid give Ceiling(140 / 17) = 9, so the position is (0, -360). Any error
                     ' here is ignored.
-                    flgGrid.ScrollPosition = New Point(0, CInt(Math.Ceiling(Math.Abs(pv_RowsHeight - flgGrid.Height) / 17) * -40))
+                    flgGrid.ScrollPosition = New Point(0, CInt(Math.Ceiling(Math.Abs(iRowsHeight - flgGrid.Height) / 17) * -40))
                 End If
             End If
         Catch

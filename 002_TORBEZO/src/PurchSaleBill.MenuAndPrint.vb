@@ -241,12 +241,12 @@ Partial Public Class PurchSaleBill
                         ' The date comes from the form's current row objRow, not from myBillDS.
                         iday2 = CType(objRow("JBillDate"), Date).Day
                         If iday1 <= iday2 Then
-                            Dim sMYM As Integer
+                            Dim iPrevYearMonth As Integer
 
                             ' AddMonths(-1) moves January back to December of the prior year.
                             ' Year*10000+month*100 matches the expression built in the SQL filter.
-                            sMYM = CType(objRow("JBillDate"), Date).AddMonths(-1).Year * 10000 + CType(objRow("JBillDate"), Date).AddMonths(-1).Month * 100
-                            sMySql = " where year(JBillDate)*10000+month(JBillDate)*100=" & sMYM.ToString() & " and (JUseID >= 0 or JUseID%10=-5) and JBillType = 1201 and JClrBalance <> 0 and JSupClientID=" + myBillDS.Tables(0).Rows(0).Item("JSupClientID").ToString()
+                            iPrevYearMonth = CType(objRow("JBillDate"), Date).AddMonths(-1).Year * 10000 + CType(objRow("JBillDate"), Date).AddMonths(-1).Month * 100
+                            sMySql = " where year(JBillDate)*10000+month(JBillDate)*100=" & iPrevYearMonth.ToString() & " and (JUseID >= 0 or JUseID%10=-5) and JBillType = 1201 and JClrBalance <> 0 and JSupClientID=" + myBillDS.Tables(0).Rows(0).Item("JSupClientID").ToString()
                             MyDS = objClientData.PSelectData("VPSClrBalance", "top 1 jid", sMySql)
                             If Not MyDS Is Nothing Then
                                 If MyDS.Tables(0).Rows.Count > 0 Then
