@@ -271,10 +271,7 @@ Partial Public Class PurchSaleBill
         Dim sTicketContent As String
 
         Try
-            Dim bRes As Boolean
-
-            bRes = PGetBluetoothDeviceInfo(5) '获取蓝牙设备
-            If bRes = True Then
+            If PGetBluetoothDeviceInfo(5) = True Then '获取蓝牙设备
             Else
                 MsgBox("未能搜索到蓝牙设备!")
                 Return
@@ -605,8 +602,7 @@ Partial Public Class PurchSaleBill
         Dim MyByte() As Byte = Nothing
 
         If sText = "" Then Exit Function
-        Dim srcE As Text.Encoding = System.Text.Encoding.Default
-        MyByte = srcE.GetBytes(sText)
+        MyByte = System.Text.Encoding.Default.GetBytes(sText)
         PStringToByte = MyByte
     End Function
 
@@ -640,8 +636,7 @@ Partial Public Class PurchSaleBill
                 End If
             Next
             If iCount < iLen Then
-                Dim sFill As String = ""
-                sReturn &= sFill.PadRight(iLen - iCount)
+                sReturn &= "".PadRight(iLen - iCount)
             End If
         End If
         Return sReturn
