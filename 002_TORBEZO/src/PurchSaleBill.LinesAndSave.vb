@@ -19,13 +19,13 @@ Partial Public Class PurchSaleBill
         Else
             arrRow = objGoodsDS.Tables(0).Select("JSelected=1")
         End If
-        For Each objRow As DataRow In arrRow
+        For Each objGoodsRow As DataRow In arrRow
             Dim arrRows() As DataRow
             Dim objGridRow As DataRow
 
             ' A goods item already on the bill in the same unit is merged into that line rather
             ' than added as a new one.
-            arrRows = objGridDS.Tables(0).Select("JGoodsID=" & objRow("JGoodsID") & "and JMultiUnitID=" & objRow("JMultiUnitID"))
+            arrRows = objGridDS.Tables(0).Select("JGoodsID=" & objGoodsRow("JGoodsID") & "and JMultiUnitID=" & objGoodsRow("JMultiUnitID"))
             If arrRows.Length > 0 Then
                 If bWithDraw Then
                     ' In version 60, the form does not step the quantity by one. New lines start
@@ -46,8 +46,8 @@ Partial Public Class PurchSaleBill
             Else
                 objGridRow = SystemLoic.PInsertRows(objGridDS)
                 SystemLoic.PClearRows(objGridRow, 0)
-                objSystemLogic.PRowToRowBySameCol(objRow, objGridRow, False)
-                objGridRow("JGridPrice") = PGetClientPrice(objRow)
+                objSystemLogic.PRowToRowBySameCol(objGoodsRow, objGridRow, False)
+                objGridRow("JGridPrice") = PGetClientPrice(objGoodsRow)
                 '由于JDiscRate字段可以直接修改然后计算应付金额  实收金额  实际折扣单价，所以先保存原价
                 objGridRow("JOriginalPrice") = objGridRow("JGridPrice")
                 If bWithDraw Then
@@ -65,13 +65,13 @@ Partial Public Class PurchSaleBill
 
                 End If
                 objGridRow("JGridAmt") = CDec(objGridRow("JGridPrice")) * CDec(objGridRow("JGridQty"))
-                objGridRow("JTransRate") = objRow("JTransRate")
-                objGridRow("JMultiUnitID") = objRow("JMultiUnitID")
-                objGridRow("JMultiUnitText") = objGridRow("JGridQty") & objRow("JUnit")
+                objGridRow("JTransRate") = objGoodsRow("JTransRate")
+                objGridRow("JMultiUnitID") = objGoodsRow("JMultiUnitID")
+                objGridRow("JMultiUnitText") = objGridRow("JGridQty") & objGoodsRow("JUnit")
 
                 '这部分主要是针对服装所添加的代码
-                If objGridRow.Table.Columns.Contains("JReceivingInform") AndAlso objRow.Table.Columns.Contains("JMemo") Then
-                    objGridRow("JReceivingInform") = objRow("JMemo")
+                If objGridRow.Table.Columns.Contains("JReceivingInform") AndAlso objGoodsRow.Table.Columns.Contains("JMemo") Then
+                    objGridRow("JReceivingInform") = objGoodsRow("JMemo")
                 End If
 
             End If
@@ -151,7 +151,6 @@ Partial Public Class PurchSaleBill
         End If
 
         If Not (flgGrid(flgGrid.Row, "JGoodsID") = 0) AndAlso objClientData.PJudgeExistGoodsAtt(flgGrid(flgGrid.Row, "JGoodsID"), "(" & CStr(flgGrid(flgGrid.Row, "JGoodsID")) & ")") Then
-            Dim i As Integer = 0
             ' Passes the current row's line: goods and unit, as each unit of a goods is its own line.
             arrRow = objGridDS.Tables(0).Select("JGoodsID=" & flgGrid(flgGrid.Row, "JGoodsID") & " and JMultiUnitID=" & flgGrid(flgGrid.Row, "JMultiUnitID"))
             PUseColourSizeForm(ProdCodeDS, sDefaultColName, iAddOrSubFlag, arrRow(0))
@@ -234,14 +233,14 @@ Partial Public Class PurchSaleBill
         txtAmt.Update()
     End Sub
     Private Sub PReComputeAmt()
-        Dim objDecAmt As Decimal = 0
+        Dim decBillAmt As Decimal = 0
         For Each objRow1 As DataRow In objGridDS.Tables(0).Select
             objRow1("JGridAmt") = CDec(objRow1("JGridQty")) * CDec(objRow1("JGridPrice"))
-            objDecAmt += CDec(objRow1("JGridAmt"))
+            decBillAmt += CDec(objRow1("JGridAmt"))
             objRow1.EndEdit()
         Next
         ' The bill total is written to the header row, so that row must exist.
-        objBillDS.Tables(0).Rows(0)("JBillAmt") = objDecAmt
+        objBillDS.Tables(0).Rows(0)("JBillAmt") = decBillAmt
     End Sub
     Private Sub PSaveBill(ByVal iUpdateType As Integer)
         Dim objDS As DataSet                                                    '后台操作数据集
@@ -285,7 +284,7 @@ Partial Public Class PurchSaleBill
 
         ' Moves focus off the current page so a cell or box still being edited commits its value
         ' to the dataset before the checks and copies below read it.
-        SelectNextControl(CType(tbcBill.TabPages(tbcBill.SelectedIndex), Control), True, True, True, True)
+        SelectNextControl(tbcBill.TabPages(tbcBill.SelectedIndex), True, True, True, True)
 
         txtJGoodsCode.Focus()
 
@@ -409,8 +408,8 @@ Partial Public Class PurchSaleBill
     ''' Sets JGridOrderID on every row that matches the filter.
     ''' </summary>
     Private Sub PReflashGridOrderID(ByRef oProcDT As DataTable, ByVal sCon As String, ByVal iOrderID As Integer)
-        For Each objRow As DataRow In oProcDT.Select(sCon)
-            objRow("JGridOrderID") = iOrderID
+        For Each objCSRow As DataRow In oProcDT.Select(sCon)
+            objCSRow("JGridOrderID") = iOrderID
         Next
     End Sub
 
