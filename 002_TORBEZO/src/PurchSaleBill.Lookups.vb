@@ -423,7 +423,7 @@ Partial Public Class PurchSaleBill
         End Try
     End Sub
 
-    Private Sub flgBill_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles flgGrid.Resize
+    Private Sub flgGrid_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles flgGrid.Resize
         SetScrollPosition()
     End Sub
 
