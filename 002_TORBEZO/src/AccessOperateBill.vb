@@ -261,7 +261,7 @@ Public Class AccessOperateBill
         Catch ex As Exception
             If objTrans IsNot Nothing Then objTrans.Rollback()
             PBatchUpdatePOSBill = -25005
-            MsgBox(ex.Message.ToString())
+            MsgBox(ex.Message)
         Finally
             objConnection.Close()
         End Try

@@ -485,7 +485,7 @@ Public Class ClientData
                 Exit Sub
             End If
         Catch ex As Exception
-            MsgBox(ex.Message.ToString)
+            MsgBox(ex.Message)
         End Try
 
     End Sub

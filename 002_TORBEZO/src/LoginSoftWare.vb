@@ -197,7 +197,7 @@ Public Class LoginSoftWare
             End If
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
 
         End Try
 

@@ -463,7 +463,7 @@ Public Class PosInterface
                 End If
             End If
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         Finally
             Cursor.Current = Cursors.Default
             ' The search box is cleared even when the query fails.
@@ -644,7 +644,7 @@ Public Class PosInterface
             PColumnSum()
             SetScrollPosition()
         Catch ex As Exception
-            MessageBox.Show(ex.Message.ToString)
+            MessageBox.Show(ex.Message)
         End Try
         ' The barcode box is cleared after every attempt, found or not.
         txtGoodsCode.Text = ""

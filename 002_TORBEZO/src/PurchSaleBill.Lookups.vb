@@ -58,7 +58,7 @@ Partial Public Class PurchSaleBill
 
             iRet = objClientData.PUploadBill(BillDS, GridDS, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing)
         Catch ex As Exception
-            MsgBox(ex.Message.ToString)
+            MsgBox(ex.Message)
         End Try
         ' The local tables are emptied only when the upload returns a positive result, so after a
         ' failure the stored bills stay for another try.

@@ -66,7 +66,7 @@ Partial Public Class PurchSaleBill
 
             Next
         Catch ex As Exception
-            MsgBox(ex.Message.ToString)
+            MsgBox(ex.Message)
         End Try
 
     End Sub
@@ -282,7 +282,7 @@ Partial Public Class PurchSaleBill
 
 
         Catch ex As Exception
-            MsgBox(ex.Message.ToString)
+            MsgBox(ex.Message)
         End Try
 
     End Sub

@@ -490,7 +490,7 @@ Public Class SystemLoic
             End Select
 
         Catch ex As System.Exception
-            MsgBox(ex.Message.ToString, , "警告")
+            MsgBox(ex.Message, , "警告")
             ClientData.PWriteError(ex.ToString)
         End Try
     End Sub
@@ -923,7 +923,7 @@ Public Class SystemLoic
 
             ns.Close()
         Catch ex As Exception
-            MsgBox(ex.Message.ToString, , "警告")
+            MsgBox(ex.Message, , "警告")
             ClientData.PWriteError(ex.ToString)
         Finally
             client.Close()
