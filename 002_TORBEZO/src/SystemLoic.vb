@@ -298,7 +298,7 @@ Public Class SystemLoic
     '@     CREATION DATE:    2008-6-17
 
     Public Function PSelectFromDS(ByVal oDataSet As DataSet, ByVal sCondition As String, ByVal bNeedRowState As Boolean) As DataSet
-        Dim iCount, i As Integer
+        Dim i As Integer
         ' A temporary ordinal column keeps the original row order in the copy. The source table
         ' must not already have a JOrderCol column, or Add throws.
         oDataSet.Tables(0).Columns.Add("JOrderCol", Type.GetType("System.Int32"))
