@@ -219,7 +219,8 @@ Public Class LoginSoftWare
         iTmpLength = CByte(Len(strCode))
 
         For i = 1 To iTmpLength
-            ' A character outside the rule's codes 0-167 is kept as typed, as PassWordFrom keeps it.
+            ' A character outside the rule's codes 0-167 (e.g. é, or a Chinese one on the device) is
+            ' kept as typed, so it never matches a stored password, which the rule makes of codes 0-127.
             If Asc(Mid(strCode, i, 1)) < 0 Or Asc(Mid(strCode, i, 1)) > 167 Then strTmp = strTmp & Mid(strCode, i, 1) : Continue For
             iTmp = CByte(Asc(Mid(strCode, i, 1)))
             iTmp = CByte(PGetIntFromInt(iTmp, 3))
