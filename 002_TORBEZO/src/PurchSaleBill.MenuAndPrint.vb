@@ -187,9 +187,10 @@ Partial Public Class PurchSaleBill
                             Dim MyDecVal3 As Decimal '已开未结金额
                             Dim sMySql As String
                             Dim MyDS As DataSet
+                            Dim dTomorrow As Date = Now.AddDays(1)
                             '计算单据金额
                             MyDecVal1 = CType(myBillDS.Tables(0).Rows(0).Item("JBillAmt"), Decimal)
-                            sMySql = " exec CPayCollectAccGather @sMachineCode=12345678,@sDeptID ='',@sSupClientID= '" & myBillDS.Tables(0).Rows(0).Item("JSupClientID").ToString.Replace("'", "''") & "',@sReportID='61517',@sBeginDate='" & Now.Year & "-" & Now.Month & "-" & Now.Day & "',@sEndDate='" & Now.AddDays(1).Year & "-" & Now.AddDays(1).Month & "-" & Now.AddDays(1).Day & "',@sFields='sum(JEndamt) as JEndAmt'"
+                            sMySql = " exec CPayCollectAccGather @sMachineCode=12345678,@sDeptID ='',@sSupClientID= '" & myBillDS.Tables(0).Rows(0).Item("JSupClientID").ToString.Replace("'", "''") & "',@sReportID='61517',@sBeginDate='" & Now.Year & "-" & Now.Month & "-" & Now.Day & "',@sEndDate='" & dTomorrow.Year & "-" & dTomorrow.Month & "-" & dTomorrow.Day & "',@sFields='sum(JEndamt) as JEndAmt'"
                             MyDS = objClientData.PRunCmd(sMySql)
 
                             If Not MyDS Is Nothing Then
