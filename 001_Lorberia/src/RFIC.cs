@@ -1078,8 +1078,8 @@ namespace Lorberia
         /// <param name="dwerr"></param>
         private void GetError(int dwerr)
         {
-            // Called only after a failed request: the two driver codes below have their own
-            // messages, every other value gives "操作失败".
+            // Called only after a failed request: 0x1024 has its own message; 0x1025, like every
+            // other value, gives "操作失败".
             switch (dwerr)
             {
                 case 0x1024:
