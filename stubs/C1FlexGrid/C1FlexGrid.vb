@@ -737,6 +737,7 @@ Namespace C1.Win.C1FlexGrid
 
         Protected Overrides Sub OnDataError(ByVal displayErrorDialogIfNoHandler As Boolean, ByVal e As DataGridViewDataErrorEventArgs)
             MyBase.OnDataError(False, e)
+            CancelEdit() ' a value the column can't take is dropped and the old one shows again
         End Sub
 
         Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean

@@ -1,4 +1,4 @@
-Imports C1.Win.C1FlexGrid
+﻿Imports C1.Win.C1FlexGrid
 
 ''' <summary>
 ''' The offline screens driven through their own controls and grids, with the state an offline
@@ -416,8 +416,14 @@ Public Class ScreenTests
         Assert.Equal(1, flgGrid.Rows.Count)
         PCtl(Of TextBox)(oInv, "txtJGoodsCode").Text = "S001"
         PCtl(Of Button)(oInv, "btnAdd").PerformClick()
+        ' A quantity the grid can't take is dropped: its editor closes, and clearing then adding works.
+        PEdit(flgGrid, 1, "JGoodsQty", "xyz")
+        Assert.False(flgGrid.IsCurrentCellInEditMode)
         PAnswer(Sub() PCtl(Of Button)(oInv, "btnClear").PerformClick(), DialogResult.Yes)
         Assert.Equal(1, flgGrid.Rows.Count)
+        PCtl(Of TextBox)(oInv, "txtJGoodsCode").Text = "P001"
+        PCtl(Of Button)(oInv, "btnAdd").PerformClick()
+        Assert.Equal(2, flgGrid.Rows.Count)
         File.Delete(sFile)
         oInv.Close()
     End Sub
