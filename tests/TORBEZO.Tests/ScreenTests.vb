@@ -1,4 +1,4 @@
-﻿Imports C1.Win.C1FlexGrid
+Imports C1.Win.C1FlexGrid
 
 ''' <summary>
 ''' The offline screens driven through their own controls and grids, with the state an offline
